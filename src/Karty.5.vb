@@ -6,7 +6,6 @@ Imports System.Threading 'dla wysyłania komunikatów
 Partial Public Class Karty
     Inherits System.Windows.Forms.Form
 
-    Private Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Int32)
 
     Private Sub Klawisz_Wpisz_karte_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Klawisz_Wpisz_karte.Click
         'wpisanie karty do pamieci kontrolera, np. 01EB22556502006D007101FF0000000020EF1C0000FC30
@@ -115,7 +114,7 @@ Partial Public Class Karty
             Me.LiczbaCCITTdoPoliczenia = OP1 & OP2 & OP3 & OP4 & OP5 & OP6 & OP71 & OP72 & OP73 & OP74 & OP8 & OP9 & OP10 & OP11 & OP12 & OP13 & _
                           OP14 & OP15 & OP16 & OP18 & OP19 & OP20 & OP21 & OP22 & OP23
             'wyznaczenie CCITT dla ramki, przetworzone na dziesiętnie
-            LICZENIE_CCITT_ZALVANIX()
+            LICZENIE_CCITT_ELARM()
             ' CRC_H and CRC_L are only valid after LICZENIE_CCITT_ZALVANIX has run on
             ' LiczbaCCITTdoPoliczenia, so this order must stay.
             Dim CRC_H_hex As String = Dec_Hex(CRC_H)
@@ -139,10 +138,10 @@ Partial Public Class Karty
             Dim nadawanie As Byte()
             nadawanie = System.Text.Encoding.Default.GetBytes(Polecenie_LAN)
             Client.Send(nadawanie, nadawanie.Length, Punkt_koncowy) 'and then transmit
-            CzasStart = Timer
+            CzasStart = DateAndTime.Timer
             ' Timer counts seconds since midnight, and CzasStart keeps only a whole number, so the
             ' wait lasts roughly two seconds, not exactly two.
-            Do Until CzasStart + 2 <= Timer
+            Do Until CzasStart + 2 <= DateAndTime.Timer
                 ' Keeps the form responsive while polling Przyszlo_LAN during the wait.
                 Application.DoEvents()
                 ' A reply needs at least 25 characters. Only one starting with 0xEB, the same
@@ -209,7 +208,7 @@ Partial Public Class Karty
                         Me.LiczbaCCITTdoPoliczenia = Od1A & Od2A & Od3A & Od4A & Od5A & Od6A & Od7A & Od8A & Od9A & Od10A & _
                               Od11A & Od12A & Od13A & Od14A & Od15A & Od16A & Od17A & Od18A & Od19A & Od20A & Od21A & Od22A & Od23A & "0000"
                         'wyznaczenie CCITT dla ramki, przetworzone na dziesiętnie
-                        LICZENIE_CCITT_ZALVANIX()
+                        LICZENIE_CCITT_ELARM()
                         Exit Do
                     End If
                 End If

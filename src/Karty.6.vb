@@ -3,7 +3,6 @@ Imports System.Net
 Partial Public Class Karty
     Inherits System.Windows.Forms.Form
 
-    Private Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Integer)
 
     Private Sub Klawisz_Sprawdz_karte_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Klawisz_Sprawdz_karte.Click
 
@@ -152,7 +151,7 @@ Partial Public Class Karty
 
             ' The checksum routine takes its input from LiczbaCCITTdoPoliczenia. Its result is
             ' read back from CRC_H and CRC_L.
-            LICZENIE_CCITT_ZALVANIX()
+            LICZENIE_CCITT_ELARM()
 
             CRC_Hstr = Dec_Hex(CRC_H)
             CRC_Lstr = Dec_Hex(CRC_L)
@@ -180,9 +179,9 @@ Partial Public Class Karty
 
             ' Timer counts seconds since midnight. Storing it in an Integer rounds it, so the wait
             ' lasts roughly 1.5 to 2.5 seconds.
-            CzasStart = Timer
+            CzasStart = DateAndTime.Timer
 
-            While CzasStart + 2 > Timer
+            While CzasStart + 2 > DateAndTime.Timer
 
                 ' DoEvents keeps the form painting while the loop polls for the reply on this
                 ' thread.
@@ -250,7 +249,7 @@ Partial Public Class Karty
                         ' built.
                         LiczbaCCITTdoPoliczenia = Od1A & Od2A & Od3A & Od4A & Od5A & Od6A & Od7A & Od8A & Od9A & Od10A & Od11A & Od12A & Od13A & Od14A & Od15A & Od16A & Od17A & Od18A & Od19A & Od20A & Od21A & Od22A & Od23A & "0000"
 
-                        LICZENIE_CCITT_ZALVANIX()
+                        LICZENIE_CCITT_ELARM()
 
                         Exit While
 

@@ -140,7 +140,7 @@ outer:
         ' The frame is 25 bytes written as 50 hex digits. The checksum is computed with its own
         ' two bytes (B16, B17) set to "00", and the result then replaces them.
         LiczbaCCITTdoPoliczenia = KOMENDA2 & KOMENDA3 & BUS & ADRES_ELARMU & ADRES_HI_ELARMU & ADRES_LO_ELARMU & DBH & DBL & DB2 & Licz & DB3 & LMU & HALF & HOTEL_B6 & HOTEL_B7 & HOTEL_B8 & Hotel_B9 & HOTEL_B10 & HOTEL_B11 & HOTEL_B12 & HOTEL_B13 & HOTEL_B14 & HOTEL_B15 & HOTEL_B16 & HOTEL_B17
-        LICZENIE_CCITT_ZALVANIX()
+        LICZENIE_CCITT_ELARM()
 
         HOTEL_B16 = Dec_Hex(CRC_H)
         HOTEL_B17 = Dec_Hex(CRC_L)
@@ -191,7 +191,7 @@ Dalej_A:
             ' and 25 taken as zero. The result is then compared against the received bytes 24 and
             ' 25.
             LiczbaCCITTdoPoliczenia = Od1A & Od2A & Od3A & Od4A & Od5A & Od6A & Od7A & Od8A & Od9A & Od10A & Od11A & Od12A & Od13A & Od14A & Od15A & Od16A & Od17A & Od18A & Od19A & Od20A & Od21A & Od22A & Od23A & "0000"
-            LICZENIE_CCITT_ZALVANIX()
+            LICZENIE_CCITT_ELARM()
             GoTo Dalej
 
         End If

@@ -3,7 +3,6 @@ Imports System.IO.Ports
 Partial Public Class Karty
     Inherits System.Windows.Forms.Form
 
-    Private Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Integer)
 
     ''' <summary>
     ''' Turns a one- or two-character hex string into its value, e.g. "1F" gives 1*16+15 = 31. Only

@@ -3,7 +3,6 @@ Partial Public Class Karty
 
     '--- ustawianie czasu zegara
 
-    Private Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Integer)
 
     ''' <summary>
     ''' Sends the current PC time to the controller at AdresBR:PortBR and shows the result in
@@ -148,8 +147,8 @@ Partial Public Class Karty
 
             ' Timer counts seconds since midnight. CzasStart is rounded to a whole second, so the
             ' wait lasts about 2.5 to 3.5 s.
-            CzasStart = CInt(Timer)
-            Do While (CzasStart + 3 > Timer)
+            CzasStart = CInt(DateAndTime.Timer)
+            Do While (CzasStart + 3 > DateAndTime.Timer)
                 Application.DoEvents()
                 ' Needs at least 25 characters and a first byte of EB. Otherwise it keeps waiting.
                 If Len(Przyszlo_LAN) > 24 Then

@@ -89,7 +89,9 @@ Partial Public Class Karty
     ''' Blocks the calling thread for the given number of milliseconds. If called on the form's
     ''' thread, the window stops repainting and ignores input until it returns.
     ''' </summary>
-    Private Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Int32)  ' - obsluga biblioteki
+    Private Sub Sleep(ByVal dwMilliseconds As Int32)
+        System.Threading.Thread.Sleep(dwMilliseconds)
+    End Sub
 
     ''' <summary>
     ''' These sixteen fields, like the reply fields below, belong to the form instance. Their values

@@ -110,7 +110,7 @@ Od_Q & Od_R & Od_S & Od_T & Od_U & Od_V &
 Od_W & Od_Y & Od_Z
 
 
-            LICZENIE_CCITT_ZALVANIX()
+            LICZENIE_CCITT_ELARM()
 
             ' LICZENIE_CCITT_ZALVANIX leaves its result in CRC_H and CRC_L.
             Od_Y = Dec_Hex(CRC_H)
@@ -143,9 +143,9 @@ Chr(Hex_Dec(Od_Y)) & Chr(Hex_Dec(Od_Z))
             Przyszlo_LAN = ""
             ' Timer is seconds since midnight, rounded here to a whole second, so one attempt
             ' waits roughly 1.5 to 2.5 seconds.
-            CzasStart = Timer
+            CzasStart = DateAndTime.Timer
 
-            Do While CzasStart + 2 > Timer
+            Do While CzasStart + 2 > DateAndTime.Timer
 
                 ' Keeps the form responsive while polling for the reply.
                 System.Windows.Forms.Application.DoEvents()
@@ -211,7 +211,7 @@ Chr(Hex_Dec(Od_Y)) & Chr(Hex_Dec(Od_Z))
 Od11A & Od12A & Od13A & Od14A & Od15A & Od16A &
 Od17A & Od18A & Od19A & Od20A & Od21A & Od22A &
 Od23A & "0000")
-                        LICZENIE_CCITT_ZALVANIX()
+                        LICZENIE_CCITT_ELARM()
 
                         Exit Do
                     End If

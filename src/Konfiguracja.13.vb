@@ -126,7 +126,7 @@ Partial Public Class Konfiguracja
             ' call below are they replaced by CRC_H and CRC_L, which are read straight after it.
             LiczbaCCITTdoPoliczenia = S1 + S2 + S3 + S4 + S5 + S6 + S7 + S8 + S9 + S10 + S11 + S12 + S13 + S14 + _
                                                 S15 + S16 + S17 + S18 + S19 + S20 + S21 + S22 + S23 + S24 + S25
-            LICZENIE_CCITT_ZALVANIX()
+            LICZENIE_CCITT_ELARM()
 
             S24 = Dec_Hex(CRC_H)
             S25 = Dec_Hex(CRC_L)
@@ -177,8 +177,8 @@ Partial Public Class Konfiguracja
             ' the start time is rounded. The wait therefore lasts between 1.5 and 2.5 seconds: a
             ' start at 100.4 becomes 100 and waits until 102, while a start at 100.6 becomes 101
             ' and waits until 103.
-            CzasStart = Timer
-            Do While CzasStart + 2 > Timer
+            CzasStart = DateAndTime.Timer
+            Do While CzasStart + 2 > DateAndTime.Timer
                 ' Lets the form repaint and handle input while the loop waits.
                 Application.DoEvents()
                 ' At least 25 characters must have arrived before any of the 25 positions below
@@ -241,7 +241,7 @@ Partial Public Class Konfiguracja
 
                         '*********Piszczenie słowa ****************
                         LiczbaCCITTdoPoliczenia = Od1A + Od2A + Od3A + Od4A + Od5A + Od6A + Od7A + Od8A + Od9A + Od10A + Od11A + Od12A + Od13A + Od14A + Od15A + Od16A + Od17A + Od18A + Od19A + Od20A + Od21A + Od22A + Od23A + "0000"
-                        LICZENIE_CCITT_ZALVANIX()
+                        LICZENIE_CCITT_ELARM()
                         Exit Do
                     End If
                 End If

@@ -100,7 +100,7 @@ Partial Public Class Konfiguracja
             ' The CRC is computed over the whole 25-byte frame with both CRC bytes held at "00".
             ' The result then replaces them in the frame that is sent.
             LiczbaCCITTdoPoliczenia = CMD_sedzowcystart & CMD_sedzowc & CMD & Nr_kontrolera & D1 & D2 & D3 & D4 & D5 & D1A & D2A & D3A & D4A & D5A & D6 & D7 & D8 & D9 & D10 & D6A & D7A & D8A & D9A & CRC_H_STRING & CRC_L_STRING
-            LICZENIE_CCITT_ZALVANIX()
+            LICZENIE_CCITT_ELARM()
             CRC_H_STRING = Dec_Hex(CRC_H)
             CRC_L_STRING = Dec_Hex(CRC_L)
 #End Region
@@ -126,10 +126,10 @@ Partial Public Class Konfiguracja
             ' The reply text is cleared just before waiting, so only data arriving after this send
             ' is decoded.
             Przyszlo_LAN = ""
-            CzasStart = Timer
+            CzasStart = DateAndTime.Timer
             ' Timer counts seconds, so each try waits about 2 seconds. DoEvents keeps the form
             ' responsive while the reply is awaited.
-            While CzasStart + 2 > Timer
+            While CzasStart + 2 > DateAndTime.Timer
                 System.Windows.Forms.Application.DoEvents()
                 ' Decoding starts only once at least 25 characters have arrived, the full reply
                 ' length.
@@ -193,7 +193,7 @@ Partial Public Class Konfiguracja
                         ' The reply's CRC is computed the same way as the sent one: bytes 1 to 23
                         ' followed by "0000" standing in for the two CRC bytes.
                         LiczbaCCITTdoPoliczenia = Od1A & Od2A & Od3A & Od4A & Od5A & Od6A & Od7A & Od8A & Od9A & Od10A & Od11A & Od12A & Od13A & Od14A & Od15A & Od16A & Od17A & Od18A & Od19A & Od20A & Od21A & Od22A & Od23A & "0000"
-                        LICZENIE_CCITT_ZALVANIX()
+                        LICZENIE_CCITT_ELARM()
 #End Region
                         Exit While
 

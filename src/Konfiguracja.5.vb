@@ -148,7 +148,7 @@ Partial Public Class Konfiguracja
         LSB = "00"
         'CRC
         LiczbaCCITTdoPoliczenia = B1 & B1A & B4 & B4A & B5 & B5A & K1 & K2 & Numer_a & B2 & B2A & B3 & B3A & K3 & K4 & K5 & Znak1 & Znak2 & K6 & K7 & K8 & K9 & K10 & MSB & LSB
-        LICZENIE_CCITT_ZALVANIX()
+        LICZENIE_CCITT_ELARM()
 
         'przepisujemy byty CRC do zmiennych którymi się posługujemy 
         MSB = Dec_Hex((CRC_H))
@@ -172,8 +172,8 @@ Partial Public Class Konfiguracja
         Client.Send(ByteToSend, ByteToSend.Length, rec)
 
         'czekamy na odpowiedz 
-        CzasStart = CInt(Timer)
-        While (CzasStart + 2) > Timer
+        CzasStart = CInt(DateAndTime.Timer)
+        While (CzasStart + 2) > DateAndTime.Timer
             Application.DoEvents()
             ' More than 24 characters means the full 25-byte reply is there to read.
             If Len(Przyszlo_LAN) > 24 Then
@@ -211,7 +211,7 @@ Partial Public Class Konfiguracja
                     Od12 = Hex_Dec(Od12A) : Od13 = Hex_Dec(Od13A) : Od14 = Hex_Dec(Od14A) : Od15 = Hex_Dec(Od15A) : Od16 = Hex_Dec(Od16A) : Od17 = Hex_Dec(Od17A) : Od18 = Hex_Dec(Od18A)
                     Od19 = Hex_Dec(Od19A) : Od20 = Hex_Dec(Od20A) : Od21 = Hex_Dec(Od21A) : Od22 = Hex_Dec(Od22A) : Od23 = Hex_Dec(Od23A) : Od24 = Hex_Dec(Od24A) : Od25 = Hex_Dec(Od25A)
                     LiczbaCCITTdoPoliczenia = Od1A & Od2A & Od3A & Od4A & Od5A & Od6A & Od7A & Od8A & Od9A & Od10A & Od11A & Od12A & Od13A & Od14A & Od15A & Od16A & Od17A & Od18A & Od19A & Od20A & Od21A & Od22A & Od23A & "0000"
-                    LICZENIE_CCITT_ZALVANIX()
+                    LICZENIE_CCITT_ELARM()
                     Exit While
                 End If
             End If

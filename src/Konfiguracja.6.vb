@@ -10,8 +10,6 @@ Imports System.Net.Sockets
 Partial Public Class Konfiguracja
     Inherits System.Windows.Forms.Form
 
-    Private Declare Sub Sleep Lib "kernel32" _
-                        (ByVal dwMilliseconds As Int32)
 
 
     ''' <summary>
@@ -106,11 +104,11 @@ Czekaj100:
 
         ' CzasStart is an Integer, so Timer's seconds are rounded and the wait below lasts roughly
         ' 1.5 to 2.5 seconds, not exactly two.
-        CzasStart = Timer
+        CzasStart = DateAndTime.Timer
 
 Czekaj101:
 
-        If (CzasStart + 2) > Timer Then
+        If (CzasStart + 2) > DateAndTime.Timer Then
             ' This keeps the form responsive while the loop polls Przyszlo_LAN.
             Application.DoEvents()
             ' A full reply is 25 bytes, and only the first one is checked for the EB header before

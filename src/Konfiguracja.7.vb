@@ -133,8 +133,8 @@ Partial Public Class Konfiguracja
         ' Timer is a fractional second count, but CzasStart is Int32, so it is rounded. At 100.6
         ' it stores 101 and waits until 103 (2.4 s). At 100.4 it stores 100 and waits until 102
         ' (1.6 s).
-        CzasStart = Timer
-        Do While CzasStart + 2 > Timer
+        CzasStart = DateAndTime.Timer
+        Do While CzasStart + 2 > DateAndTime.Timer
             ' Keeps the form and progress bar painting while polling for the reply.
             Application.DoEvents()
             ' A full reply is 25 characters. Asc looks only at the first character, so the header
@@ -214,57 +214,6 @@ Partial Public Class Konfiguracja
         ' every try failed.
         Tasma.Value = 0
     End Sub
-    ''' <summary>
-    ''' Pads to at least two digits: 10 gives "0A", 255 gives "FF". Values above 255 and negative
-    ''' Shorts give longer text.
-    ''' </summary>
-    Public Function Dec_Hex(ByVal Znak)
-        On Error Resume Next
-        Dim X As String
-        X = Hex(Znak)
-        If Len(X) < 2 Then X = "0" & X
-        Dec_Hex = X
-    End Function
-    ''' <summary>
-    ''' Reads upper-case hex as Hex produces it, using only the first two characters. "EB" gives
-    ''' 14*16+11 = 235, and "" gives 0.
-    ''' </summary>
-    Public Function Hex_Dec(ByVal Znak)
-        On Error Resume Next
-        Dim X As Short
-        Dim XX As String
-        Dim Y As String
-        X = 0
-        If Len(Znak) > 1 Then
-            XX = Mid(Znak, 1, 1)
-            If XX = "A" Then XX = 10
-            If XX = "B" Then XX = 11
-            If XX = "C" Then XX = 12
-            If XX = "D" Then XX = 13
-            If XX = "E" Then XX = 14
-            If XX = "F" Then XX = 15
-            Y = Mid(Znak, 2, 1)
-            If Y = "A" Then Y = 10
-            If Y = "B" Then Y = 11
-            If Y = "C" Then Y = 12
-            If Y = "D" Then Y = 13
-            If Y = "E" Then Y = 14
-            If Y = "F" Then Y = 15
-            X = XX * 16 + Y
-        ElseIf Len(Znak) = 1 Then
-            Y = Znak
-            If Y = "A" Then Y = 10
-            If Y = "B" Then Y = 11
-            If Y = "C" Then Y = 12
-            If Y = "D" Then Y = 13
-            If Y = "E" Then Y = 14
-            If Y = "F" Then Y = 15
-            X = Y
-        ElseIf Len(Znak) = 0 Then
-            X = 0
-        End If
-        Hex_Dec = X
-    End Function
     ''' <summary>
     ''' Handles one datagram per call. Exceptions are swallowed, so closing the socket ends a
     ''' blocked Receive without an error.

@@ -8,7 +8,6 @@ Imports System.Net.Sockets
 Partial Public Class Konfiguracja
     Inherits System.Windows.Forms.Form
 
-    Private Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Integer)
 
     ''' <summary>
     ''' Sends a read request to device Ktora at AdresBR on the cboPort port and waits for its reply,
@@ -53,7 +52,7 @@ ET02:
         ' The request is 24 bytes: EB BB 53, the device number, then twenty zero bytes. The
         ' checksum is computed while the last two bytes are still zero, then written into them.
         LiczbaCCITTdoPoliczenia = Offset1 & Offset1i & Offset17 & Od & Do1 & Do2 & Do3 & Do4 & Do5 & Offset2 & Offset3 & Offset4 & Offset5 & Offset6 & Offset7 & Offset8 & Offset9 & Offset10 & Offset11 & Offset12 & Offset13 & Offset14 & Offset15 & Offset16
-        LICZENIE_CCITT_ZALVANIX()
+        LICZENIE_CCITT_ELARM()
         Offset15 = Dec_Hex(CRC_H)
         Offset16 = Dec_Hex(CRC_L)
         Refresh()
@@ -134,7 +133,7 @@ ET02:
                     ' The checksum covers bytes 1 to 23, with two zero bytes in place of the
                     ' received checksum, the same way the request's was built.
                     LiczbaCCITTdoPoliczenia = Od1A & Od2A & Od3A & Od4A & Od5A & Od6A & Od7A & Od8A & Od9A & Od10A & Od11A & Od12A & Od13A & Od14A & Od15A & Od16A & Od17A & Od18A & Od19A & Od20A & Od21A & Od22A & Od23A & "0000"
-                    LICZENIE_CCITT_ZALVANIX()
+                    LICZENIE_CCITT_ELARM()
                     Exit While
                 End If
             End If

@@ -64,8 +64,9 @@ Partial Public Class Konfiguracja
     ''' This blocks the calling thread for the given milliseconds. On the UI thread the form stops
     ''' repainting and both Windows Forms timers stop ticking until it returns.
     ''' </summary>
-    Private Declare Sub Sleep Lib "kernel32" _
-                                           (ByVal dwMilliseconds As Integer)
+    Private Sub Sleep(ByVal dwMilliseconds As Integer)
+        System.Threading.Thread.Sleep(dwMilliseconds)
+    End Sub
 
 
     ''' <summary>

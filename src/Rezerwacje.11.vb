@@ -200,8 +200,8 @@ Partial Public Class Rezerwacje
 
             ' Timer counts seconds since midnight, so this waits about 3 seconds. DoEvents keeps
             ' the form responsive while it waits.
-            CzasStart = CInt(Timer)
-            Do While (CzasStart + 3) > Timer
+            CzasStart = CInt(DateAndTime.Timer)
+            Do While (CzasStart + 3) > DateAndTime.Timer
                 Application.DoEvents()
 
 

@@ -199,9 +199,9 @@ Partial Public Class Rezerwacje
 
 
         'odbieranie z UDP co tam uzyskałem:
-        CzasStart = Timer
+        CzasStart = DateAndTime.Timer
         ' The loop waits up to 3 seconds by Timer, while DoEvents keeps the form responsive.
-        While (CzasStart + 3) > Timer
+        While (CzasStart + 3) > DateAndTime.Timer
             Application.DoEvents()
             ' More than 24 characters means that a full 25-byte reply is present.
             If Len(Przyszlo_LAN) > 24 Then

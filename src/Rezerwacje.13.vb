@@ -9,7 +9,6 @@ Imports System.Security.Permissions
 Partial Public Class Rezerwacje
     Inherits System.Windows.Forms.Form
 
-    Private Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Integer)
 
     Private Sub Klawisz_rezerwacje_zapisz_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Klawisz_rezerwacje_zapisz.Click
         ' Any failing statement is skipped and the next one runs, so a bad date or missing column

@@ -5,8 +5,6 @@ Imports System.Threading
 Partial Public Class Rezerwacje
     Inherits System.Windows.Forms.Form
 
-    Private Declare Sub Sleep Lib "kernel32" _
-                (ByVal dwMilliseconds As Integer)
 
 
     Private Sub Ustawianie_czasu()
@@ -97,7 +95,7 @@ POWTORZENIE:
                                   Drukarka_W_CRC_LSB1 & _
                                   Drukarka_W_CRC_MSB2 & _
                                   Drukarka_W_CRC_LSB2
-        LICZENIE_CCITT_ELARM()
+        LICZENIE_CCITT_ZALVANIX()
         ' CRC_H and CRC_L must be read after LICZENIE_CCITT_ELARM and before the frame is built,
         ' so they land in the last two bytes.
         Drukarka_W_CRC_MSB2 = Dec_Hex(CRC_H)
@@ -242,7 +240,7 @@ POWTORZENIE:
                                               Od22A & _
                                               Od23A & _
                                               "0000"
-                    LICZENIE_CCITT_ELARM()
+                    LICZENIE_CCITT_ZALVANIX()
                     Exit While
                 End If
             End If

@@ -162,9 +162,9 @@ Partial Public Class Rezerwacje
 
         ' Timer counts seconds since midnight and CInt rounds it. For example, 100.6 gives 101, so
         ' the loop ends at 104, about 3.4 s later.
-        CzasStart = CInt(Timer)
+        CzasStart = CInt(DateAndTime.Timer)
 
-        Do While CzasStart + 3 > Timer
+        Do While CzasStart + 3 > DateAndTime.Timer
 
             Application.DoEvents()
 

@@ -8,12 +8,6 @@ Imports System.Text
 Partial Public Class Rezerwacje
     Inherits System.Windows.Forms.Form
 
-    <DllImport("kernel32", EntryPoint:="Sleep", ExactSpelling:=True, CharSet:=CharSet.Ansi, _
-SetLastError:=True)> _
-    Private Shared Sub Sleep(ByVal dwMilliseconds As Integer)
-
-    End Sub
-
 Private Sub Klawisz_temperatura_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Klawisz_temperatura.Click
         ' Any runtime error, such as non-numeric port text or an unparsable IP, is skipped and the
         ' next statement runs, so a failed send still goes through the wait and retry steps.

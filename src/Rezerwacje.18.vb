@@ -80,9 +80,9 @@ restart:
         ' each character to turn back into its byte.
         Dim SendBytes As Byte() = System.Text.Encoding.Default.GetBytes(CharToSend)
         Client.Send(SendBytes, SendBytes.Length, ConfigRemoteEP)
-        CzasStart = Timer
+        CzasStart = DateAndTime.Timer
         ' Waits up to 2 seconds, keeping the form responsive.
-        Do While CzasStart + 2 > Timer
+        Do While CzasStart + 2 > DateAndTime.Timer
             System.Windows.Forms.Application.DoEvents()
             ' A reply counts only with at least 25 characters and the same EB header as the sent
             ' frame.

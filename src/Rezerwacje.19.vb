@@ -5,9 +5,6 @@ Imports System.Net.Sockets
 Partial Public Class Rezerwacje
     Inherits System.Windows.Forms.Form
 
-#Region "API - Sleep (dwMilliseconds As Long) As Long"
-    Private Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Integer)
-#End Region
 
     '---------------------------------------------------------------------------------
     Private Sub Klawisz_sprawdz_wolny_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Klawisz_sprawdz_wolny.Click

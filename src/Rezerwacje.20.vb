@@ -1,7 +1,6 @@
 Partial Public Class Rezerwacje
     Inherits System.Windows.Forms.Form
 
-    Private Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Integer)
 
     Private Sub Klawisz_usun_wolny_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Klawisz_usun_wolny.Click
         On Error Resume Next
@@ -67,7 +66,7 @@ PONOW:
         Client.Send(byteSent, byteSent.Length, EndPointIP)
         ' Timer counts seconds, so each attempt waits about two seconds. DoEvents keeps the form
         ' responsive while it waits.
-        CzasStart = Timer : While CzasStart + 2 > Timer
+        CzasStart = DateAndTime.Timer : While CzasStart + 2 > DateAndTime.Timer
             Application.DoEvents()
             ' All 25 characters must be present before Mid reads positions 1 to 25. The first byte
             ' must equal the frame's start byte EB.

@@ -106,7 +106,7 @@ Partial Public Class Rezerwacje
         Client.Close()
         ' The local socket binds to the same port number that is used as the remote port below, so
         ' the controller's reply must come back to that port.
-        Client = New UdpClient(stalyPort.Text)
+        Client = New UdpClient(CInt(stalyPort.Text))
         Dim licznik_ As Integer = 1
 
 

@@ -3,10 +3,6 @@ Partial Public Class Rezerwacje
     Inherits System.Windows.Forms.Form
 
 
-    ''' <summary>
-    ''' This blocks the form thread for the 500 ms pause between attempts.
-    ''' </summary>
-    Private Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Int32)
     Private Sub Klawisz_PIN_staly_sprawdz_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Klawisz_PIN_staly_sprawdz.Click
         ' A failing statement, such as an unparsable IP or port, is skipped rather than stopping
         ' the check.
@@ -151,8 +147,8 @@ Partial Public Class Rezerwacje
         Client.Send(SendB, SendB.Length, ClientRec)
         ' Timer counts seconds since midnight and CzasStart is Int32, so the start is rounded. The
         ' wait is about three seconds, give or take half a second.
-        CzasStart = Timer
-        While CzasStart + 3 > Timer 'sprawdza czy jest odpowiedz
+        CzasStart = DateAndTime.Timer
+        While CzasStart + 3 > DateAndTime.Timer 'sprawdza czy jest odpowiedz
             Application.DoEvents()
             ' Only a reply of at least 25 characters whose first byte is EB, the same first byte
             ' as the sent frame, is parsed.

@@ -3,11 +3,12 @@ Partial Public Class Rezerwacje
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
-    ''' Win32 Sleep blocks the calling thread for the given milliseconds. Called on the UI thread,
+    ''' Sleep blocks the calling thread for the given milliseconds. Called on the UI thread,
     ''' it freezes the form, and timer ticks and repaints wait until it returns.
     ''' </summary>
-    Private Declare Sub Sleep Lib "kernel32" Alias "Sleep" ( _
-     ByVal dwMilliseconds As Integer)
+    Private Sub Sleep(ByVal dwMilliseconds As Integer)
+        System.Threading.Thread.Sleep(dwMilliseconds)
+    End Sub
 
     ''' <summary>
     ''' Every control field is Nothing until InitializeComponent has run. Code that touches controls

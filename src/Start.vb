@@ -17,7 +17,9 @@ Public Class Start
     Dim TypBR As String
     Dim RodzajBR As String
     ' Declaration Sleep()
-    Private Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Integer)
+    Private Sub Sleep(ByVal dwMilliseconds As Integer)
+        System.Threading.Thread.Sleep(dwMilliseconds)
+    End Sub
     Dim KodDni As String
     Dim KodPom As String
     Dim Koniec As String
@@ -666,7 +668,7 @@ tutaj_elarminit:
             RamkaSecure.Visible = True
             Me.Refresh()
 
-            Text_blok.Text = Timer
+            Text_blok.Text = DateAndTime.Timer
             Dim dl_str, licznik1 As Integer
             Dim Str_imp As String
             dl_str = Len(Text_blok.Text)

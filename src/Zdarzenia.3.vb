@@ -10,7 +10,6 @@ Partial Public Class Zdarzenia
     Inherits System.Windows.Forms.Form
 
 
-    Private Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Integer)
 
 
     ''' <summary>

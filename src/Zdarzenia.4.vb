@@ -126,12 +126,12 @@ ponownie_Start:
         Przyszlo_LAN = ""
 
         'odczyt czasu  aby skontrolować ew. zawieszenie sie programu i komunikatu błędu
-        CzasStart = Timer
+        CzasStart = DateAndTime.Timer
 
         ' Waits up to 3 seconds for a reply, and DoEvents keeps the form responsive meanwhile.
         ' Timer counts seconds since midnight.
-        Do While CzasStart + 3 > Timer
-            DoEvents()
+        Do While CzasStart + 3 > DateAndTime.Timer
+            Application.DoEvents()
 
             ' A reply is taken only once at least 25 characters have arrived and the first is EB.
             ' Anything else keeps the wait going.

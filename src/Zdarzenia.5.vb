@@ -4,7 +4,6 @@ Imports System.Text
 Imports System.Threading
 Partial Public Class Zdarzenia
     Inherits System.Windows.Forms.Form
-    Private Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Int32)
     Private Sub Kasowanie_Zdarzen_LAN_X()
         ' Any failing statement below is skipped and execution continues with the next one, so no
         ' exception leaves this method.

@@ -190,9 +190,9 @@ ODBCZ:
         Recive = System.Text.Encoding.Default.GetBytes(A1)
         Client.Send(Recive, Recive.Length, Client_connection)
         ' Timer counts seconds, so the wait below lasts about 3 seconds per attempt.
-        CzasStart = Timer
+        CzasStart = DateAndTime.Timer
 CZEKAJ_NA_ODPOWIEDZ:
-        Do While CzasStart + 3 > Timer
+        Do While CzasStart + 3 > DateAndTime.Timer
             ' Keeps the window and progress bar responsive while Receivedata fills Przyszlo_LAN on
             ' its own thread.
             Application.DoEvents()

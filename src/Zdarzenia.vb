@@ -1,5 +1,6 @@
 Imports System.Data.OleDb
 Imports ADODB
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Public Class Zdarzenia
     Inherits System.Windows.Forms.Form
 
@@ -430,5 +431,7 @@ Partial Public Class Zdarzenia
     ''' <summary>
     ''' Blocks the calling thread; on the UI thread the form and progress bar stop repainting.
     ''' </summary>
-    Private Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Int32)
+    Private Sub Sleep(ByVal dwMilliseconds As Int32)
+        System.Threading.Thread.Sleep(dwMilliseconds)
+    End Sub
 End Class
