@@ -140,12 +140,12 @@ Namespace ADODB
 
         Public Sub Open(ByVal Source As String, Optional ByVal ActiveConnection As Object = Nothing, Optional ByVal CursorType As CursorTypeEnum = CursorTypeEnum.adOpenStatic, Optional ByVal LockType As LockTypeEnum = LockTypeEnum.adLockOptimistic, Optional ByVal Options As Integer = -1)
             Dim laczenie As Connection = If(TryCast(ActiveConnection, Connection), TryCast(Me.ActiveConnection, Connection))
-            Dim kolumny As New List(Of String)
-            Dim wiersze As New List(Of Object())
+            Dim nazwy As New List(Of String)
+            Dim dane As New List(Of Object())
             Using polecenie As SqliteCommand = laczenie.Komenda(Source)
                 Using czytnik As SqliteDataReader = polecenie.ExecuteReader()
                     For i As Integer = 0 To czytnik.FieldCount - 1
-                        kolumny.Add(czytnik.GetName(i))
+                        nazwy.Add(czytnik.GetName(i))
                     Next
                     While czytnik.Read()
                         Dim wiersz(czytnik.FieldCount - 1) As Object
@@ -153,13 +153,13 @@ Namespace ADODB
                             wiersz(i) = czytnik.GetValue(i)
                             If TypeOf wiersz(i) Is Long Then wiersz(i) = CInt(wiersz(i))
                         Next
-                        wiersze.Add(wiersz)
+                        dane.Add(wiersz)
                     End While
                 End Using
             End Using
-            Kolumny = kolumny
-            Wiersze = wiersze
             Tabela = Regex.Match(Source, "\bFROM\s+\[?(\w+)", RegexOptions.IgnoreCase).Groups(1).Value
+            Kolumny = nazwy
+            Wiersze = dane
             Polaczenie = laczenie
             Pozycja = 0
             Nowy = False
