@@ -56,7 +56,7 @@ Partial Public Class Karty
         End If
 
 
-        BIN_IN = Przeksztalcenie_Hex_na_Bity(Mid$(Uprawnienia, 7, 2))
+        BIN_IN = Przeksztalcenie_Hex_na_Bity(Uprawnienia)
         Stan_uprawnien = "00000000"
 
         ' Group code "0n" clears character 8 - n of the eight-character bit string, so "00" clears

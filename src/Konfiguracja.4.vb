@@ -90,4 +90,105 @@ Partial Public Class Konfiguracja
 
     End Sub
 
+    Private Sub Klawisz_Zapisz_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Klawisz_Zapisz.Click
+        On Error Resume Next
+        Dim DB As Recordset
+        Dim DBP As Connection
+        DBP = New Connection
+        DBP.Open(string_bazy)
+        DB = New Recordset
+        DB.ActiveConnection = DBP
+        DB.Open("SELECT * FROM hotelgate ORDER BY Lp", DBP, 3, 3)
+        If Polecenie = "dodaj linie" Then
+            ' Only the last controller can be deleted, so the count is the next free number.
+            Dim Numer As String = CStr(DB.RecordCount)
+            DB.AddNew()
+            DB.Fields("Num").Value = Numer
+            DB.Fields("Nazwa").Value = Nazwa_urzadzenia.Text
+            DB.Fields("Adres").Value = KodIP.Text
+            DB.Fields("Port").Value = cboPort.Text
+            DB.Update()
+            DB.Close()
+            DBP.Close()
+            Wpisz_nazwy_kontrolerow()
+            Dodawanie_linii_do_pliku_hotel()
+            Informacja.Visible = False
+            Polecenie = "nic"
+            Exit Sub
+        End If
+        ' The panel of the selected controller: DS-2400 with eight lines, or DS-2440 with four.
+        Dim Panel As String = "DS2440"
+        Dim Linie As Integer = 4
+        If Frame2400H.Visible = True Then Panel = "DS2400H" : Linie = 8
+        If Frame2400H.Visible = False And Frame2440.Visible = False Then
+            MsgBox("Proszę wskazać linie", MsgBoxStyle.Critical, "Zalvanix")
+            Exit Sub
+        End If
+        Do Until DB.EOF
+            If DB.Fields("Num").Value = CStr(Ktora) Then Exit Do
+            DB.MoveNext()
+        Loop
+        DB.Fields("Nazwa").Value = Nazwa_urzadzenia.Text
+        DB.Fields("Rodzaj").Value = RodzajBR
+        DB.Fields("Doba_OD").Value = Controls.Find(Panel & "_OD", True)(0).Text
+        DB.Fields("Doba_DO").Value = Controls.Find(Panel & "_DO", True)(0).Text
+        Dim n, Lozko As Integer
+        For n = 0 To Linie - 1
+            DB.Fields("Ln" & n).Value = Controls.Find(Panel & "Ln" & n, True)(0).Text
+            DB.Fields("Ln" & n & "_rodzaj").Value = Controls.Find(Panel & "Ln" & n & "_rodzaj", True)(0).Text
+            ' The reservation calendar keeps a column for every bed of the line.
+            For Lozko = 1 To Val(Controls.Find(Panel & "Ln" & n & "_rodzaj", True)(0).Text)
+                DBP.Execute("ALTER TABLE rezerwacje ADD [G" & Dec_Hex(Ktora) & "0" & n & Lozko & "] NVarChar(20) NULL")
+            Next
+        Next
+        DB.Update()
+        DB.Close()
+        DBP.Close()
+        Wpisz_nazwy_kontrolerow()
+
+        ' Parameters 2, 3, 4, 6 and 7 are the open time, the temperature and alarm masks and the
+        ' hours of the day; the rest go back as Sprawdz_parametry_uzytkownika_X read them.
+        Par2 = Dec_Hex(CInt(Controls.Find(Panel & "_czas_zwarcia", True)(0).Text))
+        If Panel = "DS2400H" Then
+            Dim Tem As String = ""
+            Dim Ala As String = ""
+            For n = 7 To 0 Step -1
+                Tem = Tem & IIf(CType(Controls.Find("DS2400HTem" & n, True)(0), CheckBox).Checked, "1", "0")
+                Ala = Ala & IIf(CType(Controls.Find("DS2400HAla" & n, True)(0), CheckBox).Checked, "1", "0")
+            Next
+            Par3 = Przeksztalcenie_Bity_na_Hex(Tem)
+            Par4 = Przeksztalcenie_Bity_na_Hex(Ala)
+        End If
+        Par6 = Controls.Find(Panel & "_OD", True)(0).Text
+        Par7 = Controls.Find(Panel & "_DO", True)(0).Text
+        Wpisz_parametry_uzytkownika_X()
+        If Blad_Odczytu_Danych = "tak" Then
+            MsgBox("Parametry nie zostały wpisane do sterownika", MsgBoxStyle.Critical, "Zalvanix")
+        Else
+            MsgBox("Polecenie zostało wykonane", MsgBoxStyle.Information, "Zalvanix")
+        End If
+    End Sub
+
+    Private Sub Klawisz_Usun_dane_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Klawisz_Usun_dane.Click
+        On Error Resume Next
+        Dim Odpowiedz As Integer = MsgBox("Czy chcesz usunąć zdarzenia starsze niż " & Do_dnia.Text, vbOKCancel, "Zalvanix")
+        If Odpowiedz = 1 Then
+            ' Data is kept as yyyymmdd text, so text order is date order.
+            Dim Granica As String = Format(Do_dnia.Value, "yyyyMMdd")
+            Dim DB As Recordset
+            Dim DBP As Connection
+            DBP = New Connection
+            DBP.Open(string_bazy)
+            DB = New Recordset
+            DB.ActiveConnection = DBP
+            DB.Open("SELECT * FROM hotelraport ORDER BY Lp", DBP, 3, 3)
+            Do Until DB.EOF
+                If "" & DB.Fields("Data").Value < Granica Then DB.Delete()
+                DB.MoveNext()
+            Loop
+            DB.Close()
+            DBP.Close()
+        End If
+    End Sub
+
 End Class

@@ -62,9 +62,10 @@ Partial Public Class Konfiguracja
         Od1A = "" : Od2A = "" : Od3A = "" : Od4A = "" : Od5A = "" : Od6A = "" : Od7A = "" : Od8A = "" : Od9A = "" : Od10A = "" : Od11A = "" : Od12A = ""
         Od13A = "" : Od14A = "" : Od15A = "" : Od16A = "" : Od17A = "" : Od18A = "" : Od19A = "" : Od20A = "" : Od21A = "" : Od22A = "" : Od23A = ""
         Od24A = "" : Od25A = ""
-        ' The command always goes to this fixed address and port, not to the address typed in
-        ' KodIP. KodIP only supplies the new value carried in the frame.
-        AdresBR = "192.168.0.100" : PortBR = "1007"
+        ' The command always goes to the programming address (setting AdresProgramowania,
+        ' 192.168.0.100 by default) and port 1007, not to the address typed in KodIP. KodIP only
+        ' supplies the new value carried in the frame.
+        AdresBR = My.Settings.AdresProgramowania : PortBR = "1007"
         Ktora = CType("0", Integer)
         'sposób składania podany został na pierwszej stronie dotyczącej komend w sterownikach
         B1 = "EB" : B1A = "BB" : B4 = "03"

@@ -43,6 +43,14 @@ Namespace My
                 Return defaultInstance
             End Get
         End Property
+
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(), _
+         Global.System.Configuration.DefaultSettingValueAttribute("192.168.0.100")> _
+        Public ReadOnly Property AdresProgramowania() As String
+            Get
+                Return CType(Me("AdresProgramowania"), String)
+            End Get
+        End Property
     End Class
 End Namespace
 
