@@ -10,10 +10,17 @@ Public Module Pomoc
     Public ReadOnly Komunikaty As New List(Of String)
     Public ReadOnly Otwarte As New List(Of String)
     Public Odpowiedz As DialogResult = DialogResult.OK
+    Public Plik As String = ""
     Private ReadOnly Program As String = AppDomain.CurrentDomain.BaseDirectory
     Private WithEvents Straznik As Timer
+    Private ReadOnly Sterowniki As New List(Of Process)
 
     Public Sub NowyKatalog()
+        For Each s As Process In Sterowniki
+            s.Kill()
+            s.WaitForExit()
+        Next
+        Sterowniki.Clear()
         Dim katalog As String = Path.Combine(Path.GetTempPath(), "hotelm-" & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(katalog)
         File.Copy(Path.Combine(Program, "Wz.mdb"), Path.Combine(katalog, "Wz.mdb"))
@@ -41,6 +48,15 @@ Public Module Pomoc
         Return okno
     End Function
 
+    ' Starts the stand-in controller of stubs/Sterownik; a test writes door events to its input.
+    Public Function Sterownik(ByVal adres As String, ByVal port As String, ByVal model As String, Optional ByVal bajt4 As String = "65") As Process
+        Dim info As New ProcessStartInfo("mono", Path.Combine(Program, "Sterownik.exe") & " " & adres & " " & port & " " & model & " " & bajt4) With {.UseShellExecute = False, .RedirectStandardInput = True}
+        Dim s As Process = Process.Start(info)
+        Sterowniki.Add(s)
+        Threading.Thread.Sleep(1500)
+        Return s
+    End Function
+
     ' Lets the form's timers and the answerer run for a while.
     Public Sub Czekaj(ByVal milisekundy As Integer)
         Dim koniec As Date = Date.Now.AddMilliseconds(milisekundy)
@@ -64,6 +80,11 @@ Public Module Pomoc
             If okno.GetType().Name = "MessageBoxForm" Then
                 Komunikaty.Add(CStr(okno.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(okno)))
                 okno.DialogResult = Odpowiedz
+            ElseIf okno.Modal And Plik <> "" Then
+                ' A save dialog: the file name goes into its second combo box, then "Save".
+                okno.Controls.OfType(Of ComboBox)().ElementAt(1).Text = Plik
+                okno.Controls.OfType(Of Button)().First(Function(k) k.Text = "Save").PerformClick()
+                Plik = ""
             ElseIf okno.Modal Then
                 Otwarte.Add(okno.GetType().Name)
                 okno.Close()
