@@ -146,9 +146,13 @@ Public Class KonfiguracjaTesty
         Assert.Equal("Pamięć zdarzeń została skasowana", Komunikaty.Last())
         okno.DS2400H_kasowanie_PIN.PerformClick()
         Assert.Equal("Polecenie wykonane", Komunikaty.Last())
+        Dim baza As New ADODB.Connection
+        baza.Open(Hotel_M.Zmienne_publiczne.string_bazy)
+        baza.Execute("INSERT INTO hotel (NumKarty, L0) VALUES ('12AB56CD', '03')")
+        baza.Close()
         okno.DS2400H_kasowanie_kart.PerformClick()
-        Czekaj(12000)
-        Assert.Equal("Polecenie wykonane", Komunikaty.Last())
+        Assert.Equal("Pamięć kart została skasowana", Komunikaty.Last())
+        Assert.Equal("00000000", Pole("hotel", "L0"))
     End Sub
 
     <Fact>
