@@ -126,10 +126,10 @@ Public Class KonfiguracjaTesty
         okno.Klawisz_Zmien_IP.PerformClick()
         Assert.Equal("proszę wpisać Adres IP", Komunikaty.Last())
         okno.KodIP.Text = "127.0.0.4"
-        okno.cboPort.Text = "1009"
+        okno.cboPort.Text = "1007"
         okno.Klawisz_Zmien_IP.PerformClick()
         Assert.Equal("Polecenie zostało wykonane", Komunikaty.Last())
-        Dodaj(okno, "Nowy", "127.0.0.4", "1009")
+        Dodaj(okno, "Nowy", "127.0.0.4", "1007")
         Wybierz(okno, 0)
         Assert.True(okno.Frame2400H.Visible)
     End Sub
