@@ -39,6 +39,17 @@ Public Class KonfiguracjaTesty
         Return okno.Kontrolery.Rows.Cast(Of DataGridViewRow)().Select(Function(w) CStr(w.Cells(0).Value & " " & w.Cells(1).Value)).ToArray()
     End Function
 
+    ' A controller at a stand-in of the given model, added and selected in a new form.
+    Private Function Wybrany(ByVal model As String) As Hotel_M.Konfiguracja
+        NowyKatalog()
+        PierwszeUruchomienie()
+        Sterownik("127.0.0.2", "1007", model)
+        Dim okno = Otworz()
+        Dodaj(okno, "Parter", "127.0.0.2", "1007")
+        Wybierz(okno, 0)
+        Return okno
+    End Function
+
     <Fact>
     Public Sub C1_C3_DodaneSterownikiSaNaLiscie()
         NowyKatalog()
@@ -53,12 +64,7 @@ Public Class KonfiguracjaTesty
 
     <Fact>
     Public Sub C2_WybranySterownikPokazujePanelIZapisujeTyp()
-        NowyKatalog()
-        PierwszeUruchomienie()
-        Sterownik("127.0.0.2", "1007", "E4")
-        Dim okno = Otworz()
-        Dodaj(okno, "Parter", "127.0.0.2", "1007")
-        Wybierz(okno, 0)
+        Dim okno = Wybrany("E4")
         Assert.True(okno.Frame2440.Visible)
         Assert.Equal("DS-2440", okno.Kontrolery.Rows(0).Cells("Urzadzenie").Value)
         Assert.Equal(Format(Date.Now, "yyyy-MM-dd"), okno.Kontrolery.Rows(0).Cells("Data").Value)
@@ -67,12 +73,7 @@ Public Class KonfiguracjaTesty
 
     <Fact>
     Public Sub C4_ZapisPaneluWracaPrzyWyborzeIDodajeKalendarz()
-        NowyKatalog()
-        PierwszeUruchomienie()
-        Sterownik("127.0.0.2", "1007", "E1")
-        Dim okno = Otworz()
-        Dodaj(okno, "Parter", "127.0.0.2", "1007")
-        Wybierz(okno, 0)
+        Dim okno = Wybrany("E1")
         okno.DS2400HLn1.Text = "Pokoj 12"
         okno.DS2400HLn1_rodzaj.Text = "2"
         okno.DS2400H_czas_zwarcia.Text = "5"
@@ -102,12 +103,7 @@ Public Class KonfiguracjaTesty
 
     <Fact>
     Public Sub C6_UstawienieCzasu()
-        NowyKatalog()
-        PierwszeUruchomienie()
-        Sterownik("127.0.0.2", "1007", "E1")
-        Dim okno = Otworz()
-        Dodaj(okno, "Parter", "127.0.0.2", "1007")
-        Wybierz(okno, 0)
+        Dim okno = Wybrany("E1")
         okno.Kontrolery.Rows(0).Cells("Status").Value = ""
         okno.Klawisz_Ustaw_czas.PerformClick()
         Assert.Equal("OK", okno.Kontrolery.Rows(0).Cells("Status").Value)
@@ -136,12 +132,7 @@ Public Class KonfiguracjaTesty
 
     <Fact>
     Public Sub C8_C9_C10_KasowaniePamieci()
-        NowyKatalog()
-        PierwszeUruchomienie()
-        Sterownik("127.0.0.2", "1007", "E1")
-        Dim okno = Otworz()
-        Dodaj(okno, "Parter", "127.0.0.2", "1007")
-        Wybierz(okno, 0)
+        Dim okno = Wybrany("E1")
         okno.DS2400H_kasowanie_zdarzen.PerformClick()
         Assert.Equal("Pamięć zdarzeń została skasowana", Komunikaty.Last())
         okno.DS2400H_kasowanie_PIN.PerformClick()
@@ -157,12 +148,7 @@ Public Class KonfiguracjaTesty
 
     <Fact>
     Public Sub C11_RodzajLiniiUkrywaCzujniki()
-        NowyKatalog()
-        PierwszeUruchomienie()
-        Sterownik("127.0.0.2", "1007", "E1")
-        Dim okno = Otworz()
-        Dodaj(okno, "Parter", "127.0.0.2", "1007")
-        Wybierz(okno, 0)
+        Dim okno = Wybrany("E1")
         okno.DS2400HLn3_rodzaj.SelectedItem = "0"
         Assert.False(okno.DS2400HTem3.Visible)
         okno.DS2400HLn3_rodzaj.SelectedItem = "4"
