@@ -14,6 +14,7 @@ Public Module Pomoc
     Private ReadOnly Program As String = AppDomain.CurrentDomain.BaseDirectory
     Private WithEvents Straznik As Timer
     Private ReadOnly Sterowniki As New List(Of Process)
+    Private Sprzatanie As Boolean
 
     Public Sub NowyKatalog()
         For Each s As Process In Sterowniki
@@ -52,6 +53,8 @@ Public Module Pomoc
     Public Function Sterownik(ByVal adres As String, ByVal port As String, ByVal model As String, Optional ByVal bajt4 As String = "65") As Process
         Dim info As New ProcessStartInfo("mono", Path.Combine(Program, "Sterownik.exe") & " " & adres & " " & port & " " & model & " " & bajt4) With {.UseShellExecute = False, .RedirectStandardInput = True}
         Dim s As Process = Process.Start(info)
+        If Not Sprzatanie Then AddHandler AppDomain.CurrentDomain.DomainUnload, Sub() Sterowniki.Where(Function(p) Not p.HasExited).ToList().ForEach(Sub(p) p.Kill())
+        Sprzatanie = True
         Sterowniki.Add(s)
         Threading.Thread.Sleep(1500)
         Return s
