@@ -96,7 +96,7 @@ POWTORZENIE:
                                   Drukarka_W_CRC_MSB2 & _
                                   Drukarka_W_CRC_LSB2
         LICZENIE_CCITT_ZALVANIX()
-        ' CRC_H and CRC_L must be read after LICZENIE_CCITT_ELARM and before the frame is built,
+        ' CRC_H and CRC_L must be read after LICZENIE_CCITT_ZALVANIX and before the frame is built,
         ' so they land in the last two bytes.
         Drukarka_W_CRC_MSB2 = Dec_Hex(CRC_H)
         Drukarka_W_CRC_LSB2 = Dec_Hex(CRC_L)

@@ -251,7 +251,7 @@ Partial Public Class Rezerwacje
         Dim strSQL_lozko As String
         strSQL_lozko = ""
         If polex = 2 Or polex = 3 Or polex = 4 Or polex = 5 Or polex = 6 Or polex = 7 Or polex = 8 Or polex = 9 Then ' jeśli kliknął na pokój
-            strSQL_lozko = "SELECT * FROM hotelgate WHERE [Num] like '" & 0 & "' ORDER BY Lp"
+            strSQL_lozko = "SELECT * FROM hotelgate ORDER BY Lp"
 
         End If
 
@@ -259,6 +259,10 @@ Partial Public Class Rezerwacje
         MyRecordset3.ActiveConnection = MyConnection2
         MyRecordset3.Open(strSQL_lozko, MyConnection2, CursorTypeEnum.adOpenStatic, LockTypeEnum.adLockOptimistic)
         MyRecordset3.MoveFirst()
+        Do Until MyRecordset3.EOF
+            If MyRecordset3.Fields("Num").Value = texKtora.Text Then Exit Do
+            MyRecordset3.MoveNext()
+        Loop
         'numer łóżka do którego liczone są komendy do sterownika
 
 

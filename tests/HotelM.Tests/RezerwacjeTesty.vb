@@ -1,0 +1,194 @@
+Imports Xunit
+
+' Rezerwacje through its own handlers, against stand-in controllers at 127.0.0.5:1008 (and
+' 127.0.0.6:1008) configured through Konfiguracja's own Zapisz. The stays that begin before today
+' need this year's calendar rows before today: the tests fail on 1 and 2 January.
+Public Class RezerwacjeTesty
+    Private Shared Parter As Process
+
+    ' Controller 0: line 0 "Pokoj 1" with two beds, line 3 "Pokoj 4" with one, stay hours 12 to 12.
+    ' With drugi also controller 1: line 1 "Pokoj 12" with two beds, stay hours 14 to 10.
+    Private Shared Function Otworz(Optional ByVal drugi As Boolean = False) As Hotel_M.Rezerwacje
+        NowyKatalog()
+        PierwszeUruchomienie()
+        Parter = Sterownik("127.0.0.5", "1008", "E1")
+        Dim k = KonfiguracjaTesty.Otworz()
+        KonfiguracjaTesty.Dodaj(k, "Parter", "127.0.0.5", "1008")
+        KonfiguracjaTesty.Wybierz(k, 0)
+        k.DS2400HLn0.Text = "Pokoj 1" : k.DS2400HLn0_rodzaj.Text = "2"
+        k.DS2400HLn3.Text = "Pokoj 4" : k.DS2400HLn3_rodzaj.Text = "1"
+        k.Klawisz_Zapisz.PerformClick()
+        If drugi Then
+            Sterownik("127.0.0.6", "1008", "E1")
+            KonfiguracjaTesty.Dodaj(k, "Pietro", "127.0.0.6", "1008")
+            KonfiguracjaTesty.Wybierz(k, 1)
+            k.DS2400HLn1.Text = "Pokoj 12" : k.DS2400HLn1_rodzaj.Text = "2"
+            k.DS2400H_OD.Text = "14" : k.DS2400H_DO.Text = "10"
+            k.Klawisz_Zapisz.PerformClick()
+        End If
+        k.Close()
+        Dim okno As New Hotel_M.Rezerwacje()
+        okno.Show()
+        Czekaj(300)
+        Odpowiedz = DialogResult.Yes
+        Return okno
+    End Function
+
+    ' A click on a cell, through the grid's own CellClick handler.
+    Private Shared Sub Klik(ByVal okno As Hotel_M.Rezerwacje, ByVal siatka As DataGridView, ByVal wiersz As Integer, Optional ByVal kolumna As Integer = 0)
+        siatka.CurrentCell = siatka.Rows(wiersz).Cells(kolumna)
+        Wywolaj(okno, siatka.Name & "_CellClick", Nothing, Nothing)
+    End Sub
+
+    ' The calendar of line linia from od; a free day (row dzien, bed column kolumna) booked for dni
+    ' days and saved, then opened again from its first day.
+    Private Shared Sub Rezerwuj(ByVal okno As Hotel_M.Rezerwacje, ByVal linia As Integer, ByVal od As Date, ByVal dzien As Integer, ByVal kolumna As Integer, ByVal dni As String)
+        okno.Rezerwacje_data_tabeli_start.Value = od
+        Klik(okno, okno.Tabela_PIN, linia)
+        Klik(okno, okno.Tabela_rezerwacje, dzien, kolumna)
+        okno.Rezerwacja_ilosc_dni.Text = dni
+        okno.Klawisz_rezerwacje_zapisz.PerformClick()
+        Klik(okno, okno.Tabela_rezerwacje, dzien, kolumna)
+    End Sub
+
+    Private Shared Function Dzien(ByVal dni As Integer) As String
+        Return Format(Date.Today.AddDays(dni), "yyyy-MM-dd")
+    End Function
+
+    Private Shared Function Kolumna(ByVal siatka As DataGridView, ByVal nr As Integer) As String()
+        Return Enumerable.Range(0, siatka.Rows.Count).Select(Function(w) CStr("" & siatka.Rows(w).Cells(nr).Value)).ToArray()
+    End Function
+
+    Private Shared Function Wiersze(ByVal tabela As String) As Integer
+        Dim baza As New ADODB.Connection
+        baza.Open(Hotel_M.Zmienne_publiczne.string_bazy)
+        Dim rs As New ADODB.Recordset
+        rs.Open("SELECT * FROM " & tabela, baza, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
+        Wiersze = rs.RecordCount
+        baza.Close()
+    End Function
+
+    <Fact>
+    Public Sub R1_R2_R3_LinieIKalendarz()
+        Dim okno = Otworz()
+        Assert.Equal({"Pokoj 1", "Pokoj 4"}, Kolumna(okno.Tabela_PIN, 0))
+        Assert.Equal({"Pokoj 1", "Pokoj 4"}, Kolumna(okno.Tabela_PIN_staly, 0))
+        Assert.Equal({"Pokoj 1", "Pokoj 4"}, Kolumna(okno.Tabela_wolny, 0))
+        Klik(okno, okno.Tabela_PIN, 0)
+        Assert.Equal(Enumerable.Range(0, 20).Select(Function(n) Dzien(n)), Kolumna(okno.Tabela_rezerwacje, 0))
+        Assert.True(okno.Tabela_rezerwacje.Columns(3).Visible)
+        Assert.False(okno.Tabela_rezerwacje.Columns(4).Visible)
+        ' A new start date drops the line; picked again, it shows the calendar from that date.
+        okno.Rezerwacje_data_tabeli_start.Value = Date.Today.AddDays(30)
+        Klik(okno, okno.Tabela_PIN, 0)
+        Assert.Equal(Enumerable.Range(30, 20).Select(Function(n) Dzien(n)), Kolumna(okno.Tabela_rezerwacje, 0))
+    End Sub
+
+    ' On controller 1, whose stay hours (14 to 10) differ from controller 0's.
+    <Fact>
+    Public Sub R4_R5_R6_RezerwacjaGoscia()
+        Dim okno = Otworz(True)
+        Klik(okno, okno.Tabela_PIN, 2)
+        Klik(okno, okno.Tabela_rezerwacje, 2, 3)
+        Dim pin As String = okno.Rezerwacja_Kod_PIN.Text
+        Assert.Matches("^[0-9]{4}$", pin)
+        okno.Rezerwacja_ilosc_dni.Text = "2"
+        okno.R_nazwisko.Text = "Nowak"
+        okno.Klawisz_rezerwacje_zapisz.PerformClick()
+        Assert.Equal({"", pin & "2", "1", ""}, Kolumna(okno.Tabela_rezerwacje, 3).Skip(1).Take(4))
+        Klik(okno, okno.Tabela_rezerwacje, 3, 3)
+        Assert.Equal("proszę wskazać pierwszy dzień rezerwacji", Komunikaty.Last())
+        Klik(okno, okno.Tabela_PIN, 2)
+        Klik(okno, okno.Tabela_rezerwacje, 2, 3)
+        Assert.Equal({pin, "Nowak", Dzien(4), "14", "10"}, {okno.Rezerwacja_Kod_PIN.Text, okno.R_nazwisko.Text, okno.Rezerwacja_DO.Text, okno.txtDobaOD.Text, okno.txtDobaDO.Text})
+        okno.Klawisz_rezerwacje_usun.PerformClick()
+        Assert.Equal({"", "", ""}, Kolumna(okno.Tabela_rezerwacje, 3).Skip(1).Take(3))
+        Assert.Equal(0, Wiersze("goscie"))
+    End Sub
+
+    <Fact>
+    Public Sub R7_R8_R9_PINRezerwacjiWSterowniku()
+        Dim okno = Otworz()
+        Rezerwuj(okno, 0, Date.Today.AddDays(-1), 3, 2, "2")
+        okno.Klawisz_wpisz_PIN.PerformClick()
+        Assert.Equal("PIN został wpisany", Komunikaty.Last())
+        okno.Klawisz_sprawdz_PIN.PerformClick()
+        Assert.Equal("PIN teraz nie otwiera przejścia" & vbCrLf & "otwiera:" & vbCrLf & vbCrLf & "od  " & Dzien(2) & " godz: 12:00" & vbCrLf & "do  " & Dzien(4) & " godz: 12:00", Komunikaty.Last())
+        Rezerwuj(okno, 0, Date.Today.AddDays(-1), 0, 3, "2")
+        okno.Klawisz_wpisz_PIN.PerformClick()
+        okno.Klawisz_sprawdz_PIN.PerformClick()
+        Assert.Equal("PIN teraz otwiera przejście", Komunikaty.Last())
+        okno.Klawisz_usun_PIN.PerformClick()
+        Assert.Equal("polecenie wykonane", Komunikaty.Last())
+        okno.Klawisz_sprawdz_PIN.PerformClick()
+        Assert.Equal("PIN nie jest wpisany do pamięci dla tego przejścia", Komunikaty.Last())
+    End Sub
+
+    <Fact>
+    Public Sub R10_StalyPIN()
+        Dim okno = Otworz()
+        okno.Ksiega_rezerwacje.SelectedTab = okno.zakladka_stale_kody_PIN
+        okno.txtPIN_do_wpisania.Text = "1234"
+        okno.Klawisz_PIN_staly_wpisz.PerformClick()
+        Assert.Equal("prosze zaznaczyć przejście", Komunikaty.Last())
+        Klik(okno, okno.Tabela_PIN_staly, 1)
+        okno.txtPIN_do_wpisania.Text = "123"
+        okno.Klawisz_PIN_staly_wpisz.PerformClick()
+        Assert.Equal("prosze wpisać PIN", Komunikaty.Last())
+        okno.txtPIN_do_wpisania.Text = "12a4"
+        okno.Klawisz_PIN_staly_wpisz.PerformClick()
+        Assert.Equal("nieprawidłowy znak w kodzie PIN", Komunikaty.Last())
+        okno.txtPIN_do_wpisania.Text = "1234"
+        okno.Klawisz_PIN_staly_wpisz.PerformClick()
+        Assert.Equal({"PIN został wpisany", "1234"}, {Komunikaty.Last(), KonfiguracjaTesty.Pole("hotelgate", "Lpin3")})
+        Klik(okno, okno.Tabela_PIN_staly, 1)
+        okno.Klawisz_PIN_staly_sprawdz.PerformClick()
+        Assert.Equal("PIN otwiera przejście", Komunikaty.Last())
+        okno.Klawisz_PIN_staly_usun.PerformClick()
+        Assert.Equal({"polecenie wykonane", ""}, {Komunikaty.Last(), KonfiguracjaTesty.Pole("hotelgate", "Lpin3")})
+    End Sub
+
+    <Fact>
+    Public Sub R11_R12_TemperaturaIWolnyDo()
+        Dim okno = Otworz()
+        Parter.StandardInput.WriteLine("temperatura 3 23")
+        Parter.StandardInput.WriteLine("okno 3 1")
+        Czekaj(300)
+        okno.Ksiega_rezerwacje.SelectedTab = okno.zakladka_temperatura
+        Klik(okno, okno.Tabela_wolny, 1)
+        okno.Klawisz_temperatura.PerformClick()
+        Assert.Equal("temperatura: 23   -   okno otwarte   -   włączona regulacja temperatury", Komunikaty.Last())
+        okno.Wolny_Do.Value = Date.Today.AddDays(5)
+        okno.Klawisz_wpisz_wolny.PerformClick()
+        Assert.Equal("polecenie wykonane", Komunikaty.Last())
+        okno.Klawisz_sprawdz_wolny.PerformClick()
+        Assert.Equal("pokój wolny do:  " & Dzien(5), Komunikaty.Last())
+        okno.Klawisz_usun_wolny.PerformClick()
+        Assert.Equal("polecenie wykonane", Komunikaty.Last())
+        okno.Klawisz_sprawdz_wolny.PerformClick()
+        Assert.Equal("funkcja nie jest włączona dla tego pokoju", Komunikaty.Last())
+    End Sub
+
+    <Fact>
+    Public Sub R13_UstawianieCzasuWszystkichSterownikow()
+        Dim okno = Otworz(True)
+        okno.Klawisz_testowanie_polaczenia.PerformClick()
+        Assert.Equal("czas ustawiony", okno.txt_Test_Polaczenia.Text)
+    End Sub
+
+    ' A current PIN takes address 0 and a stay that ended yesterday address 1: the search finds 1.
+    <Fact>
+    Public Sub R14_StaryPINWRamceTEST()
+        Dim okno = Otworz()
+        Rezerwuj(okno, 1, Date.Today.AddDays(-2), 3, 2, "1")
+        okno.Klawisz_wpisz_PIN.PerformClick()
+        Rezerwuj(okno, 1, Date.Today.AddDays(-2), 0, 2, "1")
+        okno.Klawisz_wpisz_PIN.PerformClick()
+        okno.ramka_TEST.Visible = True
+        okno.Klawisz_szukaj_stary_PIN.PerformClick()
+        Assert.Equal("000001", okno.texHHI.Text & okno.texHI.Text & okno.texLO.Text)
+        okno.Klawisz_usun_stary_PIN.PerformClick()
+        okno.Klawisz_szukaj_stary_PIN.PerformClick()
+        Assert.Equal("FFFFFF", okno.texHHI.Text & okno.texHI.Text & okno.texLO.Text)
+    End Sub
+End Class
