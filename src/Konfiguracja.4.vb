@@ -130,14 +130,18 @@ Partial Public Class Konfiguracja
         Loop
         DB.Fields("Nazwa").Value = Nazwa_urzadzenia.Text
         DB.Fields("Rodzaj").Value = RodzajBR
-        DB.Fields("Doba_OD").Value = Controls.Find(Panel & "_OD", True)(0).Text
-        DB.Fields("Doba_DO").Value = Controls.Find(Panel & "_DO", True)(0).Text
+        Par6 = Controls.Find(Panel & "_OD", True)(0).Text
+        Par7 = Controls.Find(Panel & "_DO", True)(0).Text
+        DB.Fields("Doba_OD").Value = Par6
+        DB.Fields("Doba_DO").Value = Par7
         Dim n, Lozko As Integer
+        Dim Rodzaj As String
         For n = 0 To Linie - 1
+            Rodzaj = Controls.Find(Panel & "Ln" & n & "_rodzaj", True)(0).Text
             DB.Fields("Ln" & n).Value = Controls.Find(Panel & "Ln" & n, True)(0).Text
-            DB.Fields("Ln" & n & "_rodzaj").Value = Controls.Find(Panel & "Ln" & n & "_rodzaj", True)(0).Text
+            DB.Fields("Ln" & n & "_rodzaj").Value = Rodzaj
             ' The reservation calendar keeps a column for every bed of the line.
-            For Lozko = 1 To Val(Controls.Find(Panel & "Ln" & n & "_rodzaj", True)(0).Text)
+            For Lozko = 1 To Val(Rodzaj)
                 DBP.Execute("ALTER TABLE rezerwacje ADD [G" & Dec_Hex(Ktora) & "0" & n & Lozko & "] NVarChar(20) NULL")
             Next
         Next
@@ -146,8 +150,8 @@ Partial Public Class Konfiguracja
         DBP.Close()
         Wpisz_nazwy_kontrolerow()
 
-        ' Parameters 2, 3, 4, 6 and 7 are the open time, the temperature and alarm masks and the
-        ' hours of the day; the rest go back as Sprawdz_parametry_uzytkownika_X read them.
+        ' Parameters 2, 3, 4, 6 and 7 (set above) are the open time, the temperature and alarm masks
+        ' and the hours of the day; the rest go back as Sprawdz_parametry_uzytkownika_X read them.
         Par2 = Dec_Hex(CInt(Controls.Find(Panel & "_czas_zwarcia", True)(0).Text))
         If Panel = "DS2400H" Then
             Dim Tem As String = ""
@@ -159,8 +163,6 @@ Partial Public Class Konfiguracja
             Par3 = Przeksztalcenie_Bity_na_Hex(Tem)
             Par4 = Przeksztalcenie_Bity_na_Hex(Ala)
         End If
-        Par6 = Controls.Find(Panel & "_OD", True)(0).Text
-        Par7 = Controls.Find(Panel & "_DO", True)(0).Text
         Wpisz_parametry_uzytkownika_X()
         If Blad_Odczytu_Danych = "tak" Then
             MsgBox("Parametry nie zostały wpisane do sterownika", MsgBoxStyle.Critical, "Zalvanix")
