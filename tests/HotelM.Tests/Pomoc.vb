@@ -27,9 +27,6 @@ Public Module Pomoc
         File.Copy(Path.Combine(Program, "Wz.mdb"), Path.Combine(katalog, "Wz.mdb"))
         File.Copy(Path.Combine(Program, "Wz.xls"), Path.Combine(katalog, "Wz.xls"))
         Directory.SetCurrentDirectory(katalog)
-        ' Mono maps backslashes in relative paths when it opens a file, not when it checks that one
-        ' exists: the literal name Start checks for is made to point at the file it creates.
-        Process.Start("ln", "-s C:/Zalvanix/Hotel_M/tworzenie_baz.txt C:\\Zalvanix\\Hotel_M\\tworzenie_baz.txt").WaitForExit()
         Komunikaty.Clear()
         Otwarte.Clear()
         Odpowiedz = DialogResult.OK
@@ -39,7 +36,8 @@ Public Module Pomoc
     End Sub
 
     ' Start's first run behind the licence check: the code's own DEMO value of Jaki_Rodzaj_programu
-    ' skips it. With hotelm.mdb copied from Wz.mdb, it creates the tables and the calendar.
+    ' skips it. With hotelm.mdb copied from Wz.mdb (the program's own copy step ends the process), it
+    ' creates the tables and the calendar.
     Public Function PierwszeUruchomienie() As Hotel_M.Start
         Directory.CreateDirectory("C:/Zalvanix")
         File.Copy("Wz.mdb", "C:/Zalvanix/hotelm.mdb")
