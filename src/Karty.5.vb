@@ -115,7 +115,7 @@ Partial Public Class Karty
                           OP14 & OP15 & OP16 & OP18 & OP19 & OP20 & OP21 & OP22 & OP23
             'wyznaczenie CCITT dla ramki, przetworzone na dziesiętnie
             LICZENIE_CCITT_ELARM()
-            ' CRC_H and CRC_L are only valid after LICZENIE_CCITT_ZALVANIX has run on
+            ' CRC_H and CRC_L are only valid after LICZENIE_CCITT_ELARM has run on
             ' LiczbaCCITTdoPoliczenia, so this order must stay.
             Dim CRC_H_hex As String = Dec_Hex(CRC_H)
             Dim CRC_L_hex As String = Dec_Hex(CRC_L)

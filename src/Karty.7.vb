@@ -43,7 +43,7 @@ Partial Public Class Karty
             Karta = resObj.Fields("NumKarty").Value
             Uprawnienia_nowe = "L" & txtKtora.Text
             ' Rights are stored per door in a column named "L" followed by the door number.
-            Uprawnienia = resObj.Fields(Uprawnienia_nowe).Value
+            Uprawnienia = "" & resObj.Fields(Uprawnienia_nowe).Value
 
             '=============================================================================
             If Len(Uprawnienia) = 2 Then

@@ -112,7 +112,7 @@ Od_W & Od_Y & Od_Z
 
             LICZENIE_CCITT_ELARM()
 
-            ' LICZENIE_CCITT_ZALVANIX leaves its result in CRC_H and CRC_L.
+            ' LICZENIE_CCITT_ELARM leaves its result in CRC_H and CRC_L.
             Od_Y = Dec_Hex(CRC_H)
             Od_Z = Dec_Hex(CRC_L)
             Me.Refresh()

@@ -172,7 +172,7 @@ Partial Public Class Rezerwacje
                 'koniec okienka ADO
 
                 If powtorzony = "tak" Then
-                    Rezerwacja_Kod_PIN.Text = Rezerwacja_Kod_PIN.Text + 1
+                    Rezerwacja_Kod_PIN.Text = Mid(10001 + Rezerwacja_Kod_PIN.Text, 2, 4)
                 Else : Exit Do
                 End If
             Loop

@@ -6,8 +6,8 @@ Partial Public Class Karty
         ' Any failing statement is skipped and the method carries on, so a database error does not
         ' stop the panel from being locked and the list reloaded.
         On Error Resume Next
-        ' Only the local Karta is uppercased. The text box keeps the text as typed, and that text
-        ' is what gets queried and saved.
+        ' Karta is uppercased below, and that is what gets queried and saved. The text box keeps the
+        ' text as typed.
         Karta = edycjaNumerKarty.Text
         Dim Temp As String
         Dim Zn As ADODB.Connection
@@ -147,7 +147,7 @@ End Select
         Dim Rs, Rst, Num As ADODB.Recordset
         ' The checks above let only hexadecimal characters through, so the pattern holds no
         ' wildcards and LIKE acts as an exact match.
-        Zapya = "SELECT * FROM hotel WHERE [NumKarty] LIKE '" & Replace(edycjaNumerKarty.Text, "'", "''") & "' ORDER BY Lp"
+        Zapya = "SELECT * FROM hotel WHERE [NumKarty] LIKE '" & Replace(Karta, "'", "''") & "' ORDER BY Lp"
         Zn = New ADODB.Connection()
         Zn.Open(string_bazy)
         Num = New ADODB.Recordset()
@@ -207,7 +207,7 @@ End Select
             Rs.MoveLast()
         End If
         Rs.Fields("Nazwisko").Value = edycjaNazwisko.Text 'Przypisanie wartości do pól rekordu
-        Rs.Fields("NumKarty").Value = edycjaNumerKarty.Text
+        Rs.Fields("NumKarty").Value = Karta
         ' Wazna is cleared on every save, whether the card is new or edited.
         Rs.Fields("Wazna").Value = ""
         Rs.Update()

@@ -38,8 +38,8 @@ Public Class KartyTesty
         Wywolaj(okno, "Tabela_Przejscia_Click", Nothing, EventArgs.Empty)
     End Sub
 
-    Private Function Sprawdz(ByVal okno As Hotel_M.Karty, ByVal przejscie As Integer) As String
-        Wybierz(okno, 0, przejscie)
+    Private Function Sprawdz(ByVal okno As Hotel_M.Karty, ByVal przejscie As Integer, Optional ByVal karta As Integer = 0) As String
+        Wybierz(okno, karta, przejscie)
         okno.Klawisz_Sprawdz_karte.PerformClick()
         Return Komunikaty.Last()
     End Function
@@ -63,7 +63,7 @@ Public Class KartyTesty
         Assert.Equal("Numer karty musi się składać z 8 znaków", Komunikaty.Last())
         Zapisz(okno, "12AB56CG")
         Assert.Equal("Dopuszczalne znaki 0,1,2,3,4,5,6,7,8,9,A,B,C,D,E,F", Komunikaty.Last())
-        Zapisz(okno, "12AB56CD")
+        Zapisz(okno, "12ab56cd")
         Zapisz(okno, "12AB56CD")
         Assert.Equal("W wykazie jest już karta - brelok o takim numerze", Komunikaty.Last())
         Assert.Equal({"12AB56CD Nowak"}, Karty(Otworz()))
@@ -90,6 +90,17 @@ Public Class KartyTesty
         Assert.Equal("01", KonfiguracjaTesty.Pole("hotel", "L0"))
         Assert.Equal("Karta nie otwiera tego przejścia", Sprawdz(okno, 1))
         Assert.Equal("Karta otwiera to przejście", Sprawdz(okno, 0))
+        ' A second card, typed in lower case, with no right on this controller: taking a door away
+        ' from it gives it none (not the first card's), and the door written for it opens.
+        Zapisz(okno, "a1b2c3d4")
+        Wybierz(okno, 1, 1)
+        okno.Klawisz_Usun_karte.PerformClick()
+        Assert.Equal({"01", "00"}, {KonfiguracjaTesty.Pole("hotel", "L0"), KonfiguracjaTesty.Pole("hotel", "L0", 1)})
+        Assert.Equal("Karta nie otwiera tego przejścia", Sprawdz(okno, 0, 1))
+        Wybierz(okno, 1, 1)
+        okno.Klawisz_Wpisz_karte.PerformClick()
+        Assert.Equal({"A1B2C3D4", "02"}, {KonfiguracjaTesty.Pole("hotel", "NumKarty", 1), KonfiguracjaTesty.Pole("hotel", "L0", 1)})
+        Assert.Equal("Karta otwiera to przejście", Sprawdz(okno, 1, 1))
     End Sub
 
     <Fact>

@@ -1,8 +1,8 @@
 Imports Xunit
 
 ' Rezerwacje through its own handlers, against stand-in controllers at 127.0.0.5:1008 (and
-' 127.0.0.6:1008) configured through Konfiguracja's own Zapisz. The stays that begin before today
-' need this year's calendar rows before today: the tests fail on 1 and 2 January.
+' 127.0.0.6:1008) configured through Konfiguracja's own Zapisz. The calendar is that of a database
+' in use since last year, so that the stays that begin before today have their days on any date.
 Public Class RezerwacjeTesty
     Private Shared Parter As Process
 
@@ -10,7 +10,7 @@ Public Class RezerwacjeTesty
     ' With drugi also controller 1: line 1 "Pokoj 12" with two beds, stay hours 14 to 10.
     Private Shared Function Otworz(Optional ByVal drugi As Boolean = False) As Hotel_M.Rezerwacje
         NowyKatalog()
-        PierwszeUruchomienie()
+        OdZeszlegoRoku(PierwszeUruchomienie())
         Parter = Sterownik("127.0.0.5", "1008", "E1")
         Dim k = KonfiguracjaTesty.Otworz()
         KonfiguracjaTesty.Dodaj(k, "Parter", "127.0.0.5", "1008")
@@ -33,6 +33,23 @@ Public Class RezerwacjeTesty
         Odpowiedz = DialogResult.Yes
         Return okno
     End Function
+
+    ' Last year's last days, then this year's and next year's as the program's own next start adds them.
+    Private Shared Sub OdZeszlegoRoku(ByVal start As Hotel_M.Start)
+        Dim baza As New ADODB.Connection
+        baza.Open(Hotel_M.Zmienne_publiczne.string_bazy)
+        baza.Execute("DELETE FROM rezerwacje")
+        Dim rs As New ADODB.Recordset
+        rs.Open("SELECT * FROM rezerwacje", baza, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
+        For dzien As Integer = 25 To 31
+            rs.AddNew()
+            rs.Fields("Data").Value = (Date.Today.Year - 1) & "-12-" & dzien
+            rs.Fields("Dz_tyg").Value = New Date(Date.Today.Year - 1, 12, dzien).DayOfWeek
+            rs.Update()
+        Next
+        baza.Close()
+        Wywolaj(start, "Timer_otwieranie_formy_Tick", Nothing, EventArgs.Empty)
+    End Sub
 
     ' A click on a cell, through the grid's own CellClick handler.
     Private Shared Sub Klik(ByVal okno As Hotel_M.Rezerwacje, ByVal siatka As DataGridView, ByVal wiersz As Integer, Optional ByVal kolumna As Integer = 0)
