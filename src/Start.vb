@@ -449,7 +449,7 @@ Public Class Start
             End If
         End If
         dr8.Close()
-        Data_DzisiajOpis = (DataDzisiejsza.Year + 1) & "-" & Mid((DataDzisiejsza.Month + 100), 2, 2) & "-" & Mid((DataDzisiejsza.Month + 100), 2, 2)
+        Data_DzisiajOpis = (DataDzisiejsza.Year + 1) & "-" & Mid((DataDzisiejsza.Month + 100), 2, 2) & "-" & Mid((DataDzisiejsza.AddYears(1).Day + 100), 2, 2)
         SQL_Command = "SELECT * FROM rezerwacje " & " WHERE [Data] LIKE '" & Data_DzisiajOpis & "' ORDER BY Lp"
         Dim dr9 As New ADODB.Recordset
         Dim Data2 As Date
