@@ -61,7 +61,9 @@ ponow_po_bledzie:
         SqlStatement = "SELECT * FROM hotelgate WHERE [Num] LIKE '" & Ktora & "' "
 
         Struktura_bazy = New ADODB.Connection
+        Err.Clear()
         Struktura_bazy.Open(string_bazy)
+        If Err.Number <> 0 Then MsgBox("Brak dostępu do bazy danych", MsgBoxStyle.Critical, "Zalvanix") : GoTo Koniec
 
         Rekord = New ADODB.Recordset
         Rekord.ActiveConnection = Struktura_bazy

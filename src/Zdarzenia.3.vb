@@ -174,6 +174,7 @@ Dokladne_sprawdzanie_pierwsze_EC:
 
         EndPoint = New IPEndPoint(IPAddress.Parse(AdresBR), PortBR)
 
+        Przyszlo_LAN = ""
         ' The listener starts before the send so an early reply is not missed. As a background
         ' thread it does not keep the process alive.
         thdReceivedata = New System.Threading.Thread(AddressOf Receivedata)
@@ -183,12 +184,11 @@ Dokladne_sprawdzanie_pierwsze_EC:
         sendBytes = Encoding.Default.GetBytes(Odpowiedz_test)
         Client.Send(sendBytes, sendBytes.Length, EndPoint)
 
-        Przyszlo_LAN = ""
-
         ' Waits about 3 seconds for a reply, with DateAndTime.Timer counting seconds since
-        ' midnight. DoEvents keeps the form responsive while polling.
+        ' midnight; the wait also ends when it wraps to 0. DoEvents keeps the form responsive
+        ' while polling.
         CzasStart = DateAndTime.Timer
-        Do While (CzasStart + 3) > DateAndTime.Timer
+        Do While (CzasStart + 3) > DateAndTime.Timer And DateAndTime.Timer > CzasStart - 1
             Application.DoEvents()
             ' A full reply is 25 bytes.
             If Len(Przyszlo_LAN) > 24 Then
@@ -298,7 +298,9 @@ Dokladne_sprawdzanie_pierwsze_EC:
 
             ' Each file is closed right after its line is written, so records read so far stay on
             ' disk if a later read fails. This also frees file numbers 1 and 2 for the next
-            ' record.
+            ' record. A record that cannot be written fails the read, so the caller does not
+            ' clear the controller's events.
+            Err.Clear()
             FileOpen(1, FolderPlikow & "\Rptxt\" & DataDzisiejsza & ".txt", OpenMode.Append)
             PrintLine(1, Od1A & Od2A & Od3A & Od4A & Od5A & Od6A & Od7A & Od8A & Od9A & Od10A & Od11A & Od12A & Od13A & Od14A & Od15A & Od16A & Od17A & Od18A & Od19A & Od20A & Od21A & Od22A & Od23A & Od24A & Od25A)
             FileClose(1)
@@ -307,6 +309,7 @@ Dokladne_sprawdzanie_pierwsze_EC:
             FileOpen(2, FolderPlikow & "\tmp.txt", OpenMode.Append)
             PrintLine(2, Od1A & Od2A & Od3A & Od4A & Od5A & Od6A & Od7A & Od8A & Od9A & Od10A & Od11A & Od12A & Od13A & Od14A & Od15A & Od16A & Od17A & Od18A & Od19A & Od20A & Od21A & Od22A & Od23A & Od24A & Od25A)
             FileClose(2)
+            If Err.Number <> 0 Then Blad_Odczytu_Danych = "tak" : Exit Sub
 
 
             ' Each reply covers 16 bytes of controller memory. The read address is HHI*65536 +

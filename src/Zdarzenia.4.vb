@@ -115,6 +115,7 @@ ponownie_Start:
 
         Dim host1 As New Net.IPEndPoint(Net.IPAddress.Parse(AdresBR), PortBR)
 
+        Przyszlo_LAN = ""
         Dim oThread As New System.Threading.Thread(AddressOf Receivedata)   'ustawianie czekania na odebranie danych
         oThread.IsBackground = True
         oThread.Start()
@@ -123,14 +124,12 @@ ponownie_Start:
         dataSend = System.Text.Encoding.Default.GetBytes(Cig_wysylany)
         Client.Send(dataSend, dataSend.Length, host1)
 
-        Przyszlo_LAN = ""
-
         'odczyt czasu  aby skontrolować ew. zawieszenie sie programu i komunikatu błędu
         CzasStart = DateAndTime.Timer
 
         ' Waits up to 3 seconds for a reply, and DoEvents keeps the form responsive meanwhile.
-        ' Timer counts seconds since midnight.
-        Do While CzasStart + 3 > DateAndTime.Timer
+        ' Timer counts seconds since midnight; the wait also ends when it wraps to 0.
+        Do While CzasStart + 3 > DateAndTime.Timer And DateAndTime.Timer > CzasStart - 1
             Application.DoEvents()
 
             ' A reply is taken only once at least 25 characters have arrived and the first is EB.

@@ -55,6 +55,7 @@ Kasowanie_pocz:
         IPEndPointServer = New IPEndPoint(IPAddress.Parse(AdresBR), PortBR)
 
         ' The listener starts before Send, so a fast reply is not missed.
+        Przyszlo_LAN = ""
         thdListner = New System.Threading.Thread(AddressOf Receivedata)
         thdListner.IsBackground = True
         thdListner.Start()
@@ -62,11 +63,10 @@ Kasowanie_pocz:
         DataGram = Encoding.Default.GetBytes(URL_EL)
         Client.Send(DataGram, DataGram.Length, IPEndPointServer)
 
-        Przyszlo_LAN = ""
         ' Timer is seconds since midnight. Storing it in an Integer rounds it, so the wait lasts
-        ' roughly 2.5 to 3.5 seconds.
+        ' roughly 2.5 to 3.5 seconds, or less when Timer wraps to 0 at midnight.
         CzasStart = DateAndTime.Timer
-        Do While (CzasStart + 3) > DateAndTime.Timer
+        Do While (CzasStart + 3) > DateAndTime.Timer And DateAndTime.Timer > CzasStart - 1
             ' Keeps the form responsive while the reply is polled on this thread.
             System.Windows.Forms.Application.DoEvents()
             If Len(Przyszlo_LAN) > 24 Then

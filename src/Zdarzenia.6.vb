@@ -189,10 +189,11 @@ ODBCZ:
         ' the byte-for-byte match of sent and received characters.
         Recive = System.Text.Encoding.Default.GetBytes(A1)
         Client.Send(Recive, Recive.Length, Client_connection)
-        ' Timer counts seconds, so the wait below lasts about 3 seconds per attempt.
+        ' Timer counts seconds, so the wait below lasts about 3 seconds per attempt (less when
+        ' Timer wraps to 0 at midnight).
         CzasStart = DateAndTime.Timer
 CZEKAJ_NA_ODPOWIEDZ:
-        Do While CzasStart + 3 > DateAndTime.Timer
+        Do While CzasStart + 3 > DateAndTime.Timer And DateAndTime.Timer > CzasStart - 1
             ' Keeps the window and progress bar responsive while Receivedata fills Przyszlo_LAN on
             ' its own thread.
             Application.DoEvents()

@@ -36,6 +36,7 @@ Partial Public Class Zdarzenia
 		BazaTimera = New ADODB.Connection
 		BazaTimera = New ADODB.Connection
 		BazaTimera.Open(Zmienne_publiczne.string_bazy)
+		If Err.Number <> 0 Then MsgBox("Brak dostępu do bazy danych", MsgBoxStyle.Critical, "Zalvanix") : Exit Sub
 		Dim Hotel_R As New ADODB.Recordset
 		Hotel_R.ActiveConnection = BazaTimera
 		' The door table is read once and scanned again for every event. A static cursor is used
