@@ -3,8 +3,8 @@ Partial Public Class Karty
 
 
     Private Sub Wpisz_nazwy_przejsc()
-        ' Any failure, such as an unreachable database, is skipped silently, which can leave the
-        ' passage grid empty or partly filled.
+        ' An unreachable database or a failed query is reported and ends the fill; any later failure
+        ' is skipped silently, which can leave the passage grid partly filled.
         On Error Resume Next
         Tabela_Przejscia.Rows.Clear()
 
@@ -20,6 +20,7 @@ Partial Public Class Karty
         rs = New ADODB.Recordset
         rs.ActiveConnection = Db
         rs.Open(SqlString, Db, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
+        If Err.Number <> 0 Then MsgBox("Brak dostępu do bazy danych", MsgBoxStyle.Critical, "Zalvanix") : Exit Sub
 
         '####################################
         While Not rs.EOF
@@ -89,6 +90,7 @@ Partial Public Class Karty
         ' The static cursor makes RecordCount return the real row count; a forward-only cursor
         ' would return -1, and the progress bar maximum below would not get a usable value.
         rs.Open(SqlString, Db, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
+        If Err.Number <> 0 Then MsgBox("Brak dostępu do bazy danych", MsgBoxStyle.Critical, "Zalvanix") : Exit Sub
         ' Setting Maximum to 0 first pulls any leftover Value down to 0 before the new count is
         ' applied.
         Tasma.Maximum = 0

@@ -26,6 +26,9 @@ Partial Public Class Karty
             .ActiveConnection = Polaczenie
             .Open(SQL, Polaczenie, 3, 3)
         End With
+        ' Without exactly one row (the card gone, or the database unreachable) there is no card
+        ' number or flags to send.
+        If REC23.RecordCount <> 1 Then MsgBox("Polecenie nie zostało wykonane", MsgBoxStyle.Critical, "Zalvanix") : Exit Sub
         Dim Ktory As String = "0"
         Dim Zapisane_na_Hex As String = ""
         If REC23.RecordCount = "1" Then
@@ -59,9 +62,10 @@ Partial Public Class Karty
         If txtGS.Text = "07" Then Uprawnienia_BITOWO = "1" & Mid(Uprawnienia_na_Bity, 2, 7)
         Uprawnienia = Przeksztalcenie_Bity_na_Hex(Uprawnienia_BITOWO)
         ' Database gets the new flags before the controller is contacted. It keeps them even if
-        ' the controller write below fails.
+        ' the controller write below fails; if they cannot be stored, nothing is sent.
         REC23.Fields(Ktory).Value = Uprawnienia
         REC23.Update()
+        If Err.Number <> 0 Then MsgBox("Polecenie nie zostało wykonane", MsgBoxStyle.Critical, "Zalvanix") : Exit Sub
         REC23.Close()
         Polaczenie.Close()
         'Oznaczenie slotu
@@ -140,8 +144,8 @@ Partial Public Class Karty
             Client.Send(nadawanie, nadawanie.Length, Punkt_koncowy) 'and then transmit
             CzasStart = DateAndTime.Timer
             ' Timer counts seconds since midnight, and CzasStart keeps only a whole number, so the
-            ' wait lasts roughly two seconds, not exactly two.
-            Do Until CzasStart + 2 <= DateAndTime.Timer
+            ' wait lasts roughly two seconds, not exactly two; it ends early when Timer wraps to 0.
+            Do Until CzasStart + 2 <= DateAndTime.Timer Or DateAndTime.Timer <= CzasStart - 1
                 ' Keeps the form responsive while polling Przyszlo_LAN during the wait.
                 Application.DoEvents()
                 ' A reply needs at least 25 characters. Only one starting with 0xEB, the same

@@ -7,7 +7,7 @@ Partial Public Class Karty
     Private Sub Klawisz_Sprawdz_karte_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Klawisz_Sprawdz_karte.Click
 
         ' Any failing statement is skipped and the next one runs. Bad port or IP text, socket
-        ' errors and a missing reply therefore never surface as exceptions.
+        ' errors and a missing reply never surface as exceptions; they end in a failure message.
         On Error Resume Next
 
         If Len(txtAutonumer.Text) = 0 Then
@@ -176,12 +176,13 @@ Partial Public Class Karty
             ' use the system ANSI code page.
             MyData = System.Text.Encoding.Default.GetBytes(LAN_CRC)
             Zmienne_publiczne.Client.Send(MyData, MyData.Length, RemoteIpEndPoint1)
+            If Err.Number <> 0 Then Blad_Odczytu_Danych = "tak" : Exit While
 
             ' Timer counts seconds since midnight. Storing it in an Integer rounds it, so the wait
-            ' lasts roughly 1.5 to 2.5 seconds.
+            ' lasts roughly 1.5 to 2.5 seconds; it ends early when Timer wraps to 0.
             CzasStart = DateAndTime.Timer
 
-            While CzasStart + 2 > DateAndTime.Timer
+            While CzasStart + 2 > DateAndTime.Timer And DateAndTime.Timer > CzasStart - 1
 
                 ' DoEvents keeps the form painting while the loop polls for the reply on this
                 ' thread.
@@ -283,6 +284,8 @@ Partial Public Class Karty
         End While
 
         Tasma.Value = 0
+        ' No valid reply (or no send) gives no verdict on the card.
+        If Blad_Odczytu_Danych = "tak" Then MsgBox("Polecenie nie zostało wykonane", vbCritical, "Zalvanix") : Exit Sub
 
         Dim BIT_DANE As String
         Dim BIT_DANE_13 As String

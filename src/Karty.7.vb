@@ -36,8 +36,9 @@ Partial Public Class Karty
         resObj.Open(sSQL, connObj, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
         Uprawnienia_nowe = "0"
 
-        ' When the query does not return exactly one row, Karta and Uprawnienia keep the values
-        ' they already held.
+        ' Without exactly one row (the card gone, or the database unreachable) there is no card
+        ' number or rights to send.
+        If resObj.RecordCount <> 1 Then MsgBox("Polecenie nie zostało wykonane", 16, "Zalvanix") : Exit Sub
         If resObj.RecordCount = "1" Then
 
             Karta = resObj.Fields("NumKarty").Value
@@ -94,6 +95,8 @@ Partial Public Class Karty
         resObj.Fields(Uprawnienia_nowe).Value = Uprawnienia
 
         resObj.Update()
+        ' A rights column that is missing or cannot be written stops the command here.
+        If Err.Number <> 0 Then MsgBox("Polecenie nie zostało wykonane", 16, "Zalvanix") : Exit Sub
         resObj.Close()
         connObj.Close()
 
@@ -164,7 +167,7 @@ outer:
         Client.Send(Data, Data.Length, Remote)
         CzasStart = DateAndTime.Timer
 CzekajDalej:
-        If CzasStart + 2 > DateAndTime.Timer Then GoTo CzekajDalej1
+        If CzasStart + 2 > DateAndTime.Timer And DateAndTime.Timer > CzasStart - 1 Then GoTo CzekajDalej1
         GoTo Dalej
 
 CzekajDalej1:

@@ -288,11 +288,14 @@ Start:
     Dim MyConnection As ADODB.Connection
     Dim Myrecordset As ADODB.Recordset
     MyConnection = New ADODB.Connection
+    ' Only this lookup's own errors count below, not those of the previous clock setting.
+    Err.Clear()
     MyConnection.Open(string_bazy)
     Myrecordset = New ADODB.Recordset
     Myrecordset.ActiveConnection = MyConnection
     ' A static cursor gives a real RecordCount, which the check below depends on.
     Myrecordset.Open(sql, MyConnection, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
+    If Err.Number <> 0 Then MsgBox("Brak dostępu do bazy danych", MsgBoxStyle.Critical, "Zalvanix") : Exit Sub
     If Myrecordset.RecordCount = 1 Then
         AdresBR = Myrecordset.Fields("Adres").Value
         PortBR = Myrecordset.Fields("Port").Value

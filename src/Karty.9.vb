@@ -146,9 +146,9 @@ Partial Public Class Karty
             Client.Send(dane, dane.Length, myEndpoint)
 
             ' Timer counts seconds since midnight. CzasStart is rounded to a whole second, so the
-            ' wait lasts about 2.5 to 3.5 s.
+            ' wait lasts about 2.5 to 3.5 s; it ends early when Timer wraps to 0.
             CzasStart = CInt(DateAndTime.Timer)
-            Do While (CzasStart + 3 > DateAndTime.Timer)
+            Do While (CzasStart + 3 > DateAndTime.Timer) And DateAndTime.Timer > CzasStart - 1
                 Application.DoEvents()
                 ' Needs at least 25 characters and a first byte of EB. Otherwise it keeps waiting.
                 If Len(Przyszlo_LAN) > 24 Then

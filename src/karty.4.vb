@@ -3,8 +3,8 @@ Partial Public Class Karty
     Inherits System.Windows.Forms.Form
 
     Private Sub Klawisz_Zapisz_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Klawisz_Zapisz.Click
-        ' Any failing statement is skipped and the method carries on, so a database error does not
-        ' stop the panel from being locked and the list reloaded.
+        ' Any failing statement is skipped and the method carries on; a database error in the
+        ' lookup or the save is reported and ends the save, leaving the edit panel as it is.
         On Error Resume Next
         ' Karta is uppercased below, and that is what gets queried and saved. The text box keeps the
         ' text as typed.
@@ -153,18 +153,14 @@ End Select
         Num = New ADODB.Recordset()
         Num.ActiveConnection = Zn
         Num.Open(Zapya, Zn, CursorTypeEnum.adOpenStatic, LockTypeEnum.adLockOptimistic)
-        ' A match whose Lp equals txtAutonumer is the record being edited and is not counted.
-        ' Otherwise a new card with a match is a duplicate, and an edited card is one only when
-        ' more than one row matches.
+        If Err.Number <> 0 Then MsgBox("Brak dostępu do bazy danych", MsgBoxStyle.Critical, "Zalvanix") : Exit Sub
+        ' A first match whose Lp equals txtAutonumer is the record being edited, and only a second
+        ' match makes a duplicate. Any other first match is another card, so a new or an edited
+        ' card with it is a duplicate.
         If txtAutonumer.Text = CStr(Num.Fields("Lp").Value) Then
+            If Num.RecordCount > 1 Then Czy_powiela = "tak"
         Else
-            If Jaka_czynnosc = "nowa" Then
-                Czy_powiela = "tak"
-            Else
-                If Num.RecordCount > 1 Then
-                    Czy_powiela = "tak"
-                End If
-            End If
+            Czy_powiela = "tak"
         End If
         Num.Close()
         Zn.Close()
@@ -174,6 +170,8 @@ End Select
             MsgBox("W wykazie jest już karta - brelok o takim numerze", MsgBoxStyle.Critical, "Zalvanix")
             Exit Sub
         End If
+        ' The lookup above errs when no card has this number; only the save's own errors count.
+        Err.Clear()
         If Jaka_czynnosc = "nowa" Then
             Dim Zap1 As String
             Dim Zn2 As ADODB.Connection
@@ -211,6 +209,7 @@ End Select
         ' Wazna is cleared on every save, whether the card is new or edited.
         Rs.Fields("Wazna").Value = ""
         Rs.Update()
+        If Err.Number <> 0 Then MsgBox("Brak dostępu do bazy danych", MsgBoxStyle.Critical, "Zalvanix") : Exit Sub
         ' Shows the Lp of the row just saved, which the query below uses before the field is
         ' cleared.
         txtAutonumer.Text = Rs.Fields("Lp").Value

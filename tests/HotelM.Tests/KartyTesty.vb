@@ -20,8 +20,8 @@ Public Class KartyTesty
     End Sub
 
     ' A controller at the stand-in with two named doors, through Konfiguracja's own Zapisz.
-    Private Sub DwaPrzejscia()
-        Sterownik("127.0.0.2", "1007", "E1")
+    Private Function DwaPrzejscia() As Process
+        DwaPrzejscia = Sterownik("127.0.0.2", "1007", "E1")
         Dim konf = KonfiguracjaTesty.Otworz()
         KonfiguracjaTesty.Dodaj(konf, "Parter", "127.0.0.2", "1007")
         KonfiguracjaTesty.Wybierz(konf, 0)
@@ -29,6 +29,11 @@ Public Class KartyTesty
         konf.DS2400HLn1.Text = "Pokoj 2"
         konf.Klawisz_Zapisz.PerformClick()
         konf.Close()
+    End Function
+
+    ' The database file out of reach (True) or back (False).
+    Private Sub BazaNiedostepna(ByVal niedostepna As Boolean)
+        If niedostepna Then IO.File.Move("C:/Zalvanix/hotelm.mdb", "C:/Zalvanix/hotelm.bak") Else IO.File.Move("C:/Zalvanix/hotelm.bak", "C:/Zalvanix/hotelm.mdb")
     End Sub
 
     Private Sub Wybierz(ByVal okno As Hotel_M.Karty, ByVal karta As Integer, ByVal przejscie As Integer)
@@ -66,14 +71,29 @@ Public Class KartyTesty
         Zapisz(okno, "12ab56cd")
         Zapisz(okno, "12AB56CD")
         Assert.Equal("W wykazie jest już karta - brelok o takim numerze", Komunikaty.Last())
-        Assert.Equal({"12AB56CD Nowak"}, Karty(Otworz()))
+        ' A second card edited to the first one's number is a duplicate; saved with the database out
+        ' of reach, the edit stays in the panel.
+        Zapisz(okno, "A1B2C3D4")
+        okno.Tabela_Karty.CurrentCell = okno.Tabela_Karty.Rows(1).Cells(0)
+        Wywolaj(okno, "Tabela_Karty_Click", Nothing, EventArgs.Empty)
+        okno.Klawisz_Edycja.PerformClick()
+        Komunikaty.Clear()
+        okno.edycjaNumerKarty.Text = "12AB56CD"
+        okno.Klawisz_Zapisz.PerformClick()
+        BazaNiedostepna(True)
+        okno.edycjaNumerKarty.Text = "55AA55AA"
+        okno.Klawisz_Zapisz.PerformClick()
+        BazaNiedostepna(False)
+        Assert.Equal({"W wykazie jest już karta - brelok o takim numerze", "Brak dostępu do bazy danych"}, Komunikaty)
+        Assert.Equal("55AA55AA", okno.edycjaNumerKarty.Text)
+        Assert.Equal({"12AB56CD Nowak", "A1B2C3D4 Nowak"}, Karty(Otworz()))
     End Sub
 
     <Fact>
     Public Sub K1_K3_K4_K5_KartaOtwieraWybranePrzejscia()
         NowyKatalog()
         PierwszeUruchomienie()
-        DwaPrzejscia()
+        Dim proces As Process = DwaPrzejscia()
         Dim okno As Hotel_M.Karty = Otworz()
         Assert.Equal(2, okno.Tabela_Przejscia.Rows.Count)
         Zapisz(okno, "12AB56CD")
@@ -101,6 +121,20 @@ Public Class KartyTesty
         okno.Klawisz_Wpisz_karte.PerformClick()
         Assert.Equal({"A1B2C3D4", "02"}, {KonfiguracjaTesty.Pole("hotel", "NumKarty", 1), KonfiguracjaTesty.Pole("hotel", "L0", 1)})
         Assert.Equal("Karta otwiera to przejście", Sprawdz(okno, 1, 1))
+        ' With the database out of reach no card is written or taken away (none left from before).
+        BazaNiedostepna(True)
+        okno.Klawisz_Wpisz_karte.PerformClick()
+        Assert.Equal("Polecenie nie zostało wykonane", Komunikaty.Last())
+        okno.Klawisz_Usun_karte.PerformClick()
+        Assert.Equal("Polecenie nie zostało wykonane", Komunikaty.Last())
+        BazaNiedostepna(False)
+        ' With the controller stopped, or an address that is none, the check gives no verdict.
+        Process.Start("kill", "-STOP " & proces.Id).WaitForExit()
+        Assert.Equal("Polecenie nie zostało wykonane", Sprawdz(okno, 0))
+        Komunikaty.Clear()
+        okno.txtIP.Text = "adres"
+        okno.Klawisz_Sprawdz_karte.PerformClick()
+        Assert.Equal({"Polecenie nie zostało wykonane"}, Komunikaty)
     End Sub
 
     <Fact>
