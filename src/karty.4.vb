@@ -160,7 +160,13 @@ End Select
         If txtAutonumer.Text = CStr(Num.Fields("Lp").Value) Then
             If Num.RecordCount > 1 Then Czy_powiela = "tak"
         Else
-            Czy_powiela = "tak"
+            If Jaka_czynnosc = "nowa" Then
+                Czy_powiela = "tak"
+            Else
+                If Num.RecordCount > 0 Then
+                    Czy_powiela = "tak"
+                End If
+            End If
         End If
         Num.Close()
         Zn.Close()
