@@ -17,10 +17,11 @@ Partial Public Class Rezerwacje
         Dim sendBytes() As Byte
         Dim i As Integer
 
-        ' Every error below is skipped, including bad port text, a bad IP address or a socket
-        ' failure. Execution just moves on, so the final message box is the only feedback.
+        ' Every error below is skipped. A bad port text, a bad IP address or a socket failure is
+        ' caught after the send and reported as a PIN not written.
         On Error Resume Next
 
+        If Len(Rezerwacja_OD.Text) < 5 Or Len(Rezerwacja_DO.Text) < 5 Or Len(txtDobaOD.Text) < 1 Or Len(txtDobaDO.Text) < 1 Then MsgBox("proszę wskazać pierwszy dzień rezerwacji", MsgBoxStyle.Critical, "Zalvanix") : Exit Sub
         If Len(texPort.Text) < 1 Then
             MsgBox("proszę wskazać pierwszy dzień rezerwacji", MsgBoxStyle.Critical, "Zalvanix")
             Exit Sub
@@ -46,7 +47,7 @@ a:
         ' The old client is closed first so the new one can bind the same local port. The
         ' controller's port number doubles as the local port.
         Client.Close()
-
+        Err.Clear() ' Close fails when no client was made yet; that is no failure of this send.
         Client = New Sockets.UdpClient(CInt(texPort.Text))
 
         ' i starts at 1, so the packet goes out at most twice: once, then once more after 500 ms
@@ -149,11 +150,12 @@ a:
             ' the ANSI code page. Bytes above 7F depend on that mapping.
             sendBytes = System.Text.Encoding.Default.GetBytes(dane)
             Client.Send(sendBytes, sendBytes.Length, receivingEndPoint)
+            If Err.Number <> 0 Then MsgBox("PIN nie został wpisany", MsgBoxStyle.Critical, "Zalvanix") : Exit Sub
 
             ' CzasStart is an Integer, so Timer is rounded and the wait is about 2.5 to 3.5
             ' seconds. DoEvents keeps the form responsive while polling.
             CzasStart = DateAndTime.Timer
-            Do While (CzasStart + 3) > DateAndTime.Timer
+            Do While (CzasStart + 3) > DateAndTime.Timer And DateAndTime.Timer > CzasStart - 1
 
                 Application.DoEvents()
                 ' Only a reply of at least 25 characters starting with EB is taken. Anything else

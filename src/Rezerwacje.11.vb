@@ -13,13 +13,13 @@ Partial Public Class Rezerwacje
 
     ''' <summary>
     ''' Checks whether the PIN typed on the form is stored in the door controller, and whether the
-    ''' stored validity period covers the current hour. Only the start date, port and IP are checked
-    ''' before sending.
+    ''' stored validity period covers the current hour. Only the dates and doba hours, port and IP
+    ''' are checked before sending.
     ''' </summary>
     Private Sub Klawisz_sprawdz_PIN_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Klawisz_sprawdz_PIN.Click
         On Error Resume Next
 
-        If Len(Rezerwacja_OD.Text) < 5 Then
+        If Len(Rezerwacja_OD.Text) < 5 Or Len(Rezerwacja_DO.Text) < 5 Or Len(txtDobaOD.Text) < 1 Or Len(txtDobaDO.Text) < 1 Then
             MsgBox("proszę wskazać pierwszy dzień rezerwacji", MsgBoxStyle.Critical, "Zalvanix")
             Exit Sub
         End If
@@ -201,7 +201,7 @@ Partial Public Class Rezerwacje
             ' Timer counts seconds since midnight, so this waits about 3 seconds. DoEvents keeps
             ' the form responsive while it waits.
             CzasStart = CInt(DateAndTime.Timer)
-            Do While (CzasStart + 3) > DateAndTime.Timer
+            Do While (CzasStart + 3) > DateAndTime.Timer And DateAndTime.Timer > CzasStart - 1
                 Application.DoEvents()
 
 
@@ -296,8 +296,8 @@ Partial Public Class Rezerwacje
 
             ' Adding 100 and taking two digits zero-pads the value, so month 3 gives "03". This
             ' makes yyyyMMddHH strings of equal length compare in time order. "20" supplies the
-            ' century the controller omits. Both comparisons are strict.
-            If (CStr(Now.Year) & Mid(CStr(Now.Month + 100), 2, 2) & Mid(CStr(Now.Day + 100), 2, 2) & Mid(CStr(Now.Hour + 100), 2, 2) > "20" & Od13A & Od14A & Od15A & Od16A) And (CStr(Now.Year) & Mid(CStr(Now.Month + 100), 2, 2) & Mid(CStr(Now.Day + 100), 2, 2) & Mid(CStr(Now.Hour + 100), 2, 2) < "20" & Od6A & Od7A & Od8A & Od9A) Then
+            ' century the controller omits. The start hour counts as valid, the end hour does not.
+            If (CStr(Now.Year) & Mid(CStr(Now.Month + 100), 2, 2) & Mid(CStr(Now.Day + 100), 2, 2) & Mid(CStr(Now.Hour + 100), 2, 2) >= "20" & Od13A & Od14A & Od15A & Od16A) And (CStr(Now.Year) & Mid(CStr(Now.Month + 100), 2, 2) & Mid(CStr(Now.Day + 100), 2, 2) & Mid(CStr(Now.Hour + 100), 2, 2) < "20" & Od6A & Od7A & Od8A & Od9A) Then
                 MsgBox("PIN teraz otwiera przejście", MsgBoxStyle.Information, "Zalvanix")
             Else
                 ' The period is shown in the same yy-mm-dd and hour form as the reply bytes.

@@ -11,9 +11,9 @@ Partial Public Class Rezerwacje
         ' With On Error Resume Next, a failing statement is skipped and execution carries on with
         ' the next one, so later steps can run on values that were never set.
         On Error Resume Next
-        ' Only the start date is checked. When it is too short, every date and PIN field is
-        ' cleared so that no partial entry is left behind.
-        If Len(Rezerwacja_OD.Text) < 5 Then
+        ' The start and end dates and their doba hours are checked. When one is missing, every
+        ' date and PIN field is cleared so that no partial entry is left behind.
+        If Len(Rezerwacja_OD.Text) < 5 Or Len(Rezerwacja_DO.Text) < 5 Or Len(txtDobaOD.Text) < 1 Or Len(txtDobaDO.Text) < 1 Then
             MsgBox("proszę wskazać pierwszy dzień rezerwacji", MsgBoxStyle.Critical, "Zalvanix")
             Rezerwacja_Kod_PIN.Text = ""
             Rezerwacja_ilosc_dni.Text = ""
@@ -201,7 +201,7 @@ Partial Public Class Rezerwacje
         'odbieranie z UDP co tam uzyskałem:
         CzasStart = DateAndTime.Timer
         ' The loop waits up to 3 seconds by Timer, while DoEvents keeps the form responsive.
-        While (CzasStart + 3) > DateAndTime.Timer
+        While (CzasStart + 3) > DateAndTime.Timer And DateAndTime.Timer > CzasStart - 1
             Application.DoEvents()
             ' More than 24 characters means that a full 25-byte reply is present.
             If Len(Przyszlo_LAN) > 24 Then

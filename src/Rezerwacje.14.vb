@@ -142,7 +142,7 @@ POWTORZENIE:
         ' a wait to 14, which is 3.4 s.
         CzasStart = DateAndTime.Timer
 
-        While CzasStart + 3 > DateAndTime.Timer
+        While CzasStart + 3 > DateAndTime.Timer And DateAndTime.Timer > CzasStart - 1
             ' DoEvents keeps the form responsive while polling for the reply.
             Application.DoEvents()
 

@@ -97,7 +97,7 @@ Partial Public Class Rezerwacje
         ' Timer is a Double of seconds since midnight and is rounded into an Integer. For example,
         ' 100.6 is stored as 101, so the loop runs until 104, about 3.4 s.
         CzasStart = DateAndTime.Timer
-        While CzasStart + 3 > DateAndTime.Timer
+        While CzasStart + 3 > DateAndTime.Timer And DateAndTime.Timer > CzasStart - 1
             ' Keeps the form responsive while the background thread fills Przyszlo_LAN.
             Application.DoEvents()
             ' More than 24 characters means a full 25-byte frame.
@@ -163,7 +163,9 @@ Partial Public Class Rezerwacje
             End If
         End While
 
-        ' Reply bytes 17 to 19 are shown. They stay empty when no valid frame arrived in time.
+        ' Reply bytes 17 to 19 are shown. They stay empty when no frame arrived in time or its
+        ' bytes 24 and 25 do not match the checksum computed above.
+        If Od24A & Od25A <> Dec_Hex(CRC_H) & Dec_Hex(CRC_L) Then Od17A = "" : Od18A = "" : Od19A = ""
         texHHI.Text = Od17A
         texHI.Text = Od18A
         texLO.Text = Od19A

@@ -164,7 +164,7 @@ Partial Public Class Rezerwacje
         ' the loop ends at 104, about 3.4 s later.
         CzasStart = CInt(DateAndTime.Timer)
 
-        Do While CzasStart + 3 > DateAndTime.Timer
+        Do While CzasStart + 3 > DateAndTime.Timer And DateAndTime.Timer > CzasStart - 1
 
             Application.DoEvents()
 

@@ -9,8 +9,8 @@ Partial Public Class Rezerwacje
     Inherits System.Windows.Forms.Form
 
 Private Sub Klawisz_temperatura_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Klawisz_temperatura.Click
-        ' Any runtime error, such as non-numeric port text or an unparsable IP, is skipped and the
-        ' next statement runs, so a failed send still goes through the wait and retry steps.
+        ' Any runtime error is skipped and the next statement runs. Non-numeric port text, an
+        ' unparsable IP or a failed socket or send is caught after the send and shown as an error.
         On Error Resume Next
     If Len(tempKtora.Text) = 0 Then
         MsgBox("proszę wskazać pokój", MsgBoxStyle.Critical, "Zalvanix")
@@ -23,6 +23,7 @@ Private Sub Klawisz_temperatura_Click(ByVal sender As System.Object, ByVal e As 
         ' The socket is rebuilt on each click, bound locally to the same port number the
         ' controller is addressed on.
         Client.Close()
+        Err.Clear() ' Close fails when no client was made yet; that is no failure of this send.
         Client = New System.Net.Sockets.UdpClient(CInt(tempPort.Text))
         Dim I_temper As String
         ' Liczba counts the retries left: 4 retries after the first try, so at most 5 requests are
@@ -137,10 +138,11 @@ T1_temper:
         NowyWatek.Start()
         Dane = System.Text.Encoding.Default.GetBytes(I_temper)
         Client.Send(Dane, Dane.Length, Adr)
+        If Err.Number <> 0 Then MsgBox("błąd - proszę powtórzyć", MsgBoxStyle.Critical, "Zalvanix") : txtTemperatura.Text = "błąd - proszę powtórzyć" : Exit Sub
         ' Timer is seconds since midnight, stored here in an Integer, so the wait is about 2
         ' seconds. DoEvents keeps the form responding during the wait.
         CzasStart = DateAndTime.Timer
-        Do Until CzasStart + 2 <= DateAndTime.Timer
+        Do Until CzasStart + 2 <= DateAndTime.Timer Or DateAndTime.Timer <= CzasStart - 1
             Application.DoEvents()
             ' A reply is only parsed once at least 25 characters are in and the first one is the
             ' EB start byte.

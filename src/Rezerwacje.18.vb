@@ -82,7 +82,7 @@ restart:
         Client.Send(SendBytes, SendBytes.Length, ConfigRemoteEP)
         CzasStart = DateAndTime.Timer
         ' Waits up to 2 seconds, keeping the form responsive.
-        Do While CzasStart + 2 > DateAndTime.Timer
+        Do While CzasStart + 2 > DateAndTime.Timer And DateAndTime.Timer > CzasStart - 1
             System.Windows.Forms.Application.DoEvents()
             ' A reply counts only with at least 25 characters and the same EB header as the sent
             ' frame.

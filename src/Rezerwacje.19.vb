@@ -98,7 +98,7 @@ Partial Public Class Rezerwacje
             CzasStart = DateAndTime.Timer
             ' DateAndTime.Timer counts seconds, so each attempt waits about 2 s. DoEvents keeps
             ' the form responsive while Przyszlo_LAN is polled.
-            Do While CzasStart + 2 > DateAndTime.Timer
+            Do While CzasStart + 2 > DateAndTime.Timer And DateAndTime.Timer > CzasStart - 1
                 Application.DoEvents()
                 ' More than 24 characters means at least 25, so every Mid call below reads an
                 ' existing position. Shorter or non-EB data keeps the loop waiting.

@@ -66,7 +66,7 @@ PONOW:
         Client.Send(byteSent, byteSent.Length, EndPointIP)
         ' Timer counts seconds, so each attempt waits about two seconds. DoEvents keeps the form
         ' responsive while it waits.
-        CzasStart = DateAndTime.Timer : While CzasStart + 2 > DateAndTime.Timer
+        CzasStart = DateAndTime.Timer : While CzasStart + 2 > DateAndTime.Timer And DateAndTime.Timer > CzasStart - 1
             Application.DoEvents()
             ' All 25 characters must be present before Mid reads positions 1 to 25. The first byte
             ' must equal the frame's start byte EB.

@@ -25,8 +25,9 @@ Partial Public Class Rezerwacje
         ' The branches follow one rule. Type N from 1 to 8 shows column 0 and columns 2 to N+1,
         ' and hides the rest up to 9. The width is 90 + 50*N and the height is always 367. For
         ' example, type 3 shows columns 0, 2, 3 and 4, and the width is 90 + 150 = 240. A type
-        ' outside 0 to 8 matches no branch and leaves the grid and inputs as they were. Column 1
-        ' is never changed here, so it keeps whatever visibility it already had.
+        ' outside 0 to 8, or not a number, matches no branch and leaves the grid and inputs as they
+        ' were. Column 1 is never changed here, so it keeps whatever visibility it already had.
+        If Not IsNumeric(Tabela_PIN.CurrentRow.Cells.Item("xRodzaj").Value) Then Wpisanie_rezerwacji() : Exit Sub
         If Tabela_PIN.CurrentRow.Cells.Item("xRodzaj").Value = 0 Then
             ' Type 0 hides the whole grid but does not clear the inputs or disable the buttons.
             ' Whatever was typed for the previous device stays.

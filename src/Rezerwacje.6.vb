@@ -234,7 +234,7 @@ AAA:
 LOOP_od_NB:
         ' Polls for up to 3 seconds, measured with Timer in seconds since midnight. DoEvents keeps
         ' the form responsive while it waits.
-        If CzasStart + 3 > DateAndTime.Timer Then
+        If CzasStart + 3 > DateAndTime.Timer And DateAndTime.Timer > CzasStart - 1 Then
             Application.DoEvents()
 
             ' A reply is only taken once at least 25 characters have arrived and the first one is

@@ -148,7 +148,7 @@ Partial Public Class Rezerwacje
         ' Timer counts seconds since midnight and CzasStart is Int32, so the start is rounded. The
         ' wait is about three seconds, give or take half a second.
         CzasStart = DateAndTime.Timer
-        While CzasStart + 3 > DateAndTime.Timer 'sprawdza czy jest odpowiedz
+        While CzasStart + 3 > DateAndTime.Timer And DateAndTime.Timer > CzasStart - 1 'sprawdza czy jest odpowiedz
             Application.DoEvents()
             ' Only a reply of at least 25 characters whose first byte is EB, the same first byte
             ' as the sent frame, is parsed.
@@ -229,9 +229,9 @@ Partial Public Class Rezerwacje
             End If
         End If
         ' The PIN opens only if the reply carries 99, 12, 31 in fields 6 to 8, the same values
-        ' sent in Wy6 to Wy8, and fields 10 and 11 together equal the entered PIN text. The reply
-        ' holds the PIN one field later than the sent frame, which puts it in fields 9 and 10.
-        If ((Od6A & Od7A & Od8A) = "991231" And (Od10A & Od11A = stalyPIN.Text)) Then
+        ' sent in Wy6 to Wy8, and fields 10 and 11 together equal the four PIN characters sent. The
+        ' reply holds the PIN one field later than the sent frame, which puts it in fields 9 and 10.
+        If ((Od6A & Od7A & Od8A) = "991231" And (Od10A & Od11A = Mid(stalyPIN.Text, 1, 4))) Then
             MsgBox("PIN otwiera przejście", MsgBoxStyle.Information, "Zalvanix")
         Else
             MsgBox("PIN nie otwiera przejścia", MsgBoxStyle.Critical, "Zalvanix")

@@ -177,7 +177,7 @@ Partial Public Class Rezerwacje
             ' Timer counts seconds since midnight, and storing it in an Integer rounds it. The
             ' real wait is therefore roughly 2.5 to 3.5 s.
             CzasStart = DateAndTime.Timer
-            Do While CzasStart + 3 > DateAndTime.Timer ' 3 sekundy 
+            Do While CzasStart + 3 > DateAndTime.Timer And DateAndTime.Timer > CzasStart - 1 ' 3 sekundy 
                 Application.DoEvents()
                 ' A reply needs at least 25 characters and must start with 0xEB, the same first
                 ' byte as the sent frame.
