@@ -32,6 +32,7 @@ Partial Public Class Konfiguracja
             Od11 = 0 : Od12 = 0 : Od13 = 0 : Od14 = 0 : Od15 = 0 : Od16 = 0 : Od17 = 0 : Od18 = 0
             Od1A = "" : Od2A = "" : Od3A = "" : Od4A = "" : Od5A = "" : Od6A = "" : Od7A = "" : Od8A = "" : Od9A = "" : Od10A = ""
             Od11A = "" : Od12A = "" : Od13A = "" : Od14A = "" : Od15A = "" : Od16A = "" : Od17A = "" : Od18A = ""
+            Od19A = "" : Od20A = "" : Od21A = "" : Od22A = "" : Od23A = "" : Od24A = "" : Od25A = ""
             Przyszlo_LAN = ""
             Dim ThreadRec As Threading.Thread
             Dim RemoteIPEndPoint As IPEndPoint
@@ -77,6 +78,7 @@ Partial Public Class Konfiguracja
             Dim sCommand As String = Chr(Hex_Dec(LAN_ID)) & Chr(Hex_Dec(sID)) & Chr(Hex_Dec(sCoInstr)) & Chr(Hex_Dec(sOd1)) & Chr(Hex_Dec(sOd2)) & Chr(Hex_Dec(sOd3)) & Chr(Hex_Dec(sOd4)) & Chr(Hex_Dec(sOd5)) & Chr(Hex_Dec(sOd6)) & Chr(Hex_Dec(sOd7)) & Chr(Hex_Dec(sOd8)) & Chr(Hex_Dec(sOd9)) & Chr(Hex_Dec(sOd10)) & Chr(Hex_Dec(sOd11)) & Chr(Hex_Dec(sOd12)) & Chr(Hex_Dec(sOd13)) & Chr(Hex_Dec(sOd14)) & Chr(Hex_Dec(sOd15)) & Chr(Hex_Dec(sOd16)) & Chr(Hex_Dec(sOd17)) & Chr(Hex_Dec(sOd18)) & Chr(Hex_Dec(sOd19)) & Chr(Hex_Dec(sOd20)) & Chr(Hex_Dec(sCRC_H)) & Chr(Hex_Dec(sCRC_L))
             RemoteIPEndPoint = New IPEndPoint(IPAddress.Parse(AdresBR), CInt(cboPort.Text))
             ' Started before Send so it is already running when the reply can arrive.
+            Przyszlo_LAN = ""
             ThreadRec = New Threading.Thread(AddressOf Receivedata)
             ThreadRec.IsBackground = True
             ThreadRec.Start()
@@ -84,11 +86,10 @@ Partial Public Class Konfiguracja
             ' single bytes on single-byte code pages.
             sData = System.Text.Encoding.Default.GetBytes(sCommand)
             Client.Send(sData, sData.Length, RemoteIPEndPoint)
-            Przyszlo_LAN = ""
             ' CzasStart is an Integer, so Timer is rounded and the wait lasts 1.5 to 2.5 s. For
             ' example, Timer 100.4 becomes 100 and the wait ends at 102.
             CzasStart = DateAndTime.Timer
-            While CzasStart + 2 > DateAndTime.Timer
+            While CzasStart + 2 > DateAndTime.Timer And DateAndTime.Timer > CzasStart - 1
                 ' Keeps the form responsive during the wait.
                 System.Windows.Forms.Application.DoEvents()
                 ' Only a full 25-byte reply is examined. A shorter one waits for more data or the

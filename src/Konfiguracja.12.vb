@@ -16,8 +16,9 @@ Partial Public Class Konfiguracja
     ''' </summary>
     Private Sub X_Kasowanie_Kart()
 
-        ' Any failing statement is skipped and execution goes on with the next line, so the
-        ' database step below runs even if the port, send or reply handling fails.
+        ' Any failing statement is skipped and execution goes on with the next line; a failed
+        ' bind or send makes the attempt the last, and the database step below runs only after
+        ' the controller confirmed.
         On Error Resume Next
 
         Client.Close()
@@ -70,6 +71,7 @@ Partial Public Class Konfiguracja
             Od16A = ""
             Od17A = ""
             Od18A = ""
+            Od19A = "" : Od20A = "" : Od21A = "" : Od22A = "" : Od23A = "" : Od24A = "" : Od25A = ""
             ' Cleared so a reply left from an earlier attempt is not parsed again.
             Przyszlo_LAN = ""
 
@@ -132,20 +134,21 @@ Chr(Hex_Dec(Od_Y)) & Chr(Hex_Dec(Od_Z))
             Dim EP As New System.Net.IPEndPoint(System.Net.IPAddress.Parse(AdresBR), cboPort.Text)
 
             ' Started before sending so a fast reply is not missed.
+            Przyszlo_LAN = ""
             Dim Watek As New Threading.Thread(AddressOf Receivedata)
             Watek.IsBackground = True
             Watek.Start()
 
             Dim bytesToSend() As Byte = System.Text.Encoding.Default.GetBytes(Ciag)
             Client.Send(bytesToSend, bytesToSend.Length, EP)
+            If Err.Number <> 0 Then Proba = 0
 
 
-            Przyszlo_LAN = ""
             ' Timer is seconds since midnight, rounded here to a whole second, so one attempt
             ' waits roughly 1.5 to 2.5 seconds.
             CzasStart = DateAndTime.Timer
 
-            Do While CzasStart + 2 > DateAndTime.Timer
+            Do While CzasStart + 2 > DateAndTime.Timer And DateAndTime.Timer > CzasStart - 1
 
                 ' Keeps the form responsive while polling for the reply.
                 System.Windows.Forms.Application.DoEvents()
@@ -237,8 +240,9 @@ Od23A & "0000")
         Loop
 
 
-        ' Runs whether or not the controller confirmed; Blad_Odczytu_Danych is "tak" when every
+        ' Runs only when the controller confirmed; Blad_Odczytu_Danych is "tak" when every
         ' attempt failed.
+        If Blad_Odczytu_Danych = "tak" Then MsgBox("Polecenie nie zostało wykonane", MsgBoxStyle.Critical, "Zalvanix") : Tasma.Value = 0 : Exit Sub
         Dim zapytanie As String = "SELECT * FROM hotel ORDER BY Lp"
         Dim połączenie As New Connection
         połączenie.Open(string_bazy)
@@ -246,6 +250,7 @@ Od23A & "0000")
         Hotelrs.ActiveConnection = połączenie
         ' A static cursor with optimistic locking lets each row be updated in place.
         Hotelrs.Open(zapytanie, połączenie, CursorTypeEnum.adOpenStatic, LockTypeEnum.adLockOptimistic)
+        If Err.Number <> 0 Then MsgBox("Brak dostępu do bazy danych", MsgBoxStyle.Critical, "Zalvanix") : Tasma.Value = 0 : Exit Sub
         Dim kolumna As String = "0"
 
         Do While Not Hotelrs.EOF

@@ -19,7 +19,7 @@ Partial Public Class Konfiguracja
 
         Dim ile_prob As Integer
         ' This allows one retry. A failed first attempt drops the count to 0, and a failed second
-        ' attempt ends the loop with Blad_Odczytu_Danych set to "tak".
+        ' attempt ends the loop with Blad_Odczytu_Danych set to "tak" and a failure message.
         ile_prob = 1
         Me.Tasma.Maximum = 4
         Tasma.Value = "0"
@@ -61,6 +61,7 @@ Partial Public Class Konfiguracja
             Od16A = ""
             Od17A = ""
             Od18A = ""
+            Od19A = "" : Od20A = "" : Od21A = "" : Od22A = "" : Od23A = "" : Od24A = "" : Od25A = ""
             Przyszlo_LAN = ""
 
             Dim msg_decoded As String
@@ -164,21 +165,23 @@ Partial Public Class Konfiguracja
             ReceiveEndPoint = New System.Net.IPEndPoint(Net.IPAddress.Parse(AdresBR), CInt(cboPort.Text))
             ' The thread is started before the send, so it is already running when a quick reply
             ' comes back. As a background thread it does not keep the application alive.
+            ' Polling for the reply starts from an empty string. This method only ever clears
+            ' Przyszlo_LAN, so the reply must be written into it elsewhere.
+            Przyszlo_LAN = ""
             d = New System.Threading.Thread(AddressOf Me.Receivedata)
             d.IsBackground = True
             d.Start()
 
             bBuffer = System.Text.Encoding.Default.GetBytes(msg_decoded)
             Zmienne_publiczne.Client.Send(bBuffer, bBuffer.Length, ReceiveEndPoint)
-            ' Polling for the reply starts from an empty string. This method only ever clears
-            ' Przyszlo_LAN, so the reply must be written into it elsewhere.
-            Przyszlo_LAN = ""
+            ' A port that is no number or is taken, or a failed send, makes this attempt the last.
+            If Err.Number <> 0 Then ile_prob = 0
             ' Timer gives seconds since midnight with a fraction, but CzasStart is an Integer, so
             ' the start time is rounded. The wait therefore lasts between 1.5 and 2.5 seconds: a
             ' start at 100.4 becomes 100 and waits until 102, while a start at 100.6 becomes 101
             ' and waits until 103.
             CzasStart = DateAndTime.Timer
-            Do While CzasStart + 2 > DateAndTime.Timer
+            Do While CzasStart + 2 > DateAndTime.Timer And DateAndTime.Timer > CzasStart - 1
                 ' Lets the form repaint and handle input while the loop waits.
                 Application.DoEvents()
                 ' At least 25 characters must have arrived before any of the 25 positions below
@@ -255,6 +258,7 @@ Partial Public Class Konfiguracja
             End If
             If ile_prob = 0 Then
                 Blad_Odczytu_Danych = "tak"
+                MsgBox("Polecenie nie zostało wykonane", MsgBoxStyle.Critical, "Zalvanix")
                 Exit Do
             End If
             ile_prob = ile_prob - 1

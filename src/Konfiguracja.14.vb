@@ -69,6 +69,7 @@ Partial Public Class Konfiguracja
             Od16A = ""
             Od17A = ""
             Od18A = ""
+            Od19A = "" : Od20A = "" : Od21A = "" : Od22A = "" : Od23A = "" : Od24A = "" : Od25A = ""
             Przyszlo_LAN = ""
 
             Dim CMD_sedzowcystart As String = "EB" 'EB
@@ -112,7 +113,9 @@ Partial Public Class Konfiguracja
             Dim sendto As New System.Net.IPEndPoint(System.Net.IPAddress.Parse(Me.AdresBR), CInt(Me.cboPort.Text))
 
             ' The receive thread is started before the send so an early reply is caught. As a
-            ' background thread it does not keep the program running on exit.
+            ' background thread it does not keep the program running on exit. The reply text is
+            ' cleared before it starts, so only data arriving after this send is decoded.
+            Przyszlo_LAN = ""
             GU_Threader = New System.Threading.Thread(AddressOf Receivedata)
             GU_Threader.IsBackground = True
             GU_Threader.Start()
@@ -122,14 +125,13 @@ Partial Public Class Konfiguracja
             Dim data As Byte() = System.Text.Encoding.Default.GetBytes(GU_Liczba_bajtow_do_wyslania)
 
             Zmienne_publiczne.Client.Send(data, data.Length, sendto)
+            ' A port that is no number or is taken, or a failed send, makes this try the last.
+            If Err.Number <> 0 Then YY = 0
 
-            ' The reply text is cleared just before waiting, so only data arriving after this send
-            ' is decoded.
-            Przyszlo_LAN = ""
             CzasStart = DateAndTime.Timer
             ' Timer counts seconds, so each try waits about 2 seconds. DoEvents keeps the form
             ' responsive while the reply is awaited.
-            While CzasStart + 2 > DateAndTime.Timer
+            While CzasStart + 2 > DateAndTime.Timer And DateAndTime.Timer > CzasStart - 1
                 System.Windows.Forms.Application.DoEvents()
                 ' Decoding starts only once at least 25 characters have arrived, the full reply
                 ' length.
@@ -235,6 +237,7 @@ Partial Public Class Konfiguracja
         Else
             Exit Sub
         End If
+        If Blad_Odczytu_Danych = "tak" Then MsgBox("Polecenie nie zostało wykonane", MsgBoxStyle.Critical, "Zalvanix") : Exit Sub
         MsgBox("Pamięć zdarzeń została skasowana", MsgBoxStyle.Information, "Zalvanix")
     End Sub
 
@@ -280,6 +283,7 @@ Partial Public Class Konfiguracja
         Else
             Exit Sub
         End If
+        If Blad_Odczytu_Danych = "tak" Then MsgBox("Polecenie nie zostało wykonane", MsgBoxStyle.Critical, "Zalvanix") : Exit Sub
         MsgBox("Pamięć zdarzeń została skasowana", MsgBoxStyle.Information, "Zalvanix")
     End Sub
     Private Sub DS2440_kasowanie_kart_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DS2440_kasowanie_kart.Click
@@ -351,6 +355,7 @@ Partial Public Class Konfiguracja
 
         ' Copies hotelm.mdb from FolderPlikow over the file the user picked.
         FileCopy(FolderPlikow & "\hotelm.mdb", Scieszka_do_MDB)
+        If Err.Number <> 0 Then MsgBox("Dane nie zostały skopiowane", MsgBoxStyle.Critical, "Zalvanix") : Exit Sub
         MsgBox("Dane zostały skopiowane", MsgBoxStyle.Information, "Zalvanix")
     End Sub
 

@@ -23,8 +23,8 @@ Partial Public Class Konfiguracja
         cboPort.Items.Add("1010")
     End Sub
     Private Sub Wpisz_nazwy_kontrolerow()
-        ' With errors skipped, a failed connection or query leaves the grid empty or only partly
-        ' filled, and no message is shown.
+        ' With errors skipped, a failed connection or query leaves the grid empty and shows a
+        ' message.
         On Error Resume Next
 
         ' Clearing first keeps a repeated call from listing the same controllers twice.
@@ -42,6 +42,7 @@ Partial Public Class Konfiguracja
         AdoCmd = New Recordset
         AdoCmd.ActiveConnection = myConn
         AdoCmd.Open(komenda, myConn, CursorTypeEnum.adOpenStatic, LockTypeEnum.adLockOptimistic, -1)
+        If Err.Number <> 0 Then MsgBox("Brak dostępu do bazy danych", MsgBoxStyle.Critical, "Zalvanix") : Exit Sub
         Do While AdoCmd.EOF = False
             ' Values fill the grid columns in order, the controller number first and its name
             ' second.

@@ -109,9 +109,9 @@ Partial Public Class Konfiguracja
             Dim Ustawienia_cnn As ADODB.Connection
             Ustawienia_cnn = New ADODB.Connection
             Ustawienia_cnn.Open(string_bazy)
-            ' Num is matched by prefix, so Ktora "1" also matches "10" or "125". The fields below
+            ' Num is matched whole, so Ktora "1" does not match "10" or "125". The fields below
             ' come from the first row of the result.
-            Dim cmdstg0 As String = "SELECT * FROM hotelgate WHERE [Num] LIKE '" & Ktora & "%' "
+            Dim cmdstg0 As String = "SELECT * FROM hotelgate WHERE [Num] LIKE '" & Ktora & "' "
             Dim rstg0 As ADODB.Recordset
             rstg0 = New ADODB.Recordset
             rstg0.ActiveConnection = Ustawienia_cnn
@@ -180,7 +180,7 @@ Partial Public Class Konfiguracja
 
                 Dim cmdstg0_update As String
                 Dim rsud As ADODB.Recordset
-                cmdstg0_update = "SELECT * FROM hotelgate WHERE [Num] LIKE '" & Ktora & "%' "
+                cmdstg0_update = "SELECT * FROM hotelgate WHERE [Num] LIKE '" & Ktora & "' "
                 rsud = New ADODB.Recordset
                 rsud.ActiveConnection = Ustawienia_cnn
                 rsud.Open(cmdstg0, Ustawienia_cnn, 3, 3)

@@ -99,6 +99,7 @@ Partial Public Class Konfiguracja
         DB = New Recordset
         DB.ActiveConnection = DBP
         DB.Open("SELECT * FROM hotelgate ORDER BY Lp", DBP, 3, 3)
+        If Err.Number <> 0 Then MsgBox("Brak dostępu do bazy danych", MsgBoxStyle.Critical, "Zalvanix") : Exit Sub
         If Polecenie = "dodaj linie" Then
             ' Only the last controller can be deleted, so the count is the next free number.
             Dim Numer As String = CStr(DB.RecordCount)
@@ -184,6 +185,7 @@ Partial Public Class Konfiguracja
             DB = New Recordset
             DB.ActiveConnection = DBP
             DB.Open("SELECT * FROM hotelraport ORDER BY Lp", DBP, 3, 3)
+            If Err.Number <> 0 Then MsgBox("Brak dostępu do bazy danych", MsgBoxStyle.Critical, "Zalvanix") : Exit Sub
             Do Until DB.EOF
                 If "" & DB.Fields("Data").Value < Granica Then DB.Delete()
                 DB.MoveNext()

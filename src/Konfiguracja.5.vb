@@ -52,6 +52,8 @@ Partial Public Class Konfiguracja
         Dim Str_SQL As String
         ' The old socket must release local port 1007 before a new one can bind it.
         Client.Close()
+        ' Before the first exchange there is no socket to close; that is no failure.
+        Err.Clear()
         Client = New System.Net.Sockets.UdpClient(1007)
         Me.Refresh()
 
@@ -66,10 +68,12 @@ Partial Public Class Konfiguracja
         ' 192.168.0.100 by default) and port 1007, not to the address typed in KodIP. KodIP only
         ' supplies the new value carried in the frame.
         AdresBR = My.Settings.AdresProgramowania : PortBR = "1007"
-        Ktora = CType("0", Integer)
+        ' The frame carries controller 0; Ktora stays the controller selected in the grid, whose
+        ' row is written at the end.
+        Dim Ktora_ramki As Integer = CType("0", Integer)
         'sposób składania podany został na pierwszej stronie dotyczącej komend w sterownikach
         B1 = "EB" : B1A = "BB" : B4 = "03"
-        B4A = Dec_Hex(Ktora)
+        B4A = Dec_Hex(Ktora_ramki)
         B5 = "00" : B5A = "00"
         K1 = "00" : K2 = "00"
         Numer_a = "00"
@@ -162,6 +166,9 @@ Partial Public Class Konfiguracja
 
         'odblokowywujemy wysyłanie
         rec = New Net.IPEndPoint(System.Net.IPAddress.Parse(AdresBR), 1007)
+        ' A port that is no number, a bad address or a socket that could not be bound sends
+        ' nothing; the reply fields stay empty, so the caller reports the failure.
+        If Err.Number <> 0 Then Exit Sub
         trdReceiveThread = New System.Threading.Thread(AddressOf Receivedata)
         ' As a background thread it does not keep the process alive after the form closes.
         trdReceiveThread.IsBackground = True
@@ -174,7 +181,7 @@ Partial Public Class Konfiguracja
 
         'czekamy na odpowiedz 
         CzasStart = CInt(DateAndTime.Timer)
-        While (CzasStart + 2) > DateAndTime.Timer
+        While (CzasStart + 2) > DateAndTime.Timer And DateAndTime.Timer > CzasStart - 1
             Application.DoEvents()
             ' More than 24 characters means the full 25-byte reply is there to read.
             If Len(Przyszlo_LAN) > 24 Then
@@ -218,10 +225,13 @@ Partial Public Class Konfiguracja
             End If
         End While
         Tasma.Value = 0
+        ' The database takes the new address and port only when the controller confirmed them.
+        Dim Potwierdzenie As String = Od1A & Od2A & Od3A & Od4A & Od5A & Od6A & Od7A & Od8A & Od9A & Od10A & Od11A & Od12A & Od13A & Od14A & Od15A & Od16A
+        If Potwierdzenie <> "EBEE0102030405060708091011000000" And Potwierdzenie <> "EB0102030405C0A80064060708091011" Then Exit Sub
         Str_SQL = ""
-        ' Ktora is always 0 here, so the query selects rows whose Num starts with 0.
+        ' Ktora is 999 when no controller is selected, and then no row is written.
         If Ktora >= 0 And Ktora <= 250 Then
-            Str_SQL = "SELECT * FROM hotelgate WHERE [Num] LIKE '" & Ktora & "%' "
+            Str_SQL = "SELECT * FROM hotelgate WHERE [Num] LIKE '" & Ktora & "' "
         End If
 
         conWSW_1 = New ADODB.Connection
@@ -229,8 +239,7 @@ Partial Public Class Konfiguracja
         rsAutoNumer = New ADODB.Recordset
         rsAutoNumer.ActiveConnection = conWSW_1
         rsAutoNumer.Open(Str_SQL, conWSW_1, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
-        ' Only the first row of the result is written, and this runs whether or not the controller
-        ' confirmed the change.
+        ' Only the selected controller's row is written.
         rsAutoNumer.Fields("Adres").Value = CStr(KodIP.Text)
         rsAutoNumer.Fields("Port").Value = CStr(cboPort.Text)
         rsAutoNumer.Update()

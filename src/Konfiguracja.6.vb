@@ -108,7 +108,7 @@ Czekaj100:
 
 Czekaj101:
 
-        If (CzasStart + 2) > DateAndTime.Timer Then
+        If (CzasStart + 2) > DateAndTime.Timer And DateAndTime.Timer > CzasStart - 1 Then
             ' This keeps the form responsive while the loop polls Przyszlo_LAN.
             Application.DoEvents()
             ' A full reply is 25 bytes, and only the first one is checked for the EB header before

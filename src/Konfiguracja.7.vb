@@ -53,6 +53,7 @@ Partial Public Class Konfiguracja
         Od16A = ""
         Od17A = ""
         Od18A = ""
+        Od19A = "" : Od20A = "" : Od21A = "" : Od22A = "" : Od23A = "" : Od24A = "" : Od25A = ""
         Przyszlo_LAN = ""
         Dim thdUdpServer As Threading.Thread
         Dim remoteEP As ipEndPoint
@@ -124,17 +125,17 @@ Partial Public Class Konfiguracja
         remoteEP = New ipEndPoint(ipAddress.Parse(KodIP.Text), cboPort.Text)
         ' The receiver starts before the send so a fast reply is not missed. It takes one datagram
         ' and ends.
+        Przyszlo_LAN = ""
         thdUdpServer = New Threading.Thread(AddressOf Receivedata)
         thdUdpServer.IsBackground = True
         thdUdpServer.Start()
         FromBytes = System.Text.Encoding.Default.GetBytes(Dane_LAN)
         Client.Send(FromBytes, FromBytes.Length, remoteEP)
-        Przyszlo_LAN = ""
         ' Timer is a fractional second count, but CzasStart is Int32, so it is rounded. At 100.6
         ' it stores 101 and waits until 103 (2.4 s). At 100.4 it stores 100 and waits until 102
         ' (1.6 s).
         CzasStart = DateAndTime.Timer
-        Do While CzasStart + 2 > DateAndTime.Timer
+        Do While CzasStart + 2 > DateAndTime.Timer And DateAndTime.Timer > CzasStart - 1
             ' Keeps the form and progress bar painting while polling for the reply.
             Application.DoEvents()
             ' A full reply is 25 characters. Asc looks only at the first character, so the header

@@ -26,12 +26,13 @@ Partial Public Class Konfiguracja
         Tasma.Maximum = 4
         Tasma.Value = "0"
 ET02:
-        ' Only fields 1 to 18 are cleared here. Fields 19 to 25 keep the previous attempt's values
-        ' until a new reply overwrites them.
+        ' Only numeric fields 1 to 18 are cleared here; the text fields are all cleared, so no
+        ' reply bytes of an earlier attempt or call are compared with the checksum.
         Od1 = 0 : Od2 = 0 : Od3 = 0 : Od4 = 0 : Od5 = 0 : Od6 = 0 : Od7 = 0 : Od8 = 0 : Od9 = 0 : Od10 = 0
         Od11 = 0 : Od12 = 0 : Od13 = 0 : Od14 = 0 : Od15 = 0 : Od16 = 0 : Od17 = 0 : Od18 = 0
         Od1A = "" : Od2A = "" : Od3A = "" : Od4A = "" : Od5A = "" : Od6A = "" : Od7A = "" : Od8A = "" : Od9A = "" : Od10A = ""
         Od11A = "" : Od12A = "" : Od13A = "" : Od14A = "" : Od15A = "" : Od16A = "" : Od17A = "" : Od18A = ""
+        Od19A = "" : Od20A = "" : Od21A = "" : Od22A = "" : Od23A = "" : Od24A = "" : Od25A = ""
         Przyszlo_LAN = ""
         Dim ThrReceive As Threading.Thread
         Dim endPoint As System.Net.IPEndPoint
@@ -63,16 +64,16 @@ ET02:
         endPoint = New System.Net.IPEndPoint(System.Net.IPAddress.Parse(AdresBR), CInt(cboPort.Text))
         ' The listener starts before the send so an early reply can be caught. Przyszlo_LAN is
         ' filled outside this method.
+        Przyszlo_LAN = ""
         ThrReceive = New Threading.Thread(AddressOf Receivedata)
         ThrReceive.IsBackground = True
         ThrReceive.Start()
         DaneSend = System.Text.Encoding.Default.GetBytes(Nap)
         Client.Send(DaneSend, DaneSend.Length, endPoint)
-        Przyszlo_LAN = ""
         ' Timer counts seconds since midnight. Storing it in an Integer rounds it, so the wait
         ' lasts roughly 1.5 to 2.5 seconds.
         CzasStart = DateAndTime.Timer
-        While CzasStart + 2 > DateAndTime.Timer
+        While CzasStart + 2 > DateAndTime.Timer And DateAndTime.Timer > CzasStart - 1
             Application.DoEvents()
             ' A reply needs at least 25 bytes and must start with EB AB CD. Anything else is
             ' ignored until the time runs out.

@@ -39,11 +39,18 @@ Public Class KonfiguracjaTesty
         Return okno.Kontrolery.Rows.Cast(Of DataGridViewRow)().Select(Function(w) CStr(w.Cells(0).Value & " " & w.Cells(1).Value)).ToArray()
     End Function
 
+    Private Uruchomiony As Process
+
+    ' The stand-in stops answering: it is paused (and killed with the others by NowyKatalog).
+    Private Sub Wstrzymaj()
+        Process.Start("kill", "-STOP " & Uruchomiony.Id).WaitForExit()
+    End Sub
+
     ' A controller at a stand-in of the given model, added and selected in a new form.
     Private Function Wybrany(ByVal model As String) As Hotel_M.Konfiguracja
         NowyKatalog()
         PierwszeUruchomienie()
-        Sterownik("127.0.0.2", "1007", model)
+        Uruchomiony = Sterownik("127.0.0.2", "1007", model)
         Dim okno = Otworz()
         Dodaj(okno, "Parter", "127.0.0.2", "1007")
         Wybierz(okno, 0)
@@ -69,6 +76,19 @@ Public Class KonfiguracjaTesty
         Assert.Equal("DS-2440", okno.Kontrolery.Rows(0).Cells("Urzadzenie").Value)
         Assert.Equal(Format(Date.Now, "yyyy-MM-dd"), okno.Kontrolery.Rows(0).Cells("Data").Value)
         Assert.Equal("E4", Pole("hotelgate", "Typ"))
+        ' Line 1 is loaded as itself, not as line 10 that comes first in the table.
+        Dim baza As New ADODB.Connection
+        baza.Open(Hotel_M.Zmienne_publiczne.string_bazy)
+        baza.Execute("INSERT INTO hotelgate (Num, Nazwa, Adres, Port) VALUES ('10', 'Dziesiaty', '127.0.0.2', '1007')")
+        baza.Execute("INSERT INTO hotelgate (Num, Nazwa, Adres, Port) VALUES ('1', 'Pierwszy', '127.0.0.2', '1007')")
+        baza.Close()
+        Wywolaj(okno, "Wpisz_nazwy_kontrolerow")
+        Wybierz(okno, 2)
+        Assert.Equal("Pierwszy", okno.Nazwa_urzadzenia.Text)
+        ' A controller that does not answer: the event memory is not reported cleared.
+        Wstrzymaj()
+        okno.DS2440_kasowanie_zdarzen.PerformClick()
+        Assert.Equal("Polecenie nie zostało wykonane", Komunikaty.Last())
     End Sub
 
     <Fact>
@@ -88,6 +108,13 @@ Public Class KonfiguracjaTesty
         Assert.False(okno.DS2400HTem0.Checked)
         Assert.Equal({"Pokoj 12", "65", "14"}, {Pole("hotelgate", "Ln1"), Pole("hotelgate", "Rodzaj"), Pole("hotelgate", "Doba_OD")})
         Assert.Equal(DBNull.Value, Pole("rezerwacje", "G00012"))
+        ' The same parameters again to a controller that no longer answers: the last reply does
+        ' not count.
+        okno.Klawisz_Zapisz.PerformClick()
+        Assert.Equal("Polecenie zostało wykonane", Komunikaty.Last())
+        Wstrzymaj()
+        okno.Klawisz_Zapisz.PerformClick()
+        Assert.Equal("Parametry nie zostały wpisane do sterownika", Komunikaty.Last())
     End Sub
 
     <Fact>
@@ -128,6 +155,18 @@ Public Class KonfiguracjaTesty
         Dodaj(okno, "Nowy", "127.0.0.4", "1007")
         Wybierz(okno, 0)
         Assert.True(okno.Frame2400H.Visible)
+        ' The new address goes to the selected controller's row, and only when the controller
+        ' confirms it (at 127.0.0.6 it no longer answers at 127.0.0.4).
+        Dodaj(okno, "Drugi", "127.0.0.4", "1007")
+        Wybierz(okno, 1)
+        Hotel_M.My.MySettings.Default("AdresProgramowania") = "127.0.0.4"
+        okno.KodIP.Text = "127.0.0.6"
+        okno.Klawisz_Zmien_IP.PerformClick()
+        Assert.Equal({"127.0.0.4", "127.0.0.6"}, {Pole("hotelgate", "Adres", 0), Pole("hotelgate", "Adres", 1)})
+        okno.KodIP.Text = "127.0.0.7"
+        okno.Klawisz_Zmien_IP.PerformClick()
+        Assert.Equal("Adres IP nie został wpisany do sterownika", Komunikaty.Last())
+        Assert.Equal("127.0.0.6", Pole("hotelgate", "Adres", 1))
     End Sub
 
     <Fact>
@@ -144,6 +183,16 @@ Public Class KonfiguracjaTesty
         okno.DS2400H_kasowanie_kart.PerformClick()
         Assert.Equal("Pamięć kart została skasowana", Komunikaty.Last())
         Assert.Equal("00000000", Pole("hotel", "L0"))
+        ' With a controller that does not answer both clears fail, and the cards keep their rights.
+        baza.Open(Hotel_M.Zmienne_publiczne.string_bazy)
+        baza.Execute("UPDATE hotel SET L0 = '03'")
+        baza.Close()
+        Wstrzymaj()
+        okno.DS2400H_kasowanie_kart.PerformClick()
+        Assert.Equal("Polecenie nie zostało wykonane", Komunikaty.Last())
+        Assert.Equal("03", Pole("hotel", "L0"))
+        okno.DS2400H_kasowanie_zdarzen.PerformClick()
+        Assert.Equal("Polecenie nie zostało wykonane", Komunikaty.Last())
     End Sub
 
     <Fact>
@@ -165,6 +214,11 @@ Public Class KonfiguracjaTesty
         okno.Klawisz_Kopia_bazy.PerformClick()
         Assert.Equal("Dane zostały skopiowane", Komunikaty.Last())
         Assert.Equal(File.ReadAllBytes("C:/Zalvanix/hotelm.mdb"), File.ReadAllBytes(kopia))
+        ' Without the database file nothing is copied, and the user is told so.
+        File.Move("C:/Zalvanix/hotelm.mdb", "hotelm.mdb")
+        Plik = Path.GetFullPath("kopia2.mdb")
+        okno.Klawisz_Kopia_bazy.PerformClick()
+        Assert.Equal("Dane nie zostały skopiowane", Komunikaty.Last())
     End Sub
 
     <Fact>
