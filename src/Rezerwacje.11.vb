@@ -190,6 +190,7 @@ Partial Public Class Rezerwacje
             ' reply.
             Przyszlo_LAN = ""
 
+            Err.Clear()
             Dim ipEndPoint As New IPEndPoint(IPAddress.Parse(texIP.Text), CInt(texPort.Text))
 
             Dim myThread As New Thread(AddressOf Receivedata)
@@ -197,6 +198,7 @@ Partial Public Class Rezerwacje
             myThread.Start()
 
             Client.Send(sendBytes, sendBytes.Length, ipEndPoint)
+            If Err.Number <> 0 Then MsgBox("polecenie nie zostało wykonane", MsgBoxStyle.Critical, "Zalvanix") : Exit Sub
 
             ' Timer counts seconds since midnight, so this waits about 3 seconds. DoEvents keeps
             ' the form responsive while it waits.
@@ -281,7 +283,7 @@ Partial Public Class Rezerwacje
             End If
 
             If licznik = 0 Then
-                Exit Do
+                MsgBox("polecenie nie zostało wykonane", MsgBoxStyle.Critical, "Zalvanix") : Exit Sub
             End If
 
             licznik = licznik - 1

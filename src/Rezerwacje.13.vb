@@ -11,8 +11,8 @@ Partial Public Class Rezerwacje
 
 
     Private Sub Klawisz_rezerwacje_zapisz_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Klawisz_rezerwacje_zapisz.Click
-        ' Any failing statement is skipped and the next one runs, so a bad date or missing column
-        ' gives no message and the later steps still execute.
+        ' Any failing statement is skipped and the next one runs; a bad date or day count, or a
+        ' stay that cannot be written in full, is reported.
         On Error Resume Next
 
         If Len(Rezerwacja_ilosc_dni.Text) = 0 Then
@@ -22,9 +22,11 @@ Partial Public Class Rezerwacje
         Dim Data1 As Date = Rezerwacja_OD.Text   'DO
 
         Dim Data_dalej As Date = Rezerwacja_OD.Text
+        If Err.Number <> 0 Then MsgBox("proszę wskazać pierwszy dzień rezerwacji", MsgBoxStyle.Critical, "Zalvanix") : Exit Sub
 
         ' The end date is start plus the day count, so 3 days from the 10th gives the 13th.
         Data1 = Data_dalej.AddDays(Rezerwacja_ilosc_dni.Text)
+        If Err.Number <> 0 Then MsgBox("nie została podana ilość dni", MsgBoxStyle.Critical, "Zalvanix") : Exit Sub
         ' Adding 100 and keeping the last two digits zero-pads month and day, e.g. month 3 gives
         ' "103", then "03", so the text always has the yyyy-MM-dd form.
         Rezerwacja_DO.Text = Data1.Year & "-" & Mid(CStr(Data1.Month + 100), 2, 2) & "-" & Mid(CStr(Data1.Day + 100), 2, 2)
@@ -85,6 +87,9 @@ Partial Public Class Rezerwacje
             Dane.Fields("G" & Dec_Hex(texKtora.Text) & texGS.Text & texLozko.Text).Value = CStr(n)
             Dane.Update()
         Next
+        ' A stay that runs past the calendar's last day, or a database that failed, ends past the
+        ' last record.
+        If Dane.EOF Then MsgBox("rezerwacja nie została zapisana w całości", MsgBoxStyle.Critical, "Zalvanix")
 
         Dane.Close()
         PolaczenieIN.Close()
@@ -119,6 +124,7 @@ Partial Public Class Rezerwacje
         Dim DaneIN As New ADODB.Recordset
         DaneIN.ActiveConnection = PolaczenieIN
         DaneIN.Open(SqlStringIN, PolaczenieIN, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
+        If Err.Number <> 0 Then MsgBox("Brak dostępu do bazy danych", MsgBoxStyle.Critical, "Zalvanix") : Exit Sub
 
         ' The guest row is removed only when exactly one row matches. With zero or several matches
         ' goscie is left alone, but the days below are still cleared.

@@ -216,7 +216,8 @@ SPRAWDZENIE_CRC_temper:
 
             If Liczba = 0 Then
                 'PRZEKROCZONO CZAS ZA KTÓRY STACJA MA ODESŁAĆ KOMPLET 25 BAJTÓW
-                GoTo RĘCZNY_ALARM_temp
+                Tasma.Value = 0 : MsgBox("błąd - proszę powtórzyć", MsgBoxStyle.Critical, "Zalvanix") : txtTemperatura.Text = "błąd - proszę powtórzyć"
+                GoTo KONIEC_temper
             Else
                 Liczba = Liczba - 1
                 ' The bar moves one step per retry. For example, Liczba 3 gives 1 and Liczba 0
@@ -232,9 +233,8 @@ SPRAWDZENIE_CRC_temper:
 
 RĘCZNY_ALARM_temp:
 
-        ' This point is reached both after a good CRC and when the retries run out. On that second
-        ' path the reply fields may be empty, and then none of the four cases below shows
-        ' anything.
+        ' This point is reached only after a good CRC; when the retries run out, the error is
+        ' shown above instead.
         Tasma.Value = 0
         ' Byte 6 gives the window state ("33" open, "00" closed) and byte 11 gives regulation
         ' ("AA" on, "EE" off). Byte 5 is shown as its hex text, without conversion. Any other

@@ -84,6 +84,7 @@ Partial Public Class Rezerwacje
             ' The buffer is cleared before the receive thread starts and before the send, so only
             ' data arriving after this point is examined.
             Przyszlo_LAN = ""
+            Err.Clear()
             Dim pZALVANIX As New IPEndPoint(IPAddress.Parse(tempIP.Text), CInt(tempPort.Text))
 
             ' A new background thread is started on each attempt, before Send, so that receiving
@@ -94,6 +95,7 @@ Partial Public Class Rezerwacje
 
             dane1 = System.Text.Encoding.Default.GetBytes(ramka)
             Client.Send(dane1, dane1.Length, pZALVANIX)
+            If Err.Number <> 0 Then Exit Do
 
             CzasStart = DateAndTime.Timer
             ' DateAndTime.Timer counts seconds, so each attempt waits about 2 s. DoEvents keeps
@@ -187,6 +189,8 @@ Partial Public Class Rezerwacje
         Loop
 
         Tasma.Value = 0
+        ' No valid reply after the attempts, or a failed send, is an error, not a room state.
+        If Od24A + Od25A <> Dec_Hex(CRC_H) & Dec_Hex(CRC_L) Then MsgBox("błąd - proszę powtórzyć", MsgBoxStyle.Critical, "Zalvanix") : txtTemperatura.Text = "błąd - proszę powtórzyć" : Exit Sub
 
         If Od7A = "55" Then
             If Od11A = "AA" Then

@@ -48,6 +48,7 @@ Partial Public Class Rezerwacje
         rs = New ADODB.Recordset
         rs.ActiveConnection = cn
         rs.Open(strSQL, cn, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
+        If Err.Number <> 0 Then MsgBox("Brak dostępu do bazy danych", MsgBoxStyle.Critical, "Zalvanix") : Exit Sub
 
 
         Dim i_wier As Integer = 0

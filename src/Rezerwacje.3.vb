@@ -7,8 +7,8 @@ Partial Public Class Rezerwacje
 
     Private Sub Wpisywanie_tabeli_wolny()
         Tabela_wolny.Rows.Clear()
-        ' Any failure from here on is skipped rather than raised, so a missing database or field
-        ' leaves the grid partly filled or empty instead of stopping the form.
+        ' Any failure from here on is skipped rather than raised, so a missing field leaves the
+        ' grid partly filled instead of stopping the form; a missing database is reported.
         On Error Resume Next
         Dim polaczenie As New ADODB.Connection
         polaczenie.Open(Zmienne_publiczne.string_bazy)
@@ -19,6 +19,7 @@ Partial Public Class Rezerwacje
         rekordy = New ADODB.Recordset
         rekordy.ActiveConnection = polaczenie
         rekordy.Open(zapytanie, polaczenie, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
+        If Err.Number <> 0 Then MsgBox("Brak dostępu do bazy danych", MsgBoxStyle.Critical, "Zalvanix") : Exit Sub
         Do While Not rekordy.EOF
             ' Prefixing "a" makes a Null field and an empty one compare alike: both give "a", and
             ' type E1 gives "aE1".

@@ -10,8 +10,8 @@ Partial Public Class Rezerwacje
 
         Tabela_PIN.Rows.Clear()
 
-        ' Any error skips only the failing statement, so a failed connection or a missing field
-        ' can leave the grid empty or partly filled with no message.
+        ' Any error skips only the failing statement, so a missing field can leave the grid partly
+        ' filled with no message; a failed connection is reported.
         On Error Resume Next
         Dim rs As ADODB.Recordset
         Dim cn As ADODB.Connection
@@ -26,6 +26,7 @@ Partial Public Class Rezerwacje
         rs = New ADODB.Recordset()
         rs.ActiveConnection = cn
         rs.Open(sSQL, cn, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
+        If Err.Number <> 0 Then MsgBox("Brak dostępu do bazy danych", MsgBoxStyle.Critical, "Zalvanix") : Exit Sub
 
         Do Until rs.EOF
             ' Prefixing "a" makes a null field and an empty string both compare equal to "a", so a
@@ -76,6 +77,7 @@ Partial Public Class Rezerwacje
         rs = New ADODB.Recordset()
         rs.ActiveConnection = cn
         rs.Open(sSQL, cn, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
+        If Err.Number <> 0 Then MsgBox("Brak dostępu do bazy danych", MsgBoxStyle.Critical, "Zalvanix") : Exit Sub
 
         Do Until rs.EOF
             ' Six values by position; the click handler reads these cells back by column name, so

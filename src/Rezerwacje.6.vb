@@ -345,6 +345,7 @@ NIE_bylo_ODP_:
         rs_ = New Recordset
         rs_.ActiveConnection = CN_
         rs_.Open(SQL_, CN_, CursorTypeEnum.adOpenStatic, LockTypeEnum.adLockOptimistic)
+        If rs_.State = 0 Or rs_.EOF Then MsgBox("Brak dostępu do bazy danych", MsgBoxStyle.Critical, "Zalvanix") : Exit Sub
 
         ' Each group has its own column, Lpin0 to Lpin7, which matches the bit chosen for GS.
         If stalyGS.Text = "00" Then

@@ -4,8 +4,8 @@ Partial Public Class Rezerwacje
 
 
     Private Sub Klawisz_PIN_staly_sprawdz_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Klawisz_PIN_staly_sprawdz.Click
-        ' A failing statement, such as an unparsable IP or port, is skipped rather than stopping
-        ' the check.
+        ' A failing statement is skipped rather than stopping the check; an unparsable IP or port,
+        ' a failed send or no valid reply is reported as a failure, not as a verdict on the PIN.
         On Error Resume Next
         Dim ClientRec As Net.IPEndPoint
         Dim T As System.Threading.Thread
@@ -138,6 +138,7 @@ Partial Public Class Rezerwacje
         ' bytes.
         Dim GG As String = Chr(Hex_Dec(Wy1)) & Chr(Hex_Dec(Wy2)) & Chr(Hex_Dec(Wy3)) & Chr(Hex_Dec(Wy4)) & Chr(Hex_Dec(Wy5)) & Chr(Hex_Dec(Wy6)) & Chr(Hex_Dec(Wy7)) & Chr(Hex_Dec(Wy8)) & Chr(Hex_Dec(Wy9)) & Chr(Hex_Dec(Wy10)) & Chr(Hex_Dec(Wy11)) & Chr(Hex_Dec(Wy12)) & Chr(Hex_Dec(Wy13)) & Chr(Hex_Dec(Wy14)) & Chr(Hex_Dec(Wy15)) & Chr(Hex_Dec(Wy16)) & Chr(Hex_Dec(Wy17)) & Chr(Hex_Dec(Wy18)) & Chr(Hex_Dec(Wy19)) & Chr(Hex_Dec(Wy20)) & Chr(Hex_Dec(Wy21)) & Chr(Hex_Dec(Wy22)) & Chr(Hex_Dec(Wy23)) & Chr(Hex_Dec(Wy24)) & Chr(Hex_Dec(Wy25))
         Przyszlo_LAN = ""
+        Err.Clear()
         ClientRec = New Net.IPEndPoint(Net.IPAddress.Parse(stalyIP.Text) _
                                                , CInt(stalyPort.Text))
         T = New System.Threading.Thread(AddressOf Receivedata)
@@ -145,6 +146,7 @@ Partial Public Class Rezerwacje
         T.Start()
         SendB = System.Text.Encoding.Default.GetBytes(GG)
         Client.Send(SendB, SendB.Length, ClientRec)
+        If Err.Number <> 0 Then MsgBox("polecenie nie zostało wykonane", MsgBoxStyle.Critical, "Zalvanix") : Exit Sub
         ' Timer counts seconds since midnight and CzasStart is Int32, so the start is rounded. The
         ' wait is about three seconds, give or take half a second.
         CzasStart = DateAndTime.Timer
@@ -217,11 +219,11 @@ Partial Public Class Rezerwacje
         End While
         Me.Refresh()
         ' A matching checksum goes straight to the PIN check. On a mismatch with W still 1, it
-        ' waits 500 ms and resends from label 1. With W at 0, it falls through and the PIN check
-        ' runs on whatever fields are held.
+        ' waits 500 ms and resends from label 1. With W at 0, the check has failed.
         If Od24A & Od25A = (Dec_Hex(CRC_H) & Dec_Hex(CRC_L)) Then
         Else
             If W = 0 Then
+                MsgBox("polecenie nie zostało wykonane", MsgBoxStyle.Critical, "Zalvanix") : Exit Sub
             Else
                 W -= 1
                 Sleep(500)

@@ -62,27 +62,8 @@ Partial Public Class Rezerwacje
             Klawisz_rezerwacje_zapisz.Enabled = True
 
             'wpisanie Rezerwacja_Kod_PIN
-            If Mid(100 + TimeOfDay.Second, 3, 1) = "0" Then
-                Rezerwacja_Kod_PIN.Text = Mid(100 + TimeOfDay.Hour, 2, 2) & Mid(100 + TimeOfDay.Minute, 2, 2)
-            ElseIf Mid(100 + TimeOfDay.Second, 3, 1) = "1" Then
-                Rezerwacja_Kod_PIN.Text = Mid(110 + TimeOfDay.Hour, 2, 2) & Mid(101 + TimeOfDay.Minute, 2, 2)
-            ElseIf Mid(100 + TimeOfDay.Second, 3, 1) = "2" Then
-                Rezerwacja_Kod_PIN.Text = Mid(120 + TimeOfDay.Hour, 2, 2) & Mid(102 + TimeOfDay.Minute, 2, 2)
-            ElseIf Mid(100 + TimeOfDay.Second, 3, 1) = "3" Then
-                Rezerwacja_Kod_PIN.Text = Mid(130 + TimeOfDay.Hour, 2, 2) & Mid(103 + TimeOfDay.Minute, 2, 2)
-            ElseIf Mid(100 + TimeOfDay.Second, 3, 1) = "4" Then
-                Rezerwacja_Kod_PIN.Text = Mid(140 + TimeOfDay.Hour, 2, 2) & Mid(104 + TimeOfDay.Minute, 2, 2)
-            ElseIf Mid(100 + TimeOfDay.Second, 3, 1) = "5" Then
-                Rezerwacja_Kod_PIN.Text = Mid(150 + TimeOfDay.Hour, 2, 2) & Mid(105 + TimeOfDay.Minute, 2, 2)
-            ElseIf Mid(100 + TimeOfDay.Second, 3, 1) = "6" Then
-                Rezerwacja_Kod_PIN.Text = Mid(160 + TimeOfDay.Hour, 2, 2) & Mid(106 + TimeOfDay.Minute, 2, 2)
-            ElseIf Mid(100 + TimeOfDay.Second, 3, 1) = "7" Then
-                Rezerwacja_Kod_PIN.Text = Mid(170 + TimeOfDay.Hour, 2, 2) & Mid(107 + TimeOfDay.Minute, 2, 2)
-            ElseIf Mid(100 + TimeOfDay.Second, 3, 1) = "8" Then
-                Rezerwacja_Kod_PIN.Text = Mid(180 + TimeOfDay.Hour, 2, 2) & Mid(108 + TimeOfDay.Minute, 2, 2)
-            ElseIf Mid(100 + TimeOfDay.Second, 3, 1) = "9" Then
-                Rezerwacja_Kod_PIN.Text = Mid(190 + TimeOfDay.Hour, 2, 2) & Mid(109 + TimeOfDay.Minute, 2, 2)
-            End If
+            Dim los(3) As Byte : System.Security.Cryptography.RandomNumberGenerator.Create().GetBytes(los)
+            Rezerwacja_Kod_PIN.Text = Mid(10000 + BitConverter.ToUInt32(los, 0) Mod 10000, 2, 4)
 
             Do
                 If Len(Rezerwacja_Kod_PIN.Text) = 4 Then
@@ -113,11 +94,12 @@ Partial Public Class Rezerwacje
                 MyRecordset = New Recordset
                 MyRecordset.ActiveConnection = MyConnection
                 MyRecordset.Open(strSQL, MyConnection, CursorTypeEnum.adOpenStatic, LockTypeEnum.adLockOptimistic)
+                If MyRecordset.State = 0 Then MsgBox("Brak dostępu do bazy danych", MsgBoxStyle.Critical, "Zalvanix") : Exit Sub
 
                 Do While Not MyRecordset.EOF
 
 
-                    If "x" & MyRecordset.Fields("Numer").Value <> "x" And (Len(Rezerwacja_Kod_PIN.Text) = 4) And MyRecordset.Fields("Numer").Value = Rezerwacja_Kod_PIN.Text Then
+                    If "x" & MyRecordset.Fields("Numer").Value <> "x" AndAlso (Len(Rezerwacja_Kod_PIN.Text) = 4) AndAlso MyRecordset.Fields("Numer").Value = Rezerwacja_Kod_PIN.Text Then
                         powtorzony = "tak"
                         Exit Do
                     End If
@@ -236,6 +218,7 @@ Partial Public Class Rezerwacje
         MyRecordset2 = New Recordset
         MyRecordset2.ActiveConnection = MyConnection2
         MyRecordset2.Open(strSQL2, MyConnection2, CursorTypeEnum.adOpenStatic, LockTypeEnum.adLockOptimistic)
+        If MyRecordset2.State = 0 Then MsgBox("Brak dostępu do bazy danych", MsgBoxStyle.Critical, "Zalvanix") : Exit Sub
 
 
         R_nazwisko.Text = MyRecordset2.Fields("Nazwisko").Value

@@ -68,6 +68,16 @@ Public Class RezerwacjeTesty
         Klik(okno, okno.Tabela_rezerwacje, dzien, kolumna)
     End Sub
 
+    ' The database moved away, so the program cannot reach it, or back.
+    Private Shared Sub Baza(ByVal jest As Boolean)
+        If jest Then IO.File.Move("C:/Zalvanix/hotelm.bez", "C:/Zalvanix/hotelm.mdb") Else IO.File.Move("C:/Zalvanix/hotelm.mdb", "C:/Zalvanix/hotelm.bez")
+    End Sub
+
+    ' The stand-in stopped: it keeps its address but answers nothing.
+    Private Shared Sub Wstrzymaj(ByVal sterownik As Process)
+        Process.Start("kill", "-STOP " & sterownik.Id).WaitForExit()
+    End Sub
+
     Private Shared Function Dzien(ByVal dni As Integer) As String
         Return Format(Date.Today.AddDays(dni), "yyyy-MM-dd")
     End Function
@@ -99,6 +109,12 @@ Public Class RezerwacjeTesty
         okno.Rezerwacje_data_tabeli_start.Value = Date.Today.AddDays(30)
         Klik(okno, okno.Tabela_PIN, 0)
         Assert.Equal(Enumerable.Range(30, 20).Select(Function(n) Dzien(n)), Kolumna(okno.Tabela_rezerwacje, 0))
+        ' Without the database the calendar and the three grids say so, instead of staying empty.
+        Baza(False)
+        Komunikaty.Clear()
+        Klik(okno, okno.Tabela_PIN, 0)
+        Wywolaj(okno, "Timer_otwieranie_formy_Tick", Nothing, EventArgs.Empty)
+        Assert.Equal(Enumerable.Repeat("Brak dostępu do bazy danych", 4), Komunikaty)
     End Sub
 
     ' On controller 1, whose stay hours (14 to 10) differ from controller 0's.
@@ -106,8 +122,20 @@ Public Class RezerwacjeTesty
     Public Sub R4_R5_R6_RezerwacjaGoscia()
         Dim okno = Otworz(True)
         Klik(okno, okno.Tabela_PIN, 2)
+        ' Without the database a free day says so, instead of offering an unchecked PIN.
+        Baza(False)
+        Komunikaty.Clear()
         Klik(okno, okno.Tabela_rezerwacje, 2, 3)
-        Dim pin As String = okno.Rezerwacja_Kod_PIN.Text
+        Assert.Equal({"Brak dostępu do bazy danych"}, Komunikaty)
+        Baza(True)
+        ' Clicks within the same second give different PINs: the PIN does not come from the clock.
+        Dim piny As New List(Of String)
+        For n As Integer = 1 To 3
+            Klik(okno, okno.Tabela_rezerwacje, 2, 3)
+            piny.Add(okno.Rezerwacja_Kod_PIN.Text)
+        Next
+        Assert.True(piny.Distinct().Count() > 1)
+        Dim pin As String = piny.Last()
         Assert.Matches("^[0-9]{4}$", pin)
         okno.Rezerwacja_ilosc_dni.Text = "2"
         okno.R_nazwisko.Text = "Nowak"
@@ -118,9 +146,25 @@ Public Class RezerwacjeTesty
         Klik(okno, okno.Tabela_PIN, 2)
         Klik(okno, okno.Tabela_rezerwacje, 2, 3)
         Assert.Equal({pin, "Nowak", Dzien(4), "14", "10"}, {okno.Rezerwacja_Kod_PIN.Text, okno.R_nazwisko.Text, okno.Rezerwacja_DO.Text, okno.txtDobaOD.Text, okno.txtDobaDO.Text})
+        ' Without the database the booking is neither deleted nor cleared from the form, nor opened.
+        Baza(False)
+        okno.Klawisz_rezerwacje_usun.PerformClick()
+        Assert.Equal({"Brak dostępu do bazy danych", pin}, {Komunikaty.Last(), okno.Rezerwacja_Kod_PIN.Text})
+        Komunikaty.Clear()
+        Klik(okno, okno.Tabela_rezerwacje, 2, 3)
+        Assert.Equal({"Brak dostępu do bazy danych"}, Komunikaty)
+        Baza(True)
+        Klik(okno, okno.Tabela_rezerwacje, 2, 3)
         okno.Klawisz_rezerwacje_usun.PerformClick()
         Assert.Equal({"", "", ""}, Kolumna(okno.Tabela_rezerwacje, 3).Skip(1).Take(3))
         Assert.Equal(0, Wiersze("goscie"))
+        ' No first day is chosen now: a day count alone saves nothing.
+        okno.Rezerwacja_ilosc_dni.Text = "2"
+        okno.Klawisz_rezerwacje_zapisz.PerformClick()
+        Assert.Equal({"proszę wskazać pierwszy dzień rezerwacji", "0"}, {Komunikaty.Last(), CStr(Wiersze("goscie"))})
+        ' A stay past the calendar's last day is reported.
+        Rezerwuj(okno, 2, New Date(Date.Today.Year + 1, 12, 31), 0, 3, "3")
+        Assert.Contains("rezerwacja nie została zapisana w całości", Komunikaty)
     End Sub
 
     <Fact>
@@ -139,6 +183,15 @@ Public Class RezerwacjeTesty
         Assert.Equal("polecenie wykonane", Komunikaty.Last())
         okno.Klawisz_sprawdz_PIN.PerformClick()
         Assert.Equal("PIN nie jest wpisany do pamięci dla tego przejścia", Komunikaty.Last())
+        ' A wrong address, or a controller that does not answer, is a failure, not a PIN not stored.
+        okno.texIP.Text = "127.0.0.x"
+        okno.Klawisz_sprawdz_PIN.PerformClick()
+        Assert.Equal("polecenie nie zostało wykonane", Komunikaty.Last())
+        okno.texIP.Text = "127.0.0.5"
+        Wstrzymaj(Parter)
+        Komunikaty.Clear()
+        okno.Klawisz_sprawdz_PIN.PerformClick()
+        Assert.Equal({"polecenie nie zostało wykonane"}, Komunikaty)
     End Sub
 
     <Fact>
@@ -155,12 +208,22 @@ Public Class RezerwacjeTesty
         okno.txtPIN_do_wpisania.Text = "12a4"
         okno.Klawisz_PIN_staly_wpisz.PerformClick()
         Assert.Equal("nieprawidłowy znak w kodzie PIN", Komunikaty.Last())
+        ' Stored in the controller but not in the database: said so, and the list is not reloaded.
         okno.txtPIN_do_wpisania.Text = "1234"
+        Baza(False)
+        okno.Klawisz_PIN_staly_wpisz.PerformClick()
+        Baza(True)
+        Assert.Equal({"PIN został wpisany", "Brak dostępu do bazy danych", "1234"}, {Komunikaty(Komunikaty.Count - 2), Komunikaty.Last(), okno.txtPIN_do_wpisania.Text})
         okno.Klawisz_PIN_staly_wpisz.PerformClick()
         Assert.Equal({"PIN został wpisany", "1234"}, {Komunikaty.Last(), KonfiguracjaTesty.Pole("hotelgate", "Lpin3")})
         Klik(okno, okno.Tabela_PIN_staly, 1)
         okno.Klawisz_PIN_staly_sprawdz.PerformClick()
         Assert.Equal("PIN otwiera przejście", Komunikaty.Last())
+        ' A wrong address is a failure, not a PIN that does not open.
+        okno.stalyIP.Text = "127.0.0.x"
+        okno.Klawisz_PIN_staly_sprawdz.PerformClick()
+        Assert.Equal("polecenie nie zostało wykonane", Komunikaty.Last())
+        okno.stalyIP.Text = "127.0.0.5"
         okno.Klawisz_PIN_staly_usun.PerformClick()
         Assert.Equal({"polecenie wykonane", ""}, {Komunikaty.Last(), KonfiguracjaTesty.Pole("hotelgate", "Lpin3")})
     End Sub
@@ -184,6 +247,15 @@ Public Class RezerwacjeTesty
         Assert.Equal("polecenie wykonane", Komunikaty.Last())
         okno.Klawisz_sprawdz_wolny.PerformClick()
         Assert.Equal("funkcja nie jest włączona dla tego pokoju", Komunikaty.Last())
+        ' A wrong address, or a controller that does not answer, is an error, not a room state.
+        okno.tempIP.Text = "127.0.0.x"
+        okno.Klawisz_sprawdz_wolny.PerformClick()
+        Assert.Equal("błąd - proszę powtórzyć", Komunikaty.Last())
+        okno.tempIP.Text = "127.0.0.5"
+        Wstrzymaj(Parter)
+        Komunikaty.Clear()
+        okno.Klawisz_temperatura.PerformClick()
+        Assert.Equal({"błąd - proszę powtórzyć"}, Komunikaty)
     End Sub
 
     <Fact>
