@@ -31,11 +31,6 @@ Public Class KartyTesty
         konf.Close()
     End Function
 
-    ' The database file out of reach (True) or back (False).
-    Private Sub BazaNiedostepna(ByVal niedostepna As Boolean)
-        If niedostepna Then IO.File.Move("C:/Zalvanix/hotelm.mdb", "C:/Zalvanix/hotelm.bak") Else IO.File.Move("C:/Zalvanix/hotelm.bak", "C:/Zalvanix/hotelm.mdb")
-    End Sub
-
     Private Sub Wybierz(ByVal okno As Hotel_M.Karty, ByVal karta As Integer, ByVal przejscie As Integer)
         okno.Tabela_Karty.CurrentCell = okno.Tabela_Karty.Rows(karta).Cells(0)
         Wywolaj(okno, "Tabela_Karty_Click", Nothing, EventArgs.Empty)
@@ -80,10 +75,10 @@ Public Class KartyTesty
         Komunikaty.Clear()
         okno.edycjaNumerKarty.Text = "12AB56CD"
         okno.Klawisz_Zapisz.PerformClick()
-        BazaNiedostepna(True)
+        Baza(False)
         okno.edycjaNumerKarty.Text = "55AA55AA"
         okno.Klawisz_Zapisz.PerformClick()
-        BazaNiedostepna(False)
+        Baza(True)
         Assert.Equal({"W wykazie jest już karta - brelok o takim numerze", "Brak dostępu do bazy danych"}, Komunikaty)
         Assert.Equal("55AA55AA", okno.edycjaNumerKarty.Text)
         Assert.Equal({"12AB56CD Nowak", "A1B2C3D4 Nowak"}, Karty(Otworz()))
@@ -122,14 +117,14 @@ Public Class KartyTesty
         Assert.Equal({"A1B2C3D4", "02"}, {KonfiguracjaTesty.Pole("hotel", "NumKarty", 1), KonfiguracjaTesty.Pole("hotel", "L0", 1)})
         Assert.Equal("Karta otwiera to przejście", Sprawdz(okno, 1, 1))
         ' With the database out of reach no card is written or taken away (none left from before).
-        BazaNiedostepna(True)
+        Baza(False)
         okno.Klawisz_Wpisz_karte.PerformClick()
         Assert.Equal("Polecenie nie zostało wykonane", Komunikaty.Last())
         okno.Klawisz_Usun_karte.PerformClick()
         Assert.Equal("Polecenie nie zostało wykonane", Komunikaty.Last())
-        BazaNiedostepna(False)
+        Baza(True)
         ' With the controller stopped, or an address that is none, the check gives no verdict.
-        Process.Start("kill", "-STOP " & proces.Id).WaitForExit()
+        Wstrzymaj(proces)
         Assert.Equal("Polecenie nie zostało wykonane", Sprawdz(okno, 0))
         Komunikaty.Clear()
         okno.txtIP.Text = "adres"

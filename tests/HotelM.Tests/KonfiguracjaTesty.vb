@@ -41,11 +41,6 @@ Public Class KonfiguracjaTesty
 
     Private Uruchomiony As Process
 
-    ' The stand-in stops answering: it is paused (and killed with the others by NowyKatalog).
-    Private Sub Wstrzymaj()
-        Process.Start("kill", "-STOP " & Uruchomiony.Id).WaitForExit()
-    End Sub
-
     ' A controller at a stand-in of the given model, added and selected in a new form.
     Private Function Wybrany(ByVal model As String) As Hotel_M.Konfiguracja
         NowyKatalog()
@@ -86,7 +81,7 @@ Public Class KonfiguracjaTesty
         Wybierz(okno, 2)
         Assert.Equal("Pierwszy", okno.Nazwa_urzadzenia.Text)
         ' A controller that does not answer: the event memory is not reported cleared.
-        Wstrzymaj()
+        Wstrzymaj(Uruchomiony)
         okno.DS2440_kasowanie_zdarzen.PerformClick()
         Assert.Equal("Polecenie nie zostało wykonane", Komunikaty.Last())
     End Sub
@@ -112,7 +107,7 @@ Public Class KonfiguracjaTesty
         ' not count.
         okno.Klawisz_Zapisz.PerformClick()
         Assert.Equal("Polecenie zostało wykonane", Komunikaty.Last())
-        Wstrzymaj()
+        Wstrzymaj(Uruchomiony)
         okno.Klawisz_Zapisz.PerformClick()
         Assert.Equal("Parametry nie zostały wpisane do sterownika", Komunikaty.Last())
     End Sub
@@ -187,7 +182,7 @@ Public Class KonfiguracjaTesty
         baza.Open(Hotel_M.Zmienne_publiczne.string_bazy)
         baza.Execute("UPDATE hotel SET L0 = '03'")
         baza.Close()
-        Wstrzymaj()
+        Wstrzymaj(Uruchomiony)
         okno.DS2400H_kasowanie_kart.PerformClick()
         Assert.Equal("Polecenie nie zostało wykonane", Komunikaty.Last())
         Assert.Equal("03", Pole("hotel", "L0"))
@@ -215,7 +210,7 @@ Public Class KonfiguracjaTesty
         Assert.Equal("Dane zostały skopiowane", Komunikaty.Last())
         Assert.Equal(File.ReadAllBytes("C:/Zalvanix/hotelm.mdb"), File.ReadAllBytes(kopia))
         ' Without the database file nothing is copied, and the user is told so.
-        File.Move("C:/Zalvanix/hotelm.mdb", "hotelm.mdb")
+        Baza(False)
         Plik = Path.GetFullPath("kopia2.mdb")
         okno.Klawisz_Kopia_bazy.PerformClick()
         Assert.Equal("Dane nie zostały skopiowane", Komunikaty.Last())

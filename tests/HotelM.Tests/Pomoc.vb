@@ -58,6 +58,16 @@ Public Module Pomoc
         Return s
     End Function
 
+    ' The stand-in stops answering: it is paused (NowyKatalog kills it later).
+    Public Sub Wstrzymaj(ByVal sterownik As Process)
+        Process.Start("kill", "-STOP " & sterownik.Id).WaitForExit()
+    End Sub
+
+    ' The database moved out of the program's reach (False), or back (True).
+    Public Sub Baza(ByVal jest As Boolean)
+        If jest Then File.Move("C:/Zalvanix/hotelm.bez", "C:/Zalvanix/hotelm.mdb") Else File.Move("C:/Zalvanix/hotelm.mdb", "C:/Zalvanix/hotelm.bez")
+    End Sub
+
     ' Lets the form's timers and the answerer run for a while.
     Public Sub Czekaj(ByVal milisekundy As Integer)
         Dim koniec As Date = Date.Now.AddMilliseconds(milisekundy)

@@ -68,16 +68,6 @@ Public Class RezerwacjeTesty
         Klik(okno, okno.Tabela_rezerwacje, dzien, kolumna)
     End Sub
 
-    ' The database moved away, so the program cannot reach it, or back.
-    Private Shared Sub Baza(ByVal jest As Boolean)
-        If jest Then IO.File.Move("C:/Zalvanix/hotelm.bez", "C:/Zalvanix/hotelm.mdb") Else IO.File.Move("C:/Zalvanix/hotelm.mdb", "C:/Zalvanix/hotelm.bez")
-    End Sub
-
-    ' The stand-in stopped: it keeps its address but answers nothing.
-    Private Shared Sub Wstrzymaj(ByVal sterownik As Process)
-        Process.Start("kill", "-STOP " & sterownik.Id).WaitForExit()
-    End Sub
-
     Private Shared Function Dzien(ByVal dni As Integer) As String
         Return Format(Date.Today.AddDays(dni), "yyyy-MM-dd")
     End Function
