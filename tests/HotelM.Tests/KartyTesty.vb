@@ -45,7 +45,7 @@ Public Class KartyTesty
     End Function
 
     <Fact>
-    Public Sub K2_ZapisanaKartaJestNaLiscie()
+    Public Sub ZapisanaKartaJestNaLiscie()
         NowyKatalog()
         PierwszeUruchomienie()
         Dim okno As Hotel_M.Karty = Otworz()
@@ -55,7 +55,7 @@ Public Class KartyTesty
     End Sub
 
     <Fact>
-    Public Sub K2_BledneNumeryKartNieSaZapisywane()
+    Public Sub BledneNumeryKartNieSaZapisywane()
         NowyKatalog()
         PierwszeUruchomienie()
         Dim okno As Hotel_M.Karty = Otworz()
@@ -85,7 +85,7 @@ Public Class KartyTesty
     End Sub
 
     <Fact>
-    Public Sub K1_K3_K4_K5_KartaOtwieraWybranePrzejscia()
+    Public Sub KartaOtwieraWybranePrzejscia()
         NowyKatalog()
         PierwszeUruchomienie()
         Dim proces As Process = DwaPrzejscia()
@@ -133,7 +133,7 @@ Public Class KartyTesty
     End Sub
 
     <Fact>
-    Public Sub K6_K7_WyczyscIUstawianieCzasu()
+    Public Sub WyczyscIUstawianieCzasu()
         NowyKatalog()
         PierwszeUruchomienie()
         DwaPrzejscia()
