@@ -250,7 +250,7 @@ Function Przeksztalcenie_Bity_na_Hex(ByVal Bity)
     Dim Bajt As String
     Dim dziesietnie As Integer
     Bajt = "00"
-    dziesietnie = "0"
+    dziesietnie = 0
     ' odczyt bitow zwykly
     If Mid(Bity, 8, 1) = "1" Then dziesietnie = dziesietnie + 1
     If Mid(Bity, 7, 1) = "1" Then dziesietnie = dziesietnie + 2

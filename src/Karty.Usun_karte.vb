@@ -13,7 +13,7 @@ Partial Public Class Karty
         If Len(txtAutonumer.Text) > 0 And Len(txtGS.Text) > 0 Then
             'tekst znajduje się w polu 
         Else
-            MsgBox("Proszę wskazać kartę", 16, "Zalvanix")
+            MsgBox("Proszę wskazać kartę", MsgBoxStyle.Critical, "Zalvanix")
             Exit Sub
         End If
 
@@ -38,8 +38,8 @@ Partial Public Class Karty
 
         ' Without exactly one row (the card gone, or the database unreachable) there is no card
         ' number or rights to send.
-        If resObj.RecordCount <> 1 Then MsgBox("Polecenie nie zostało wykonane", 16, "Zalvanix") : Exit Sub
-        If resObj.RecordCount = "1" Then
+        If resObj.RecordCount <> 1 Then MsgBox("Polecenie nie zostało wykonane", MsgBoxStyle.Critical, "Zalvanix") : Exit Sub
+        If resObj.RecordCount = 1 Then
 
             Karta = resObj.Fields("NumKarty").Value
             Uprawnienia_nowe = "L" & txtKtora.Text
@@ -96,7 +96,7 @@ Partial Public Class Karty
 
         resObj.Update()
         ' A rights column that is missing or cannot be written stops the command here.
-        If Err.Number <> 0 Then MsgBox("Polecenie nie zostało wykonane", 16, "Zalvanix") : Exit Sub
+        If Err.Number <> 0 Then MsgBox("Polecenie nie zostało wykonane", MsgBoxStyle.Critical, "Zalvanix") : Exit Sub
         resObj.Close()
         connObj.Close()
 
@@ -110,7 +110,7 @@ Partial Public Class Karty
         Dim VIP_DO_ELARMU As String 'TWORZE ZMIENNA
         Dim lic As Integer
         ' Four retries after the first send, so at most five frames go out.
-        lic = CInt("4")
+        lic = 4
 
 ' Everything parsed from a reply is cleared before each attempt, so a reply from an earlier
 ' attempt cannot satisfy the checks below.
@@ -211,9 +211,9 @@ raport2:
         ' digits, then the new rights. Dec_Hex gives uppercase digits, so txtKarta must hold
         ' exactly 8 uppercase hex digits to ever match.
         If Od6A & Od7A & Od8A & Od9A & Od10A & Od11A & Od12A & Od13A = txtKarta.Text & "000000" & Uprawnienia Then
-            MsgBox("Polecenie wykonane", 64, "Zalvanix")
+            MsgBox("Polecenie wykonane", MsgBoxStyle.Information, "Zalvanix")
         Else
-            MsgBox("Polecenie nie zostało wykonane", 16, "Zalvanix")
+            MsgBox("Polecenie nie zostało wykonane", MsgBoxStyle.Critical, "Zalvanix")
         End If
 
     End Sub

@@ -24,14 +24,14 @@ Partial Public Class Karty
         Dim REC23 As New ADODB.Recordset
         With REC23
             .ActiveConnection = Polaczenie
-            .Open(SQL, Polaczenie, 3, 3)
+            .Open(SQL, Polaczenie, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
         End With
         ' Without exactly one row (the card gone, or the database unreachable) there is no card
         ' number or flags to send.
         If REC23.RecordCount <> 1 Then MsgBox("Polecenie nie zostało wykonane", MsgBoxStyle.Critical, "Zalvanix") : Exit Sub
         Dim Ktory As String = "0"
         Dim Zapisane_na_Hex As String = ""
-        If REC23.RecordCount = "1" Then
+        If REC23.RecordCount = 1 Then
             Karta = REC23.Fields("NumKarty").Value
             ' Column name comes from the room field, e.g. txtKtora "3" reads and writes column L3.
             Ktory = "L" & Me.txtKtora.Text
@@ -75,7 +75,7 @@ Partial Public Class Karty
         ' Local port is the same as the controller's port, and the previous client is closed first
         ' so that port can be bound again.
         Client = New UdpClient(CInt(txtPort.Text))
-        Dim ile_prob As Integer = "4"
+        Dim ile_prob As Integer = 4
         Do 'petla oczekujaca na powrot wartosci przeczytanego adresu
             ' Cleared on every attempt so that bytes from an earlier reply cannot pass the CRC
             ' test or the final check.
