@@ -25,8 +25,6 @@ Partial Public Class Karty
         AdrLO = (CDbl(txtAutonumer.Text) - 1) Mod 256
         AdrHI = (CDbl(txtAutonumer.Text) - 1) \ 256
 
-        Dim R, PD As String
-
         Blad_Odczytu_Danych = "nie"
 
         Dim Powtorzenia As Integer
@@ -40,10 +38,7 @@ Partial Public Class Karty
 
         While True
 
-            Dim StartStr, NrKartyDoSprawdzenia, NrKartyDoSprawdzeniaStr As String
-            Dim R1, PD1 As String
             Dim AdrHI_str, AdrLO_str As String
-            Dim EoT As String
             Dim Od1str, Od2str, Od3str, Od4str, Od5str, Od6str, Od7str, Od8str, Od9str, Od10str As String
             Dim CRC_Hstr, CRC_Lstr As String
 
@@ -106,8 +101,8 @@ Partial Public Class Karty
             Od24A = ""
             Od25A = ""
 
-            Dim Start, Ktora, Ktora_str, Ktora_org, LAN, LAN_str, LAN_org As String
-            Dim LiczbaCCITT1, PD_LAN, Ta, W1, W2, W3, W4, W5, W6 As String
+            Dim Start, Ktora, LAN As String
+            Dim LiczbaCCITT1, Ta, W1, W2, W3, W4, W5, W6 As String
 
             Dim LAN_CRC As String
 
@@ -288,15 +283,12 @@ Partial Public Class Karty
         If Blad_Odczytu_Danych = "tak" Then MsgBox("Polecenie nie zostało wykonane", vbCritical, "Zalvanix") : Exit Sub
 
         Dim BIT_DANE As String
-        Dim BIT_DANE_13 As String
 
         BIT_DANE = ""
 
         ' Reply byte 13 holds the passage bits. Passage "0n" reads character 8-n of the bit
         ' string, so "00" uses the last character and "07" the first.
-        BIT_DANE_13 = Od13A
-
-        BIT_DANE = Przeksztalcenie_Hex_na_Bity(BIT_DANE_13)
+        BIT_DANE = Przeksztalcenie_Hex_na_Bity(Od13A)
 
         ' Only "00" through "07" are handled. Any other passage text shows no message at all.
         If txtGS.Text = "00" Then

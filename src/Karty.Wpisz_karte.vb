@@ -30,14 +30,12 @@ Partial Public Class Karty
         ' number or flags to send.
         If REC23.RecordCount <> 1 Then MsgBox("Polecenie nie zostało wykonane", MsgBoxStyle.Critical, "Zalvanix") : Exit Sub
         Dim Ktory As String = "0"
-        Dim Zapisane_na_Hex As String = ""
         If REC23.RecordCount = 1 Then
             Karta = REC23.Fields("NumKarty").Value
             ' Column name comes from the room field, e.g. txtKtora "3" reads and writes column L3.
             Ktory = "L" & Me.txtKtora.Text
             'pobranie uprawnien w HEX -> jest postac Axx
             Uprawnienia = "A" & REC23.Fields(Ktory).Value
-            Zapisane_na_Hex = "A" & REC23.Fields(Ktory).Value
             ' The "A" prefix turns an empty column into just "A". That, or anything not exactly
             ' two characters after the prefix, counts as no flags ("00").
             If Uprawnienia = "A" Or Len(Uprawnienia) <> 3 Then
