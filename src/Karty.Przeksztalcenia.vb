@@ -276,8 +276,8 @@ Private Sub Klawisz_testowanie_polaczenia_Click(ByVal sender As Object, ByVal e 
     ' Gateways are visited by Num 0, 1, 2, and so on. The walk stops at the first Num that does
     ' not match exactly one row.
     Ktora = 0
-    Dim czyNowePrzejscie As String
-    czyNowePrzejscie = "NIE"
+    Dim czyKoniecPrzejsc As String
+    czyKoniecPrzejsc = "NIE"
 Start:
     Sleep(500)
     AdresBR = ""
@@ -300,12 +300,12 @@ Start:
         AdresBR = Myrecordset.Fields("Adres").Value
         PortBR = Myrecordset.Fields("Port").Value
     Else
-        czyNowePrzejscie = "TAK"
+        czyKoniecPrzejsc = "TAK"
     End If
     Myrecordset.Close()
     MyConnection.Close()
     ' The connection is already closed before the exit, so leaving here leaks nothing.
-    If czyNowePrzejscie = "TAK" Then Exit Sub
+    If czyKoniecPrzejsc = "TAK" Then Exit Sub
     Sleep(500)
 
     ' Runs with the AdresBR and PortBR values just read for this Num.

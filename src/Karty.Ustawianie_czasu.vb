@@ -130,7 +130,7 @@ Partial Public Class Karty
             ' Each byte becomes one character. Chr and Encoding.Default both follow the system
             ' ANSI code page, so every character must map back to exactly one byte to keep the
             ' frame at 25 bytes.
-            Dim Number As String = Chr(Hex_Dec(EB)) & Chr(Hex_Dec(BB)) & Chr(Hex_Dec(adres_0)) & Chr(Hex_Dec(adres_1)) & Chr(Hex_Dec(Sekundy)) & Chr(Hex_Dec(Minuty)) & Chr(Hex_Dec(Godzina)) & Chr(Hex_Dec(DzienTygodnia)) & Chr(Hex_Dec(DzienMiesiaca)) & Chr(Hex_Dec(Miesiac)) & Chr(Hex_Dec(Rok)) & Chr(Hex_Dec(Sektor)) & Chr(Hex_Dec(Sekcja)) & Chr(Hex_Dec(SwT)) & Chr(Hex_Dec(SwC)) & Chr(Hex_Dec(SwS)) & Chr(Hex_Dec(SwP)) & Chr(Hex_Dec(Przycisk)) & Chr(Hex_Dec(ID_karty_hex)) & Chr(Hex_Dec(StO)) & Chr(Hex_Dec(StS)) & Chr(Hex_Dec(BrS)) & Chr(Hex_Dec(Data)) & Chr(Hex_Dec(CS1)) & Chr(Hex_Dec(CS2))
+            Dim Polecenie_LAN As String = Chr(Hex_Dec(EB)) & Chr(Hex_Dec(BB)) & Chr(Hex_Dec(adres_0)) & Chr(Hex_Dec(adres_1)) & Chr(Hex_Dec(Sekundy)) & Chr(Hex_Dec(Minuty)) & Chr(Hex_Dec(Godzina)) & Chr(Hex_Dec(DzienTygodnia)) & Chr(Hex_Dec(DzienMiesiaca)) & Chr(Hex_Dec(Miesiac)) & Chr(Hex_Dec(Rok)) & Chr(Hex_Dec(Sektor)) & Chr(Hex_Dec(Sekcja)) & Chr(Hex_Dec(SwT)) & Chr(Hex_Dec(SwC)) & Chr(Hex_Dec(SwS)) & Chr(Hex_Dec(SwP)) & Chr(Hex_Dec(Przycisk)) & Chr(Hex_Dec(ID_karty_hex)) & Chr(Hex_Dec(StO)) & Chr(Hex_Dec(StS)) & Chr(Hex_Dec(BrS)) & Chr(Hex_Dec(Data)) & Chr(Hex_Dec(CS1)) & Chr(Hex_Dec(CS2))
 
             Dim tr_ReceiveData As Threading.Thread
             Dim myEndpoint As Net.IPEndPoint
@@ -142,7 +142,7 @@ Partial Public Class Karty
             tr_ReceiveData = New Threading.Thread(AddressOf Receivedata)
             tr_ReceiveData.IsBackground = True
             tr_ReceiveData.Start()
-            dane = System.Text.Encoding.Default.GetBytes(Number)
+            dane = System.Text.Encoding.Default.GetBytes(Polecenie_LAN)
             Client.Send(dane, dane.Length, myEndpoint)
 
             ' Timer counts seconds since midnight. CzasStart is rounded to a whole second, so the

@@ -27,14 +27,14 @@ Partial Public Class Karty
         sSQL = "SELECT * FROM hotel WHERE [Lp] LIKE '" & Replace(txtAutonumer.Text, "'", "''") & "' ORDER BY Lp"
         Dim connObj As New ADODB.Connection
         Dim resObj As ADODB.Recordset
-        Dim BIN_IN, Stan_uprawnien, Uprawnienia_nowe As String
+        Dim BIN_IN, Stan_uprawnien, Kolumna_uprawnien As String
         ' Open the connection
         connObj.Open(string_bazy)
 
         resObj = New ADODB.Recordset
         resObj.ActiveConnection = connObj
         resObj.Open(sSQL, connObj, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
-        Uprawnienia_nowe = "0"
+        Kolumna_uprawnien = "0"
 
         ' Without exactly one row (the card gone, or the database unreachable) there is no card
         ' number or rights to send.
@@ -42,9 +42,9 @@ Partial Public Class Karty
         If resObj.RecordCount = 1 Then
 
             Karta = resObj.Fields("NumKarty").Value
-            Uprawnienia_nowe = "L" & txtKtora.Text
+            Kolumna_uprawnien = "L" & txtKtora.Text
             ' Rights are stored per door in a column named "L" followed by the door number.
-            Uprawnienia = "" & resObj.Fields(Uprawnienia_nowe).Value
+            Uprawnienia = "" & resObj.Fields(Kolumna_uprawnien).Value
 
             '=============================================================================
             If Len(Uprawnienia) = 2 Then
@@ -92,7 +92,7 @@ Partial Public Class Karty
 
         Uprawnienia = Przeksztalcenie_Bity_na_Hex(Stan_uprawnien)
 
-        resObj.Fields(Uprawnienia_nowe).Value = Uprawnienia
+        resObj.Fields(Kolumna_uprawnien).Value = Uprawnienia
 
         resObj.Update()
         ' A rights column that is missing or cannot be written stops the command here.
@@ -125,31 +125,31 @@ outer:
         Od19A = "" : Od20A = "" : Od21A = "" : Od22A = "" : Od23A = "" : Od24A = "" : Od25A = ""
 
         'LICZENIE SUMY CONTROLNEJ
-        Dim KOMENDA2, KOMENDA3, ADRES_ELARMU, BUS, ADRES_HI_ELARMU, Licz, ADRES_LO_ELARMU, DBH, DBL, DB2, DB3, LMU, HALF As String
+        Dim KOMENDA2, KOMENDA3, ADRES_ELARMU, BUS, ADRES_HI_ELARMU, KARTA_4, ADRES_LO_ELARMU, KARTA_1, KARTA_2, KARTA_3, DB3, LMU, HALF As String
         Dim HOTEL_B6, HOTEL_B7, HOTEL_B8, Hotel_B9, HOTEL_B10, HOTEL_B11, HOTEL_B12 As String
         Dim HOTEL_B13, HOTEL_B14, HOTEL_B15, HOTEL_B16, HOTEL_B17 As String
         KOMENDA2 = "EB" : KOMENDA3 = "BB" : BUS = "56"
         ADRES_ELARMU = Dec_Hex(txtKtora.Text)
         ADRES_HI_ELARMU = Dec_Hex(AdrHI)
         ADRES_LO_ELARMU = Dec_Hex(AdrLO)
-        DBH = Mid$(Karta, 1, 2)
-        DBL = Mid$(Karta, 3, 2)
-        DB2 = Mid$(Karta, 5, 2)
-        Licz = Mid$(Karta, 7, 2)
+        KARTA_1 = Mid$(Karta, 1, 2)
+        KARTA_2 = Mid$(Karta, 3, 2)
+        KARTA_3 = Mid$(Karta, 5, 2)
+        KARTA_4 = Mid$(Karta, 7, 2)
         DB3 = "00" : LMU = "00" : HALF = "00"
 
         HOTEL_B6 = Uprawnienia : HOTEL_B7 = "00" : HOTEL_B8 = "00" : Hotel_B9 = "00" : HOTEL_B10 = "00" : HOTEL_B11 = "00" : HOTEL_B12 = "00"
         HOTEL_B13 = "00" : HOTEL_B14 = "00" : HOTEL_B15 = "00" : HOTEL_B16 = "00" : HOTEL_B17 = "00"
         ' The frame is 25 bytes written as 50 hex digits. The checksum is computed with its own
         ' two bytes (B16, B17) set to "00", and the result then replaces them.
-        LiczbaCCITTdoPoliczenia = KOMENDA2 & KOMENDA3 & BUS & ADRES_ELARMU & ADRES_HI_ELARMU & ADRES_LO_ELARMU & DBH & DBL & DB2 & Licz & DB3 & LMU & HALF & HOTEL_B6 & HOTEL_B7 & HOTEL_B8 & Hotel_B9 & HOTEL_B10 & HOTEL_B11 & HOTEL_B12 & HOTEL_B13 & HOTEL_B14 & HOTEL_B15 & HOTEL_B16 & HOTEL_B17
+        LiczbaCCITTdoPoliczenia = KOMENDA2 & KOMENDA3 & BUS & ADRES_ELARMU & ADRES_HI_ELARMU & ADRES_LO_ELARMU & KARTA_1 & KARTA_2 & KARTA_3 & KARTA_4 & DB3 & LMU & HALF & HOTEL_B6 & HOTEL_B7 & HOTEL_B8 & Hotel_B9 & HOTEL_B10 & HOTEL_B11 & HOTEL_B12 & HOTEL_B13 & HOTEL_B14 & HOTEL_B15 & HOTEL_B16 & HOTEL_B17
         LICZENIE_CCITT_ELARM()
 
         HOTEL_B16 = Dec_Hex(CRC_H)
         HOTEL_B17 = Dec_Hex(CRC_L)
 
 
-        VIP_DO_ELARMU = Chr(Hex_Dec(KOMENDA2)) & Chr(Hex_Dec(KOMENDA3)) & Chr(Hex_Dec(BUS)) & Chr(Hex_Dec(ADRES_ELARMU)) & Chr(Hex_Dec(ADRES_HI_ELARMU)) & Chr(Hex_Dec(ADRES_LO_ELARMU)) & Chr(Hex_Dec(DBH)) & Chr(Hex_Dec(DBL)) & Chr(Hex_Dec(DB2)) & Chr(Hex_Dec(Licz)) & Chr(Hex_Dec(DB3)) & Chr(Hex_Dec(LMU)) & Chr(Hex_Dec(HALF)) & Chr(Hex_Dec(HOTEL_B6)) & Chr(Hex_Dec(HOTEL_B7)) & Chr(Hex_Dec(HOTEL_B8)) & Chr(Hex_Dec(Hotel_B9)) & Chr(Hex_Dec(HOTEL_B10)) & Chr(Hex_Dec(HOTEL_B11)) & Chr(Hex_Dec(HOTEL_B12)) & Chr(Hex_Dec(HOTEL_B13)) & Chr(Hex_Dec(HOTEL_B14)) & Chr(Hex_Dec(HOTEL_B15)) & Chr(Hex_Dec(HOTEL_B16)) & Chr(Hex_Dec(HOTEL_B17))
+        VIP_DO_ELARMU = Chr(Hex_Dec(KOMENDA2)) & Chr(Hex_Dec(KOMENDA3)) & Chr(Hex_Dec(BUS)) & Chr(Hex_Dec(ADRES_ELARMU)) & Chr(Hex_Dec(ADRES_HI_ELARMU)) & Chr(Hex_Dec(ADRES_LO_ELARMU)) & Chr(Hex_Dec(KARTA_1)) & Chr(Hex_Dec(KARTA_2)) & Chr(Hex_Dec(KARTA_3)) & Chr(Hex_Dec(KARTA_4)) & Chr(Hex_Dec(DB3)) & Chr(Hex_Dec(LMU)) & Chr(Hex_Dec(HALF)) & Chr(Hex_Dec(HOTEL_B6)) & Chr(Hex_Dec(HOTEL_B7)) & Chr(Hex_Dec(HOTEL_B8)) & Chr(Hex_Dec(Hotel_B9)) & Chr(Hex_Dec(HOTEL_B10)) & Chr(Hex_Dec(HOTEL_B11)) & Chr(Hex_Dec(HOTEL_B12)) & Chr(Hex_Dec(HOTEL_B13)) & Chr(Hex_Dec(HOTEL_B14)) & Chr(Hex_Dec(HOTEL_B15)) & Chr(Hex_Dec(HOTEL_B16)) & Chr(Hex_Dec(HOTEL_B17))
         'DANE WSYPANE DO VIP_DO_ELARMU
 
         '*************************************************

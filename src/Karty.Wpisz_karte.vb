@@ -21,21 +21,21 @@ Partial Public Class Karty
         Dim SQL As String = "SELECT * FROM hotel WHERE [Lp] LIKE '" & Replace(Me.txtAutonumer.Text, "'", "''") & "' ORDER BY Lp"
         Dim Polaczenie As ADODB.Connection = New ADODB.Connection
         Polaczenie.Open(string_bazy)
-        Dim REC23 As New ADODB.Recordset
-        With REC23
+        Dim Rekord_karty As New ADODB.Recordset
+        With Rekord_karty
             .ActiveConnection = Polaczenie
             .Open(SQL, Polaczenie, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
         End With
         ' Without exactly one row (the card gone, or the database unreachable) there is no card
         ' number or flags to send.
-        If REC23.RecordCount <> 1 Then MsgBox("Polecenie nie zostało wykonane", MsgBoxStyle.Critical, "Zalvanix") : Exit Sub
-        Dim Ktory As String = "0"
-        If REC23.RecordCount = 1 Then
-            Karta = REC23.Fields("NumKarty").Value
+        If Rekord_karty.RecordCount <> 1 Then MsgBox("Polecenie nie zostało wykonane", MsgBoxStyle.Critical, "Zalvanix") : Exit Sub
+        Dim Kolumna_uprawnien As String = "0"
+        If Rekord_karty.RecordCount = 1 Then
+            Karta = Rekord_karty.Fields("NumKarty").Value
             ' Column name comes from the room field, e.g. txtKtora "3" reads and writes column L3.
-            Ktory = "L" & Me.txtKtora.Text
+            Kolumna_uprawnien = "L" & Me.txtKtora.Text
             'pobranie uprawnien w HEX -> jest postac Axx
-            Uprawnienia = "A" & REC23.Fields(Ktory).Value
+            Uprawnienia = "A" & Rekord_karty.Fields(Kolumna_uprawnien).Value
             ' The "A" prefix turns an empty column into just "A". That, or anything not exactly
             ' two characters after the prefix, counts as no flags ("00").
             If Uprawnienia = "A" Or Len(Uprawnienia) <> 3 Then
@@ -61,10 +61,10 @@ Partial Public Class Karty
         Uprawnienia = Przeksztalcenie_Bity_na_Hex(Uprawnienia_BITOWO)
         ' Database gets the new flags before the controller is contacted. It keeps them even if
         ' the controller write below fails; if they cannot be stored, nothing is sent.
-        REC23.Fields(Ktory).Value = Uprawnienia
-        REC23.Update()
+        Rekord_karty.Fields(Kolumna_uprawnien).Value = Uprawnienia
+        Rekord_karty.Update()
         If Err.Number <> 0 Then MsgBox("Polecenie nie zostało wykonane", MsgBoxStyle.Critical, "Zalvanix") : Exit Sub
-        REC23.Close()
+        Rekord_karty.Close()
         Polaczenie.Close()
         'Oznaczenie slotu
         AdrLO = (Me.txtAutonumer.Text - 1) Mod 256
@@ -132,11 +132,11 @@ Partial Public Class Karty
             ' attempt.
             Przyszlo_LAN = "" 'T: zerowanie zmiennej po przyjsciemodpowiedzi z sieci LAN rozkazu W obiegu pętli
             Dim Punkt_koncowy As New IPEndPoint(IPAddress.Parse(Me.txtIP.Text), txtPort.Text)
-            Dim Wysylanie_do_kontrolera As System.Threading.Thread
+            Dim Odbieranie_z_kontrolera As System.Threading.Thread
             ' Receiving thread starts before Send so that a fast reply is not lost.
-            Wysylanie_do_kontrolera = New System.Threading.Thread(AddressOf Receivedata)
-            Wysylanie_do_kontrolera.IsBackground = True
-            Wysylanie_do_kontrolera.Start()
+            Odbieranie_z_kontrolera = New System.Threading.Thread(AddressOf Receivedata)
+            Odbieranie_z_kontrolera.IsBackground = True
+            Odbieranie_z_kontrolera.Start()
             Dim nadawanie As Byte()
             nadawanie = System.Text.Encoding.Default.GetBytes(Polecenie_LAN)
             Client.Send(nadawanie, nadawanie.Length, Punkt_koncowy) 'and then transmit
