@@ -111,7 +111,7 @@ Partial Public Class Karty
             Dim OP23 As String = "00" 'uzupełnienie polecenia
 
             ' CRC input is 25 bytes, but OP22 and OP23 are never sent; they hold two zero bytes in
-            ' the place where CRC_H and CRC_L go in the sent frame. The reply check at 207 uses
+            ' the place where CRC_H and CRC_L go in the sent frame. The reply check below uses
             ' the same layout, so both sides must keep it.
             Me.LiczbaCCITTdoPoliczenia = OP1 & OP2 & OP3 & OP4 & OP5 & OP6 & OP71 & OP72 & OP73 & OP74 & OP8 & OP9 & OP10 & OP11 & OP12 & OP13 & _
                           OP14 & OP15 & OP16 & OP18 & OP19 & OP20 & OP21 & OP22 & OP23
@@ -121,7 +121,7 @@ Partial Public Class Karty
             ' LiczbaCCITTdoPoliczenia, so this order must stay.
             Dim CRC_H_hex As String = Dec_Hex(CRC_H)
             Dim CRC_L_hex As String = Dec_Hex(CRC_L)
-            ' Each two-digit hex field becomes one character. Chr and Encoding.Default at 147 both
+            ' Each two-digit hex field becomes one character. Chr here and Encoding.Default below both
             ' use the system ANSI code page, so each value 0 to 255 goes out as one byte.
             Dim Polecenie_LAN As String = Chr(Hex_Dec(OP1)) & Chr(Hex_Dec(OP2)) & Chr(Hex_Dec(OP3)) & Chr(Hex_Dec(OP4)) & Chr(Hex_Dec(OP5)) & Chr(Hex_Dec(OP6)) & _
                 Chr(Hex_Dec(OP71)) & Chr(Hex_Dec(OP72)) & Chr(Hex_Dec(OP73)) & Chr(Hex_Dec(OP74)) & Chr(Hex_Dec(OP8)) & Chr(Hex_Dec(OP9)) & Chr(Hex_Dec(OP10)) & _
