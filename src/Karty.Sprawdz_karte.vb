@@ -39,7 +39,7 @@ Partial Public Class Karty
         While True
 
             Dim AdrHI_str, AdrLO_str As String
-            Dim Od1str, Od2str, Od3str, Od4str, Od5str, Od6str, Od7str, Od8str, Od9str, Od10str As String
+            Dim W7, W8, W9, W10, W11, W12, W13, W14, W15, W16 As String
             Dim CRC_Hstr, CRC_Lstr As String
 
 
@@ -102,7 +102,7 @@ Partial Public Class Karty
             Od25A = ""
 
             Dim Start, Ktora, LAN As String
-            Dim LiczbaCCITT1, Ta, W1, W2, W3, W4, W5, W6 As String
+            Dim W0, Ta, W1, W2, W3, W4, W5, W6 As String
 
             Dim LAN_CRC As String
 
@@ -112,7 +112,7 @@ Partial Public Class Karty
             LAN = "BB"
             Ta = "57"
 
-            LiczbaCCITT1 = "00"
+            W0 = "00"
             W1 = "00"
             W2 = "00"
             W3 = "00"
@@ -127,21 +127,21 @@ Partial Public Class Karty
             AdrHI_str = Dec_Hex(AdrHI)
             AdrLO_str = Dec_Hex(AdrLO)
 
-            Od1str = "00"
-            Od2str = "00"
-            Od3str = "00"
-            Od4str = "00"
-            Od5str = "00"
-            Od6str = "00"
-            Od7str = "00"
-            Od8str = "00"
-            Od9str = "00"
-            Od10str = "00"
+            W7 = "00"
+            W8 = "00"
+            W9 = "00"
+            W10 = "00"
+            W11 = "00"
+            W12 = "00"
+            W13 = "00"
+            W14 = "00"
+            W15 = "00"
+            W16 = "00"
 
             CRC_Hstr = "00"
             CRC_Lstr = "00"
 
-            LiczbaCCITTdoPoliczenia = Start & LAN & Ta & Ktora & AdrHI_str & AdrLO_str & LiczbaCCITT1 & W1 & W2 & W3 & W4 & W5 & W6 & Od1str & Od2str & Od3str & Od4str & Od5str & Od6str & Od7str & Od8str & Od9str & Od10str & CRC_Hstr & CRC_Lstr
+            LiczbaCCITTdoPoliczenia = Start & LAN & Ta & Ktora & AdrHI_str & AdrLO_str & W0 & W1 & W2 & W3 & W4 & W5 & W6 & W7 & W8 & W9 & W10 & W11 & W12 & W13 & W14 & W15 & W16 & CRC_Hstr & CRC_Lstr
 
 
             ' The checksum routine takes its input from LiczbaCCITTdoPoliczenia. Its result is
@@ -156,7 +156,7 @@ Partial Public Class Karty
             ' The request frame is 25 bytes: EB BB 57, passage slot, address high, address low, 17
             ' zero bytes, then the two checksum bytes. The checksum is taken over the same frame
             ' with its last two bytes as 00 00.
-            LAN_CRC = Chr(Hex_Dec(Start)) & Chr(Hex_Dec(LAN)) & Chr(Hex_Dec(Ta)) & Chr(Hex_Dec(Ktora)) & Chr(Hex_Dec(AdrHI_str)) & Chr(Hex_Dec(AdrLO_str)) & Chr(Hex_Dec(LiczbaCCITT1)) & Chr(Hex_Dec(W1)) & Chr(Hex_Dec(W2)) & Chr(Hex_Dec(W3)) & Chr(Hex_Dec(W4)) & Chr(Hex_Dec(W5)) & Chr(Hex_Dec(W6)) & Chr(Hex_Dec(Od1str)) & Chr(Hex_Dec(Od2str)) & Chr(Hex_Dec(Od3str)) & Chr(Hex_Dec(Od4str)) & Chr(Hex_Dec(Od5str)) & Chr(Hex_Dec(Od6str)) & Chr(Hex_Dec(Od7str)) & Chr(Hex_Dec(Od8str)) & Chr(Hex_Dec(Od9str)) & Chr(Hex_Dec(Od10str)) & Chr(Hex_Dec(CRC_Hstr)) & Chr(Hex_Dec(CRC_Lstr))
+            LAN_CRC = Chr(Hex_Dec(Start)) & Chr(Hex_Dec(LAN)) & Chr(Hex_Dec(Ta)) & Chr(Hex_Dec(Ktora)) & Chr(Hex_Dec(AdrHI_str)) & Chr(Hex_Dec(AdrLO_str)) & Chr(Hex_Dec(W0)) & Chr(Hex_Dec(W1)) & Chr(Hex_Dec(W2)) & Chr(Hex_Dec(W3)) & Chr(Hex_Dec(W4)) & Chr(Hex_Dec(W5)) & Chr(Hex_Dec(W6)) & Chr(Hex_Dec(W7)) & Chr(Hex_Dec(W8)) & Chr(Hex_Dec(W9)) & Chr(Hex_Dec(W10)) & Chr(Hex_Dec(W11)) & Chr(Hex_Dec(W12)) & Chr(Hex_Dec(W13)) & Chr(Hex_Dec(W14)) & Chr(Hex_Dec(W15)) & Chr(Hex_Dec(W16)) & Chr(Hex_Dec(CRC_Hstr)) & Chr(Hex_Dec(CRC_Lstr))
 
             Przyszlo_LAN = ""
 
