@@ -123,14 +123,14 @@ Partial Public Class Karty
             ' The result is read afterwards from CRC_H and CRC_L.
             LICZENIE_CCITT_ELARM()
 
-            CS1 = CStr(Dec_Hex(CRC_H))
-            CS2 = CStr(Dec_Hex(CRC_L))
+            CS1 = Dec_Hex(CRC_H)
+            CS2 = Dec_Hex(CRC_L)
             Me.Refresh()
 
             ' Each byte becomes one character. Chr and Encoding.Default both follow the system
             ' ANSI code page, so every character must map back to exactly one byte to keep the
             ' frame at 25 bytes.
-            Dim Number As String = Chr(Hex_Dec(EB)) & Chr(Hex_Dec(BB)) & Chr(Hex_Dec(adres_0)) & Chr(Hex_Dec(adres_1)) & Chr(Hex_Dec(Sekundy)) & Chr(Hex_Dec(Minuty)) & Chr(Hex_Dec(Godzina)) & Chr(Hex_Dec(DzienTygodnia)) & Chr(Hex_Dec(DzienMiesiaca)) & Chr(Hex_Dec(Miesiac)) & Chr(Hex_Dec(Rok)) & Chr(Hex_Dec(Sektor)) & Chr(Hex_Dec(Sekcja)) & Chr(Hex_Dec(SwT)) & Chr(Hex_Dec(SwC)) & Chr(Hex_Dec(SwS)) & Chr(Hex_Dec(SwP)) & Chr(Hex_Dec(Przycisk)) & Chr(Hex_Dec(ID_karty_hex)) & Chr(Hex_Dec(StO)) & Chr(Hex_Dec(StS)) & Chr(Hex_Dec(BrS)) & Chr(Hex_Dec(Data)) & Chr(Hex_Dec(CS1)) & Chr(Hex_Dec(CS2))
+            Dim Polecenie_LAN As String = Chr(Hex_Dec(EB)) & Chr(Hex_Dec(BB)) & Chr(Hex_Dec(adres_0)) & Chr(Hex_Dec(adres_1)) & Chr(Hex_Dec(Sekundy)) & Chr(Hex_Dec(Minuty)) & Chr(Hex_Dec(Godzina)) & Chr(Hex_Dec(DzienTygodnia)) & Chr(Hex_Dec(DzienMiesiaca)) & Chr(Hex_Dec(Miesiac)) & Chr(Hex_Dec(Rok)) & Chr(Hex_Dec(Sektor)) & Chr(Hex_Dec(Sekcja)) & Chr(Hex_Dec(SwT)) & Chr(Hex_Dec(SwC)) & Chr(Hex_Dec(SwS)) & Chr(Hex_Dec(SwP)) & Chr(Hex_Dec(Przycisk)) & Chr(Hex_Dec(ID_karty_hex)) & Chr(Hex_Dec(StO)) & Chr(Hex_Dec(StS)) & Chr(Hex_Dec(BrS)) & Chr(Hex_Dec(Data)) & Chr(Hex_Dec(CS1)) & Chr(Hex_Dec(CS2))
 
             Dim tr_ReceiveData As Threading.Thread
             Dim myEndpoint As Net.IPEndPoint
@@ -142,7 +142,7 @@ Partial Public Class Karty
             tr_ReceiveData = New Threading.Thread(AddressOf Receivedata)
             tr_ReceiveData.IsBackground = True
             tr_ReceiveData.Start()
-            dane = System.Text.Encoding.Default.GetBytes(Number)
+            dane = System.Text.Encoding.Default.GetBytes(Polecenie_LAN)
             Client.Send(dane, dane.Length, myEndpoint)
 
             ' Timer counts seconds since midnight. CzasStart is rounded to a whole second, so the
@@ -153,31 +153,31 @@ Partial Public Class Karty
                 ' Needs at least 25 characters and a first byte of EB. Otherwise it keeps waiting.
                 If Len(Przyszlo_LAN) > 24 Then
                     If Hex(Asc(Mid(Przyszlo_LAN, 1, 1))) = "EB" Then
-                        Od1A = CStr(Dec_Hex(Asc(Mid(Przyszlo_LAN, 1, 1))))
-                        Od2A = CStr(Dec_Hex(Asc(Mid(Przyszlo_LAN, 2, 1))))
-                        Od3A = CStr(Dec_Hex(Asc(Mid(Przyszlo_LAN, 3, 1))))
-                        Od4A = CStr(Dec_Hex(Asc(Mid(Przyszlo_LAN, 4, 1))))
-                        Od5A = CStr(Dec_Hex(Asc(Mid(Przyszlo_LAN, 5, 1))))
-                        Od6A = CStr(Dec_Hex(Asc(Mid(Przyszlo_LAN, 6, 1))))
-                        Od7A = CStr(Dec_Hex(Asc(Mid(Przyszlo_LAN, 7, 1))))
-                        Od8A = CStr(Dec_Hex(Asc(Mid(Przyszlo_LAN, 8, 1))))
-                        Od9A = CStr(Dec_Hex(Asc(Mid(Przyszlo_LAN, 9, 1))))
-                        Od10A = CStr(Dec_Hex(Asc(Mid(Przyszlo_LAN, 10, 1))))
-                        Od11A = CStr(Dec_Hex(Asc(Mid(Przyszlo_LAN, 11, 1))))
-                        Od12A = CStr(Dec_Hex(Asc(Mid(Przyszlo_LAN, 12, 1))))
-                        Od13A = CStr(Dec_Hex(Asc(Mid(Przyszlo_LAN, 13, 1))))
-                        Od14A = CStr(Dec_Hex(Asc(Mid(Przyszlo_LAN, 14, 1))))
-                        Od15A = CStr(Dec_Hex(Asc(Mid(Przyszlo_LAN, 15, 1))))
-                        Od16A = CStr(Dec_Hex(Asc(Mid(Przyszlo_LAN, 16, 1))))
-                        Od17A = CStr(Dec_Hex(Asc(Mid(Przyszlo_LAN, 17, 1))))
-                        Od18A = CStr(Dec_Hex(Asc(Mid(Przyszlo_LAN, 18, 1))))
-                        Od19A = CStr(Dec_Hex(Asc(Mid(Przyszlo_LAN, 19, 1))))
-                        Od20A = CStr(Dec_Hex(Asc(Mid(Przyszlo_LAN, 20, 1))))
-                        Od21A = CStr(Dec_Hex(Asc(Mid(Przyszlo_LAN, 21, 1))))
-                        Od22A = CStr(Dec_Hex(Asc(Mid(Przyszlo_LAN, 22, 1))))
-                        Od23A = CStr(Dec_Hex(Asc(Mid(Przyszlo_LAN, 23, 1))))
-                        Od24A = CStr(Dec_Hex(Asc(Mid(Przyszlo_LAN, 24, 1))))
-                        Od25A = CStr(Dec_Hex(Asc(Mid(Przyszlo_LAN, 25, 1))))
+                        Od1A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 1, 1)))
+                        Od2A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 2, 1)))
+                        Od3A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 3, 1)))
+                        Od4A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 4, 1)))
+                        Od5A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 5, 1)))
+                        Od6A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 6, 1)))
+                        Od7A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 7, 1)))
+                        Od8A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 8, 1)))
+                        Od9A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 9, 1)))
+                        Od10A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 10, 1)))
+                        Od11A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 11, 1)))
+                        Od12A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 12, 1)))
+                        Od13A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 13, 1)))
+                        Od14A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 14, 1)))
+                        Od15A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 15, 1)))
+                        Od16A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 16, 1)))
+                        Od17A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 17, 1)))
+                        Od18A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 18, 1)))
+                        Od19A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 19, 1)))
+                        Od20A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 20, 1)))
+                        Od21A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 21, 1)))
+                        Od22A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 22, 1)))
+                        Od23A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 23, 1)))
+                        Od24A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 24, 1)))
+                        Od25A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 25, 1)))
 
                         Od1 = Hex_Dec(Od1A)
                         Od2 = Hex_Dec(Od2A)
