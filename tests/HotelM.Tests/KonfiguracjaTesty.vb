@@ -53,7 +53,7 @@ Public Class KonfiguracjaTesty
     End Function
 
     <Fact>
-    Public Sub C1_C3_DodaneSterownikiSaNaLiscie()
+    Public Sub DodaneSterownikiSaNaLiscie()
         NowyKatalog()
         PierwszeUruchomienie()
         Dim okno = Otworz()
@@ -65,7 +65,7 @@ Public Class KonfiguracjaTesty
     End Sub
 
     <Fact>
-    Public Sub C2_WybranySterownikPokazujePanelIZapisujeTyp()
+    Public Sub WybranySterownikPokazujePanelIZapisujeTyp()
         Dim okno = Wybrany("E4")
         Assert.True(okno.Frame2440.Visible)
         Assert.Equal("DS-2440", okno.Kontrolery.Rows(0).Cells("Urzadzenie").Value)
@@ -87,7 +87,7 @@ Public Class KonfiguracjaTesty
     End Sub
 
     <Fact>
-    Public Sub C4_ZapisPaneluWracaPrzyWyborzeIDodajeKalendarz()
+    Public Sub ZapisPaneluWracaPrzyWyborzeIDodajeKalendarz()
         Dim okno = Wybrany("E1")
         okno.DS2400HLn1.Text = "Pokoj 12"
         okno.DS2400HLn1_rodzaj.Text = "2"
@@ -113,7 +113,7 @@ Public Class KonfiguracjaTesty
     End Sub
 
     <Fact>
-    Public Sub C5_UsuniecieOstatniejLinii()
+    Public Sub UsuniecieOstatniejLinii()
         NowyKatalog()
         PierwszeUruchomienie()
         Dim okno = Otworz()
@@ -124,7 +124,7 @@ Public Class KonfiguracjaTesty
     End Sub
 
     <Fact>
-    Public Sub C6_UstawienieCzasu()
+    Public Sub UstawienieCzasu()
         Dim okno = Wybrany("E1")
         okno.Kontrolery.Rows(0).Cells("Status").Value = ""
         okno.Klawisz_Ustaw_czas.PerformClick()
@@ -134,7 +134,7 @@ Public Class KonfiguracjaTesty
     End Sub
 
     <Fact>
-    Public Sub C7_ZmianaAdresuIP()
+    Public Sub ZmianaAdresuIP()
         NowyKatalog()
         PierwszeUruchomienie()
         Sterownik("127.0.0.3", "1007", "E1")
@@ -165,7 +165,7 @@ Public Class KonfiguracjaTesty
     End Sub
 
     <Fact>
-    Public Sub C8_C9_C10_KasowaniePamieci()
+    Public Sub KasowaniePamieci()
         Dim okno = Wybrany("E1")
         okno.DS2400H_kasowanie_zdarzen.PerformClick()
         Assert.Equal("Pamięć zdarzeń została skasowana", Komunikaty.Last())
@@ -191,7 +191,7 @@ Public Class KonfiguracjaTesty
     End Sub
 
     <Fact>
-    Public Sub C11_RodzajLiniiUkrywaCzujniki()
+    Public Sub RodzajLiniiUkrywaCzujniki()
         Dim okno = Wybrany("E1")
         okno.DS2400HLn3_rodzaj.SelectedItem = "0"
         Assert.False(okno.DS2400HTem3.Visible)
@@ -200,7 +200,7 @@ Public Class KonfiguracjaTesty
     End Sub
 
     <Fact>
-    Public Sub C12_KopiaBazy()
+    Public Sub KopiaBazy()
         NowyKatalog()
         PierwszeUruchomienie()
         Dim kopia As String = Path.GetFullPath("kopia.mdb")
@@ -217,7 +217,7 @@ Public Class KonfiguracjaTesty
     End Sub
 
     <Fact>
-    Public Sub C13_UsuniecieStarychZdarzen()
+    Public Sub UsuniecieStarychZdarzen()
         NowyKatalog()
         PierwszeUruchomienie()
         Dim baza As New ADODB.Connection
