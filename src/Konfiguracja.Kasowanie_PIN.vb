@@ -22,7 +22,7 @@ Partial Public Class Konfiguracja
         ' attempt ends the loop with Blad_Odczytu_Danych set to "tak" and a failure message.
         ile_prob = 1
         Me.Tasma.Maximum = 4
-        Tasma.Value = "0"
+        Tasma.Value = 0
         Do
             Od1 = 0 '&H0
             Od2 = 0 '&H0

@@ -29,9 +29,9 @@ Partial Public Class Konfiguracja
 
         ' Counts down once per failed attempt; the try made at zero is the last, so up to five
         ' sends, and the bar reaches 4 after the fourth failure.
-        Dim Proba As Integer = ("4")
+        Dim Proba As Integer = 4
         Tasma.Maximum = 4
-        Tasma.Value = ("0")
+        Tasma.Value = 0
 
         Do ' pętla ciągła odczytu danych
 

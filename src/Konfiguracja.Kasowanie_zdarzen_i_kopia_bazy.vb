@@ -16,7 +16,6 @@ Partial Public Class Konfiguracja
         ' method.
         On Error Resume Next
 
-        Dim Liczba_prob_X As String
         Dim YY As Integer
         Dim GU_Threader As System.Threading.Thread
         Dim GU_Liczba_bajtow_do_wyslania As String
@@ -28,10 +27,9 @@ Partial Public Class Konfiguracja
         Blad_Odczytu_Danych = "nie"
         ' With 4 retries there are at most 5 sends. The progress bar maximum of 4 counts the
         ' retries, not the sends.
-        Liczba_prob_X = "4"
-        YY = CInt(Liczba_prob_X)
+        YY = 4
         Me.Tasma.Maximum = 4
-        Me.Tasma.Value = CInt("0")
+        Me.Tasma.Value = 0
         Do
             Od1 = 0
             Od2 = 0
@@ -166,31 +164,31 @@ Partial Public Class Konfiguracja
                         Od24A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 24, 1)))
                         Od25A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 25, 1)))
 
-                        Od1 = CInt(Hex_Dec(Od1A))
-                        Od2 = CInt(Hex_Dec(Od2A))
-                        Od3 = CInt(Hex_Dec(Od3A))
-                        Od4 = CInt(Hex_Dec(Od4A))
-                        Od5 = CInt(Hex_Dec(Od5A))
-                        Od6 = CInt(Hex_Dec(Od6A))
-                        Od7 = CInt(Hex_Dec(Od7A))
-                        Od8 = CInt(Hex_Dec(Od8A))
-                        Od9 = CInt(Hex_Dec(Od9A))
-                        Od10 = CInt(Hex_Dec(Od10A))
-                        Od11 = CInt(Hex_Dec(Od11A))
-                        Od12 = CInt(Hex_Dec(Od12A))
-                        Od13 = CInt(Hex_Dec(Od13A))
-                        Od14 = CInt(Hex_Dec(Od14A))
-                        Od15 = CInt(Hex_Dec(Od15A))
-                        Od16 = CInt(Hex_Dec(Od16A))
-                        Od17 = CInt(Hex_Dec(Od17A))
-                        Od18 = CInt(Hex_Dec(Od18A))
-                        Od19 = CInt(Hex_Dec(Od19A))
-                        Od20 = CInt(Hex_Dec(Od20A))
-                        Od21 = CInt(Hex_Dec(Od21A))
-                        Od22 = CInt(Hex_Dec(Od22A))
-                        Od23 = CInt(Hex_Dec(Od23A))
-                        Od24 = CInt(Hex_Dec(Od24A))
-                        Od25 = CInt(Hex_Dec(Od25A))
+                        Od1 = Hex_Dec(Od1A)
+                        Od2 = Hex_Dec(Od2A)
+                        Od3 = Hex_Dec(Od3A)
+                        Od4 = Hex_Dec(Od4A)
+                        Od5 = Hex_Dec(Od5A)
+                        Od6 = Hex_Dec(Od6A)
+                        Od7 = Hex_Dec(Od7A)
+                        Od8 = Hex_Dec(Od8A)
+                        Od9 = Hex_Dec(Od9A)
+                        Od10 = Hex_Dec(Od10A)
+                        Od11 = Hex_Dec(Od11A)
+                        Od12 = Hex_Dec(Od12A)
+                        Od13 = Hex_Dec(Od13A)
+                        Od14 = Hex_Dec(Od14A)
+                        Od15 = Hex_Dec(Od15A)
+                        Od16 = Hex_Dec(Od16A)
+                        Od17 = Hex_Dec(Od17A)
+                        Od18 = Hex_Dec(Od18A)
+                        Od19 = Hex_Dec(Od19A)
+                        Od20 = Hex_Dec(Od20A)
+                        Od21 = Hex_Dec(Od21A)
+                        Od22 = Hex_Dec(Od22A)
+                        Od23 = Hex_Dec(Od23A)
+                        Od24 = Hex_Dec(Od24A)
+                        Od25 = Hex_Dec(Od25A)
 #Region "1 - Liczenie CCITT"
                         ' The reply's CRC is computed the same way as the sent one: bytes 1 to 23
                         ' followed by "0000" standing in for the two CRC bytes.
@@ -333,7 +331,7 @@ Partial Public Class Konfiguracja
 
             If Not (Spr Is Nothing) Then
                 ' The path is kept only for the .mdb filter, which is the only filter offered.
-                If SaveFile1.FilterIndex = "1" Then
+                If SaveFile1.FilterIndex = 1 Then
                     Scieszka_do_MDB = SaveFile1.FileName
 
                 End If

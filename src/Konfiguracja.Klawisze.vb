@@ -86,7 +86,7 @@ Partial Public Class Konfiguracja
         Frame2440.Visible = False
         Frame2400H.Visible = False
         ' 999 lies outside 0 to 200, so the next click asks for a row to be chosen again.
-        Ktora = "999"
+        Ktora = 999
 
     End Sub
 

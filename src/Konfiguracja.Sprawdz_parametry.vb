@@ -22,9 +22,9 @@ Partial Public Class Konfiguracja
         Dim DaneSend As Byte()
         ' This allows two retries after the first try. With Tasma.Maximum at 4, the bar goes 0, 3,
         ' 4.
-        Dim max As Integer = "2"
+        Dim max As Integer = 2
         Tasma.Maximum = 4
-        Tasma.Value = "0"
+        Tasma.Value = 0
 ET02:
         ' Only numeric fields 1 to 18 are cleared here; the text fields are all cleared, so no
         ' reply bytes of an earlier attempt or call are compared with the checksum.

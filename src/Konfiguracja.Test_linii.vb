@@ -13,9 +13,9 @@ Partial Public Class Konfiguracja
         Dim FromBytes As Byte()
         ' Retries left after the current try. There are five sends in all (rroi 4 down to 0), and
         ' after each failed one the bar shows 4 - rroi, so 1 to 4.
-        Dim rroi As Int32 = "4"
+        Dim rroi As Int32 = 4
         Tasma.Maximum = 4
-        Tasma.Value = "0"
+        Tasma.Value = 0
 9:
         Od1 = 0
         Od2 = 0

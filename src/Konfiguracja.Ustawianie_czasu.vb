@@ -29,14 +29,13 @@ Partial Public Class Konfiguracja
 
         Dim BufferZnakow As Byte()
 
-        Dim Time As String = "4"
         Dim IloscRamekTX As Integer
         ' Starts at 4 and is only tested for zero after a failed attempt, so the frame is sent up
         ' to five times before the read error is set.
-        IloscRamekTX = Time
+        IloscRamekTX = 4
 
         Tasma.Maximum = 4
-        Tasma.Value = "0"
+        Tasma.Value = 0
 
 Kontynuuj19:
 

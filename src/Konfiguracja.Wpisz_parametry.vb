@@ -24,9 +24,9 @@ Partial Public Class Konfiguracja
         Blad_Odczytu_Danych = "nie"
         Dim sData As Byte()
         Dim ProbCounter As Integer
-        ProbCounter = "4"
+        ProbCounter = 4
         Tasma.Maximum = 4
-        Tasma.Value = "0"
+        Tasma.Value = 0
         Do
             Od1 = 0 : Od2 = 0 : Od3 = 0 : Od4 = 0 : Od5 = 0 : Od6 = 0 : Od7 = 0 : Od8 = 0 : Od9 = 0 : Od10 = 0
             Od11 = 0 : Od12 = 0 : Od13 = 0 : Od14 = 0 : Od15 = 0 : Od16 = 0 : Od17 = 0 : Od18 = 0

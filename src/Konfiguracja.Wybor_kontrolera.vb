@@ -21,7 +21,7 @@ Partial Public Class Konfiguracja
         Frame2400H.Visible = False
         ' "999" lies outside the 0–200 range tested below, so no line counts as selected until the
         ' grid value is read.
-        Ktora = "999"
+        Ktora = 999
         Tasma.Value = 0
         ' The grid stays disabled while this runs so a second click cannot start another load. It
         ' is re-enabled on the empty-address exit and at the end.
@@ -66,7 +66,7 @@ Partial Public Class Konfiguracja
         Od18A = ""
 
         Klawisz_Zmien_IP.Visible = True
-        Ktora = "999"
+        Ktora = 999
         ' "XX" marks a field not yet loaded from the database.
         AdresBR = "XX"
         NazwaBR = "XX"

@@ -70,7 +70,7 @@ Partial Public Class Konfiguracja
         AdresBR = My.Settings.AdresProgramowania : PortBR = "1007"
         ' The frame carries controller 0; Ktora stays the controller selected in the grid, whose
         ' row is written at the end.
-        Dim Ktora_ramki As Integer = CType("0", Integer)
+        Dim Ktora_ramki As Integer = 0
         'sposób składania podany został na pierwszej stronie dotyczącej komend w sterownikach
         B1 = "EB" : B1A = "BB" : B4 = "03"
         B4A = Dec_Hex(Ktora_ramki)
@@ -189,31 +189,31 @@ Partial Public Class Konfiguracja
                 ' 0xEB.
                 If (Hex(Asc(Mid(Przyszlo_LAN, 1, 2)))) = "EB" Then
                     'kompletują nam się dane
-                    Od1A = CStr(Dec_Hex(Asc(Mid(Przyszlo_LAN, 1, 1))))
-                    Od2A = CStr(Dec_Hex(Asc(Mid(Przyszlo_LAN, 2, 1))))
-                    Od3A = CStr(Dec_Hex(Asc(Mid(Przyszlo_LAN, 3, 1))))
-                    Od4A = CStr(Dec_Hex(Asc(Mid(Przyszlo_LAN, 4, 1))))
-                    Od5A = CStr(Dec_Hex(Asc(Mid(Przyszlo_LAN, 5, 1))))
-                    Od6A = CStr(Dec_Hex(Asc(Mid(Przyszlo_LAN, 6, 1))))
-                    Od7A = CStr(Dec_Hex(Asc(Mid(Przyszlo_LAN, 7, 1))))
-                    Od8A = CStr(Dec_Hex(Asc(Mid(Przyszlo_LAN, 8, 1))))
-                    Od9A = CStr(Dec_Hex(Asc(Mid(Przyszlo_LAN, 9, 1))))
-                    Od10A = CStr(Dec_Hex(Asc(Mid(Przyszlo_LAN, 10, 1))))
-                    Od11A = CStr(Dec_Hex(Asc(Mid(Przyszlo_LAN, 11, 1))))
-                    Od12A = CStr(Dec_Hex(Asc(Mid(Przyszlo_LAN, 12, 1))))
-                    Od13A = CStr(Dec_Hex(Asc(Mid(Przyszlo_LAN, 13, 1))))
-                    Od14A = CStr(Dec_Hex(Asc(Mid(Przyszlo_LAN, 14, 1))))
-                    Od15A = CStr(Dec_Hex(Asc(Mid(Przyszlo_LAN, 15, 1))))
-                    Od16A = CStr(Dec_Hex(Asc(Mid(Przyszlo_LAN, 16, 1))))
-                    Od17A = CStr(Dec_Hex(Asc(Mid(Przyszlo_LAN, 17, 1))))
-                    Od18A = CStr(Dec_Hex(Asc(Mid(Przyszlo_LAN, 18, 1))))
-                    Od19A = CStr(Dec_Hex(Asc(Mid(Przyszlo_LAN, 19, 1))))
-                    Od20A = CStr(Dec_Hex(Asc(Mid(Przyszlo_LAN, 20, 1))))
-                    Od21A = CStr(Dec_Hex(Asc(Mid(Przyszlo_LAN, 21, 1))))
-                    Od22A = CStr(Dec_Hex(Asc(Mid(Przyszlo_LAN, 22, 1))))
-                    Od23A = CStr(Dec_Hex(Asc(Mid(Przyszlo_LAN, 23, 1))))
-                    Od24A = CStr(Dec_Hex(Asc(Mid(Przyszlo_LAN, 24, 1))))
-                    Od25A = CStr(Dec_Hex(Asc(Mid(Przyszlo_LAN, 25, 1))))
+                    Od1A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 1, 1)))
+                    Od2A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 2, 1)))
+                    Od3A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 3, 1)))
+                    Od4A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 4, 1)))
+                    Od5A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 5, 1)))
+                    Od6A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 6, 1)))
+                    Od7A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 7, 1)))
+                    Od8A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 8, 1)))
+                    Od9A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 9, 1)))
+                    Od10A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 10, 1)))
+                    Od11A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 11, 1)))
+                    Od12A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 12, 1)))
+                    Od13A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 13, 1)))
+                    Od14A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 14, 1)))
+                    Od15A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 15, 1)))
+                    Od16A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 16, 1)))
+                    Od17A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 17, 1)))
+                    Od18A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 18, 1)))
+                    Od19A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 19, 1)))
+                    Od20A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 20, 1)))
+                    Od21A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 21, 1)))
+                    Od22A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 22, 1)))
+                    Od23A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 23, 1)))
+                    Od24A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 24, 1)))
+                    Od25A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 25, 1)))
                     Od1 = Hex_Dec(Od1A) : Od2 = Hex_Dec(Od2A) : Od3 = Hex_Dec(Od3A) : Od4 = Hex_Dec(Od4A) : Od5 = Hex_Dec(Od5A) : Od6 = Hex_Dec(Od6A)
                     Od7 = Hex_Dec(Od7A) : Od8 = Hex_Dec(Od8A) : Od9 = Hex_Dec(Od9A) : Od10 = Hex_Dec(Od10A) : Od11 = Hex_Dec(Od11A)
                     Od12 = Hex_Dec(Od12A) : Od13 = Hex_Dec(Od13A) : Od14 = Hex_Dec(Od14A) : Od15 = Hex_Dec(Od15A) : Od16 = Hex_Dec(Od16A) : Od17 = Hex_Dec(Od17A) : Od18 = Hex_Dec(Od18A)
@@ -240,8 +240,8 @@ Partial Public Class Konfiguracja
         rsAutoNumer.ActiveConnection = conWSW_1
         rsAutoNumer.Open(Str_SQL, conWSW_1, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
         ' Only the selected controller's row is written.
-        rsAutoNumer.Fields("Adres").Value = CStr(KodIP.Text)
-        rsAutoNumer.Fields("Port").Value = CStr(cboPort.Text)
+        rsAutoNumer.Fields("Adres").Value = KodIP.Text
+        rsAutoNumer.Fields("Port").Value = cboPort.Text
         rsAutoNumer.Update()
         rsAutoNumer.Close()
         conWSW_1.Close()

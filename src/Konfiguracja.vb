@@ -98,10 +98,9 @@ Partial Public Class Konfiguracja
     Dim Koniec As String = "nie"
     Dim Nazwa0, Nazwa1, Nazwa2, Nazwa3, Nazwa4, Nazwa5, Nazwa6, Nazwa7, Nazwa00, Nazwa11, Nazwa22, Nazwa33, Nazwa44, Nazwa55, Nazwa66, Nazwa77 As String
     ''' <summary>
-    ''' This holds 999 from construction, not 0, until something assigns it. It is parsed from text
-    ''' once, when the form is created.
+    ''' This holds 999 from construction, not 0, until something assigns it.
     ''' </summary>
-    Dim Ktora As Integer = CInt("999")
+    Dim Ktora As Integer = 999
     Dim RodzajCzytnika As String
     Dim CzytnikKart As String = ""
     Dim PortCz As String
