@@ -15,7 +15,7 @@ Partial Public Class Konfiguracja
 
         Dim OdpowiedzD As Integer = MsgBox("Czy chcesz zainstalować kolejne urządzenie", vbOKCancel, "Zalvanix")
         ' Cancel returns 2, and then Polecenie stays "nic".
-        If OdpowiedzD = "2" Then
+        If OdpowiedzD = MsgBoxResult.Cancel Then
             Polecenie = "nic"
             Exit Sub
         Else
@@ -31,7 +31,7 @@ Partial Public Class Konfiguracja
         Frame2400H.Visible = False
         Frame2440.Visible = False
         Dim Odpowiedz As Integer = MsgBox("Czy chcesz usunąc ostatnią linię", vbOKCancel, "Zalvanix")
-        If Odpowiedz = 1 Then
+        If Odpowiedz = MsgBoxResult.Ok Then
             Dim DB As Recordset
             Dim SQL As String = "SELECT * FROM hotelgate"
             Dim DBP As Connection
@@ -39,9 +39,8 @@ Partial Public Class Konfiguracja
             DBP.Open(string_bazy)
             DB = New Recordset
             DB.ActiveConnection = DBP
-            ' Cursor type 3 (static) and lock type 3 (optimistic) let this recordset use MoveLast
-            ' and Delete.
-            DB.Open(SQL, DBP, 3, 3)
+            ' A static cursor with optimistic locking lets this recordset use MoveLast and Delete.
+            DB.Open(SQL, DBP, CursorTypeEnum.adOpenStatic, LockTypeEnum.adLockOptimistic)
             ' The query sets no order, so "last" is the last row in whatever order the provider
             ' returns.
             DB.MoveLast()
@@ -98,7 +97,7 @@ Partial Public Class Konfiguracja
         DBP.Open(string_bazy)
         DB = New Recordset
         DB.ActiveConnection = DBP
-        DB.Open("SELECT * FROM hotelgate ORDER BY Lp", DBP, 3, 3)
+        DB.Open("SELECT * FROM hotelgate ORDER BY Lp", DBP, CursorTypeEnum.adOpenStatic, LockTypeEnum.adLockOptimistic)
         If Err.Number <> 0 Then MsgBox("Brak dostępu do bazy danych", MsgBoxStyle.Critical, "Zalvanix") : Exit Sub
         If Polecenie = "dodaj linie" Then
             ' Only the last controller can be deleted, so the count is the next free number.
@@ -175,7 +174,7 @@ Partial Public Class Konfiguracja
     Private Sub Klawisz_Usun_dane_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Klawisz_Usun_dane.Click
         On Error Resume Next
         Dim Odpowiedz As Integer = MsgBox("Czy chcesz usunąć zdarzenia starsze niż " & Do_dnia.Text, vbOKCancel, "Zalvanix")
-        If Odpowiedz = 1 Then
+        If Odpowiedz = MsgBoxResult.Ok Then
             ' Data is kept as yyyymmdd text, so text order is date order.
             Dim Granica As String = Format(Do_dnia.Value, "yyyyMMdd")
             Dim DB As Recordset
@@ -184,7 +183,7 @@ Partial Public Class Konfiguracja
             DBP.Open(string_bazy)
             DB = New Recordset
             DB.ActiveConnection = DBP
-            DB.Open("SELECT * FROM hotelraport ORDER BY Lp", DBP, 3, 3)
+            DB.Open("SELECT * FROM hotelraport ORDER BY Lp", DBP, CursorTypeEnum.adOpenStatic, LockTypeEnum.adLockOptimistic)
             If Err.Number <> 0 Then MsgBox("Brak dostępu do bazy danych", MsgBoxStyle.Critical, "Zalvanix") : Exit Sub
             Do Until DB.EOF
                 If "" & DB.Fields("Data").Value < Granica Then DB.Delete()

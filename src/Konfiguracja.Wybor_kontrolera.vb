@@ -115,8 +115,7 @@ Partial Public Class Konfiguracja
             Dim rstg0 As ADODB.Recordset
             rstg0 = New ADODB.Recordset
             rstg0.ActiveConnection = Ustawienia_cnn
-            ' 3 and 3 are adOpenStatic and adLockOptimistic.
-            rstg0.Open(cmdstg0, Ustawienia_cnn, 3, 3)
+            rstg0.Open(cmdstg0, Ustawienia_cnn, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
             KodIP.Text = rstg0.Fields("Adres").Value
             AdresBR = rstg0.Fields("Adres").Value
             cboPort.Text = rstg0.Fields("Port").Value
@@ -163,7 +162,7 @@ Partial Public Class Konfiguracja
             If Len(KodIP.Text) > 0 Then
                 Test_linii_LAN_X()
             Else
-                MsgBox("Proszę wpisać adres IP", 16, "Zalvanix")
+                MsgBox("Proszę wpisać adres IP", MsgBoxStyle.Critical, "Zalvanix")
                 Ustawienia_cnn.Close()
                 Kontrolery.Enabled = True
                 Exit Sub
@@ -183,7 +182,7 @@ Partial Public Class Konfiguracja
                 cmdstg0_update = "SELECT * FROM hotelgate WHERE [Num] LIKE '" & Ktora & "' "
                 rsud = New ADODB.Recordset
                 rsud.ActiveConnection = Ustawienia_cnn
-                rsud.Open(cmdstg0, Ustawienia_cnn, 3, 3)
+                rsud.Open(cmdstg0, Ustawienia_cnn, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
                 ' On success the stored Status is cleared and Typ takes the model code Od2A from
                 ' the reply.
                 rsud.Fields("Status").Value = ""

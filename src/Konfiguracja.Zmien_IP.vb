@@ -18,10 +18,9 @@ Partial Public Class Konfiguracja
             MsgBox("proszę wpisać Adres IP", MsgBoxStyle.Critical, "Zalvanix")
             Exit Sub
         End If
-        Dim Wybor As String
-        Wybor = CStr(MsgBox("Czy zwora na płytce jest w pozycji PROG ?", MsgBoxStyle.OkCancel, "Zalvanix"))
-        ' CStr of MsgBoxResult.Cancel gives "2", so only Cancel stops here.
-        If Wybor = "2" Then
+        Dim Wybor As MsgBoxResult
+        Wybor = MsgBox("Czy zwora na płytce jest w pozycji PROG ?", MsgBoxStyle.OkCancel, "Zalvanix")
+        If Wybor = MsgBoxResult.Cancel Then
             Exit Sub
         End If
         Zmien_IP_X()
