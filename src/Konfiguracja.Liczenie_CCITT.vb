@@ -190,7 +190,6 @@ Partial Public Class Konfiguracja
         ' The column is named from the last grid row: controller 5 gives "L5".
         SQLStr = "L" & Kontrolery.Rows(Kontrolery.RowCount - 1).Cells(0).Value
         Cn = New ADODB.Connection
-        Cn = New ADODB.Connection
         Cn.Open(string_bazy)
         ' Doubling "]" keeps the name inside the brackets. NULL lets existing rows take the column
         ' without a default.

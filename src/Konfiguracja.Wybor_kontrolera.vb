@@ -177,9 +177,7 @@ Partial Public Class Konfiguracja
                 Kontrolery.CurrentRow.Cells("Data").Value = "20" & Od6A & "-" & Od7A & "-" & Od8A
                 Kontrolery.CurrentRow.Cells("Godzina").Value = Od9A & ":" & Od10A
 
-                Dim cmdstg0_update As String
                 Dim rsud As ADODB.Recordset
-                cmdstg0_update = "SELECT * FROM hotelgate WHERE [Num] LIKE '" & Ktora & "' "
                 rsud = New ADODB.Recordset
                 rsud.ActiveConnection = Ustawienia_cnn
                 rsud.Open(cmdstg0, Ustawienia_cnn, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
@@ -469,7 +467,6 @@ Partial Public Class Konfiguracja
                 TypBR = "E4"
 
                 RodzajBR = "00"
-                Dim Typ_2440 As String = Od4A
                 Frame2440.Text = Od2A & Od3A & Od4A & Od5A & "-" & Od15A & Od16A & Od17A & Od18A & Od19A & Od20A
                 DS2440Ln0_rodzaj.Items.Clear()
                 DS2440Ln0_rodzaj.Items.Add("0")
