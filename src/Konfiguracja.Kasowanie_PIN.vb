@@ -64,9 +64,9 @@ Partial Public Class Konfiguracja
             Od19A = "" : Od20A = "" : Od21A = "" : Od22A = "" : Od23A = "" : Od24A = "" : Od25A = ""
             Przyszlo_LAN = ""
 
-            Dim msg_decoded As String
+            Dim Ramka As String
             Dim d As System.Threading.Thread
-            Dim ReceiveEndPoint As Net.IPEndPoint
+            Dim RemoteEndPoint As Net.IPEndPoint
 
             Dim S1 As String
             Dim S2 As String
@@ -135,7 +135,7 @@ Partial Public Class Konfiguracja
 
             Me.Refresh()
 
-            msg_decoded = _
+            Ramka = _
                 Chr(Hex_Dec((S1))) + _
                 Chr(Hex_Dec((S2))) + _
                 Chr(Hex_Dec((S3))) + _
@@ -162,7 +162,7 @@ Partial Public Class Konfiguracja
                 Chr(Hex_Dec((S24))) + _
                 Chr(Hex_Dec((S25)))
 
-            ReceiveEndPoint = New System.Net.IPEndPoint(Net.IPAddress.Parse(AdresBR), CInt(cboPort.Text))
+            RemoteEndPoint = New System.Net.IPEndPoint(Net.IPAddress.Parse(AdresBR), CInt(cboPort.Text))
             ' The thread is started before the send, so it is already running when a quick reply
             ' comes back. As a background thread it does not keep the application alive.
             ' Polling for the reply starts from an empty string. This method only ever clears
@@ -172,8 +172,8 @@ Partial Public Class Konfiguracja
             d.IsBackground = True
             d.Start()
 
-            bBuffer = System.Text.Encoding.Default.GetBytes(msg_decoded)
-            Zmienne_publiczne.Client.Send(bBuffer, bBuffer.Length, ReceiveEndPoint)
+            bBuffer = System.Text.Encoding.Default.GetBytes(Ramka)
+            Zmienne_publiczne.Client.Send(bBuffer, bBuffer.Length, RemoteEndPoint)
             ' A port that is no number or is taken, or a failed send, makes this attempt the last.
             If Err.Number <> 0 Then ile_prob = 0
             ' Timer gives seconds since midnight with a fraction, but CzasStart is an Integer, so

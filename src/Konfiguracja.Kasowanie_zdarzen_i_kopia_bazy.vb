@@ -16,9 +16,9 @@ Partial Public Class Konfiguracja
         ' method.
         On Error Resume Next
 
-        Dim YY As Integer
+        Dim ile_prob As Integer
         Dim GU_Threader As System.Threading.Thread
-        Dim GU_Liczba_bajtow_do_wyslania As String
+        Dim Ramka As String
 
         ' The shared UDP client is closed and bound again to the port in cboPort before each
         ' clear.
@@ -27,7 +27,7 @@ Partial Public Class Konfiguracja
         Blad_Odczytu_Danych = "nie"
         ' With 4 retries there are at most 5 sends. The progress bar maximum of 4 counts the
         ' retries, not the sends.
-        YY = 4
+        ile_prob = 4
         Me.Tasma.Maximum = 4
         Me.Tasma.Value = 0
         Do
@@ -70,8 +70,8 @@ Partial Public Class Konfiguracja
             Od19A = "" : Od20A = "" : Od21A = "" : Od22A = "" : Od23A = "" : Od24A = "" : Od25A = ""
             Przyszlo_LAN = ""
 
-            Dim CMD_sedzowcystart As String = "EB" 'EB
-            Dim CMD_sedzowc As String = "BB" 'BB
+            Dim Naglowek_Ramki As String = "EB" 'EB
+            Dim Naglowek_Ramki2 As String = "BB" 'BB
             Dim CMD As String = "54" 'typ komunikatu
             Dim Nr_kontrolera As String = Dec_Hex(Ktora)
             Dim D1 As String = "00" 'DANE 1
@@ -98,7 +98,7 @@ Partial Public Class Konfiguracja
 #Region "1 - Liczenie CCITT"
             ' The CRC is computed over the whole 25-byte frame with both CRC bytes held at "00".
             ' The result then replaces them in the frame that is sent.
-            LiczbaCCITTdoPoliczenia = CMD_sedzowcystart & CMD_sedzowc & CMD & Nr_kontrolera & D1 & D2 & D3 & D4 & D5 & D1A & D2A & D3A & D4A & D5A & D6 & D7 & D8 & D9 & D10 & D6A & D7A & D8A & D9A & CRC_H_STRING & CRC_L_STRING
+            LiczbaCCITTdoPoliczenia = Naglowek_Ramki & Naglowek_Ramki2 & CMD & Nr_kontrolera & D1 & D2 & D3 & D4 & D5 & D1A & D2A & D3A & D4A & D5A & D6 & D7 & D8 & D9 & D10 & D6A & D7A & D8A & D9A & CRC_H_STRING & CRC_L_STRING
             LICZENIE_CCITT_ELARM()
             CRC_H_STRING = Dec_Hex(CRC_H)
             CRC_L_STRING = Dec_Hex(CRC_L)
@@ -106,7 +106,7 @@ Partial Public Class Konfiguracja
             Me.Refresh()
             ' The frame is 25 bytes: EB, BB, command 54, controller number, 19 zero data bytes,
             ' then CRC high and CRC low.
-            GU_Liczba_bajtow_do_wyslania = Chr(Hex_Dec(CMD_sedzowcystart)) & Chr(Hex_Dec(CMD_sedzowc)) & Chr(Hex_Dec(CMD)) & Chr(Hex_Dec(Nr_kontrolera)) & Chr(Hex_Dec(D1)) & Chr(Hex_Dec(D2)) & Chr(Hex_Dec(D3)) & Chr(Hex_Dec(D4)) & Chr(Hex_Dec(D5)) & Chr(Hex_Dec(D1A)) & Chr(Hex_Dec(D2A)) & Chr(Hex_Dec(D3A)) & Chr(Hex_Dec(D4A)) & Chr(Hex_Dec(D5A)) & Chr(Hex_Dec(D6)) & Chr(Hex_Dec(D7)) & Chr(Hex_Dec(D8)) & Chr(Hex_Dec(D9)) & Chr(Hex_Dec(D10)) & Chr(Hex_Dec(D6A)) & Chr(Hex_Dec(D7A)) & Chr(Hex_Dec(D8A)) & Chr(Hex_Dec(D9A)) & Chr(Hex_Dec(CRC_H_STRING)) & Chr(Hex_Dec(CRC_L_STRING))
+            Ramka = Chr(Hex_Dec(Naglowek_Ramki)) & Chr(Hex_Dec(Naglowek_Ramki2)) & Chr(Hex_Dec(CMD)) & Chr(Hex_Dec(Nr_kontrolera)) & Chr(Hex_Dec(D1)) & Chr(Hex_Dec(D2)) & Chr(Hex_Dec(D3)) & Chr(Hex_Dec(D4)) & Chr(Hex_Dec(D5)) & Chr(Hex_Dec(D1A)) & Chr(Hex_Dec(D2A)) & Chr(Hex_Dec(D3A)) & Chr(Hex_Dec(D4A)) & Chr(Hex_Dec(D5A)) & Chr(Hex_Dec(D6)) & Chr(Hex_Dec(D7)) & Chr(Hex_Dec(D8)) & Chr(Hex_Dec(D9)) & Chr(Hex_Dec(D10)) & Chr(Hex_Dec(D6A)) & Chr(Hex_Dec(D7A)) & Chr(Hex_Dec(D8A)) & Chr(Hex_Dec(D9A)) & Chr(Hex_Dec(CRC_H_STRING)) & Chr(Hex_Dec(CRC_L_STRING))
 
             Dim sendto As New System.Net.IPEndPoint(System.Net.IPAddress.Parse(Me.AdresBR), CInt(Me.cboPort.Text))
 
@@ -120,11 +120,11 @@ Partial Public Class Konfiguracja
 
             ' Chr and Encoding.Default both use the system ANSI code page, so bytes above 7F such
             ' as EB and BB keep their values.
-            Dim data As Byte() = System.Text.Encoding.Default.GetBytes(GU_Liczba_bajtow_do_wyslania)
+            Dim data As Byte() = System.Text.Encoding.Default.GetBytes(Ramka)
 
             Zmienne_publiczne.Client.Send(data, data.Length, sendto)
             ' A port that is no number or is taken, or a failed send, makes this try the last.
-            If Err.Number <> 0 Then YY = 0
+            If Err.Number <> 0 Then ile_prob = 0
 
             CzasStart = DateAndTime.Timer
             ' Timer counts seconds, so each try waits about 2 seconds. DoEvents keeps the form
@@ -206,14 +206,14 @@ Partial Public Class Konfiguracja
                 Exit Do
             Else
                 ' Blad_Odczytu_Danych becomes "tak" only after the last try has failed.
-                If YY = 0 Then
+                If ile_prob = 0 Then
                     Blad_Odczytu_Danych = "tak"
                     Exit Do
                 Else
-                    YY = YY - 1
+                    ile_prob = ile_prob - 1
                     ' The bar moves one step per failed try, from 1 after the first failure to 4
                     ' before the last send.
-                    Me.Tasma.Value = Me.Tasma.Maximum - YY
+                    Me.Tasma.Value = Me.Tasma.Maximum - ile_prob
                     ' Pause before sending again.
                     Sleep(500)
                 End If

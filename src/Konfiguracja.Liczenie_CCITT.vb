@@ -186,14 +186,14 @@ Partial Public Class Konfiguracja
     Private Sub Dodawanie_linii_do_pliku_hotel()
         On Error Resume Next
         Dim Cn As ADODB.Connection
-        Dim SQLStr As String = "0"
+        Dim Kolumna As String = "0"
         ' The column is named from the last grid row: controller 5 gives "L5".
-        SQLStr = "L" & Kontrolery.Rows(Kontrolery.RowCount - 1).Cells(0).Value
+        Kolumna = "L" & Kontrolery.Rows(Kontrolery.RowCount - 1).Cells(0).Value
         Cn = New ADODB.Connection
         Cn.Open(string_bazy)
         ' Doubling "]" keeps the name inside the brackets. NULL lets existing rows take the column
         ' without a default.
-        Dim s3 As String = "ALTER TABLE hotel ADD [" & Replace(SQLStr, "]", "]]") & "] NVarChar(8) NULL"
+        Dim s3 As String = "ALTER TABLE hotel ADD [" & Replace(Kolumna, "]", "]]") & "] NVarChar(8) NULL"
         ' If the column already exists, this raises and Resume Next goes on to Close.
         Cn.Execute(s3)
         Cn.Close()

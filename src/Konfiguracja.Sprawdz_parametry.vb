@@ -22,7 +22,7 @@ Partial Public Class Konfiguracja
         Dim DaneSend As Byte()
         ' This allows two retries after the first try. With Tasma.Maximum at 4, the bar goes 0, 3,
         ' 4.
-        Dim max As Integer = 2
+        Dim ile_prob As Integer = 2
         Tasma.Maximum = 4
         Tasma.Value = 0
 ET02:
@@ -36,12 +36,12 @@ ET02:
         Przyszlo_LAN = ""
         Dim ThrReceive As Threading.Thread
         Dim endPoint As System.Net.IPEndPoint
-        Dim Offset1 As String = "EB"
+        Dim Naglowek_Ramki As String = "EB"
         Dim Offset2, Offset3, Offset4, Offset5, Offset6, Offset7, Offset8, Offset9, Offset10 As String
-        Dim Offset1i As String = "BB"
+        Dim Naglowek_Ramki2 As String = "BB"
         Dim Offset11, Offset12, Offset13, Offset14, Offset15, Offset16 As String
-        Dim Offset17 As String = "53"
-        Dim Od As String = Dec_Hex(Ktora)
+        Dim Rozkaz As String = "53"
+        Dim Nr_kontrolera As String = Dec_Hex(Ktora)
         Dim Do1 As String = "00"
         Dim Do2 As String = "00"
         Dim Do3 As String = "00"
@@ -52,7 +52,7 @@ ET02:
 
         ' The request is 24 bytes: EB BB 53, the device number, then twenty zero bytes. The
         ' checksum is computed while the last two bytes are still zero, then written into them.
-        LiczbaCCITTdoPoliczenia = Offset1 & Offset1i & Offset17 & Od & Do1 & Do2 & Do3 & Do4 & Do5 & Offset2 & Offset3 & Offset4 & Offset5 & Offset6 & Offset7 & Offset8 & Offset9 & Offset10 & Offset11 & Offset12 & Offset13 & Offset14 & Offset15 & Offset16
+        LiczbaCCITTdoPoliczenia = Naglowek_Ramki & Naglowek_Ramki2 & Rozkaz & Nr_kontrolera & Do1 & Do2 & Do3 & Do4 & Do5 & Offset2 & Offset3 & Offset4 & Offset5 & Offset6 & Offset7 & Offset8 & Offset9 & Offset10 & Offset11 & Offset12 & Offset13 & Offset14 & Offset15 & Offset16
         LICZENIE_CCITT_ELARM()
         Offset15 = Dec_Hex(CRC_H)
         Offset16 = Dec_Hex(CRC_L)
@@ -60,7 +60,7 @@ ET02:
 
         ' Each hex pair becomes one character. Bytes above 127 arrive intact only if Chr and
         ' Encoding.Default map through the same code page.
-        Dim Nap As String = Chr(Hex_Dec(Offset1)) & Chr(Hex_Dec(Offset1i)) & Chr(Hex_Dec(Offset17)) & Chr(Hex_Dec(Od)) & Chr(Hex_Dec(Do1)) & Chr(Hex_Dec(Do2)) & Chr(Hex_Dec(Do3)) & Chr(Hex_Dec(Do4)) & Chr(Hex_Dec(Do5)) & Chr(Hex_Dec(Offset2)) & Chr(Hex_Dec(Offset3)) & Chr(Hex_Dec(Offset4)) & Chr(Hex_Dec(Offset5)) & Chr(Hex_Dec(Offset6)) & Chr(Hex_Dec(Offset7)) & Chr(Hex_Dec(Offset8)) & Chr(Hex_Dec(Offset9)) & Chr(Hex_Dec(Offset10)) & Chr(Hex_Dec(Offset11)) & Chr(Hex_Dec(Offset12)) & Chr(Hex_Dec(Offset13)) & Chr(Hex_Dec(Offset14)) & Chr(Hex_Dec(Offset15)) & Chr(Hex_Dec(Offset16))
+        Dim Ramka As String = Chr(Hex_Dec(Naglowek_Ramki)) & Chr(Hex_Dec(Naglowek_Ramki2)) & Chr(Hex_Dec(Rozkaz)) & Chr(Hex_Dec(Nr_kontrolera)) & Chr(Hex_Dec(Do1)) & Chr(Hex_Dec(Do2)) & Chr(Hex_Dec(Do3)) & Chr(Hex_Dec(Do4)) & Chr(Hex_Dec(Do5)) & Chr(Hex_Dec(Offset2)) & Chr(Hex_Dec(Offset3)) & Chr(Hex_Dec(Offset4)) & Chr(Hex_Dec(Offset5)) & Chr(Hex_Dec(Offset6)) & Chr(Hex_Dec(Offset7)) & Chr(Hex_Dec(Offset8)) & Chr(Hex_Dec(Offset9)) & Chr(Hex_Dec(Offset10)) & Chr(Hex_Dec(Offset11)) & Chr(Hex_Dec(Offset12)) & Chr(Hex_Dec(Offset13)) & Chr(Hex_Dec(Offset14)) & Chr(Hex_Dec(Offset15)) & Chr(Hex_Dec(Offset16))
         endPoint = New System.Net.IPEndPoint(System.Net.IPAddress.Parse(AdresBR), CInt(cboPort.Text))
         ' The listener starts before the send so an early reply can be caught. Przyszlo_LAN is
         ' filled outside this method.
@@ -68,7 +68,7 @@ ET02:
         ThrReceive = New Threading.Thread(AddressOf Receivedata)
         ThrReceive.IsBackground = True
         ThrReceive.Start()
-        DaneSend = System.Text.Encoding.Default.GetBytes(Nap)
+        DaneSend = System.Text.Encoding.Default.GetBytes(Ramka)
         Client.Send(DaneSend, DaneSend.Length, endPoint)
         ' Timer counts seconds since midnight. Storing it in an Integer rounds it, so the wait
         ' lasts roughly 1.5 to 2.5 seconds.
@@ -169,13 +169,13 @@ ET02:
             Par20 = Od23A
             GoTo ET141
         End If
-        If max = 0 Then
+        If ile_prob = 0 Then
             Blad_Odczytu_Danych = "tak"
             GoTo ET141
         End If
 
-        max = max - 1
-        Tasma.Value = Tasma.Maximum - max
+        ile_prob = ile_prob - 1
+        Tasma.Value = Tasma.Maximum - ile_prob
         ' This blocks the form for half a second before the next attempt.
         Sleep(500)
         GoTo ET02

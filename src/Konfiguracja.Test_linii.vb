@@ -10,10 +10,10 @@ Partial Public Class Konfiguracja
         Client.Close()
         Client = New System.Net.Sockets.UdpClient(CInt(cboPort.Text))
         Blad_Odczytu_Danych = "nie"
-        Dim FromBytes As Byte()
-        ' Retries left after the current try. There are five sends in all (rroi 4 down to 0), and
-        ' after each failed one the bar shows 4 - rroi, so 1 to 4.
-        Dim rroi As Int32 = 4
+        Dim ByteToSend As Byte()
+        ' Retries left after the current try. There are five sends in all (ile_prob 4 down to 0),
+        ' and after each failed one the bar shows 4 - ile_prob, so 1 to 4.
+        Dim ile_prob As Int32 = 4
         Tasma.Maximum = 4
         Tasma.Value = 0
 9:
@@ -129,8 +129,8 @@ Partial Public Class Konfiguracja
         thdUdpServer = New Threading.Thread(AddressOf Receivedata)
         thdUdpServer.IsBackground = True
         thdUdpServer.Start()
-        FromBytes = System.Text.Encoding.Default.GetBytes(Dane_LAN)
-        Client.Send(FromBytes, FromBytes.Length, remoteEP)
+        ByteToSend = System.Text.Encoding.Default.GetBytes(Dane_LAN)
+        Client.Send(ByteToSend, ByteToSend.Length, remoteEP)
         ' Timer is a fractional second count, but CzasStart is Int32, so it is rounded. At 100.6
         ' it stores 101 and waits until 103 (2.4 s). At 100.4 it stores 100 and waits until 102
         ' (1.6 s).
@@ -202,12 +202,12 @@ Partial Public Class Konfiguracja
         Loop
         ' Both sides are two-digit upper-case hex text, so the match is a plain string compare.
         If Od24A & Od25A = Dec_Hex(CRC_H) & Dec_Hex(CRC_L) Then GoTo 25
-        If rroi = 0 Then
+        If ile_prob = 0 Then
             Blad_Odczytu_Danych = "tak"
             GoTo 25
         End If
-        rroi = rroi - 1
-        Tasma.Value = Tasma.Maximum - rroi
+        ile_prob = ile_prob - 1
+        Tasma.Value = Tasma.Maximum - ile_prob
         Sleep(500)
         GoTo 9
 25:

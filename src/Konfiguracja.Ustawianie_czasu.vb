@@ -48,7 +48,7 @@ Kontynuuj19:
         Dim RemoteIpEndPoint As IPEndPoint
 
         Dim Naglowek_Ramki As String = "EB" 'naglowek1
-        Dim Adres_BR As String = "BB" 'naglowek2
+        Dim Naglowek_Ramki2 As String = "BB" 'naglowek2
         Dim ROZKAZ As String = "51"
         Dim Liczba As String = Dec_Hex(Ktora)
         ' Adding 100 and taking two characters zero-pads the value: 7 seconds becomes "107" and
@@ -77,7 +77,7 @@ Kontynuuj19:
         Dim Dane13 As String = "00"
         Dim Dane14 As String = "00"
 
-        LiczbaCCITTdoPoliczenia = Naglowek_Ramki & Adres_BR & ROZKAZ & Liczba & Sekundy & Minuty & Godziny & DzienTyg & Dzienmie & Miesiac & Rok & Dane1 & Dane2 & Dane3 & Dane4 & Dane5 & Dane6 & Dane7 & Dane8 & Dane9 & Dane10 & Dane11 & Dane12 & Dane13 & Dane14
+        LiczbaCCITTdoPoliczenia = Naglowek_Ramki & Naglowek_Ramki2 & ROZKAZ & Liczba & Sekundy & Minuty & Godziny & DzienTyg & Dzienmie & Miesiac & Rok & Dane1 & Dane2 & Dane3 & Dane4 & Dane5 & Dane6 & Dane7 & Dane8 & Dane9 & Dane10 & Dane11 & Dane12 & Dane13 & Dane14
         LICZENIE_CCITT_ELARM()
 
         Dane13 = Dec_Hex(CRC_H)
@@ -87,7 +87,7 @@ Kontynuuj19:
 
         ' The CRC was computed with Dane13 and Dane14 still "00"; only the sent frame carries the
         ' CRC bytes in those last two places.
-        Dim x_Sekundy As String = Chr(Hex_Dec(Naglowek_Ramki)) & Chr(Hex_Dec(Adres_BR)) & Chr(Hex_Dec(ROZKAZ)) & Chr(Hex_Dec(Liczba)) & Chr(Hex_Dec(Sekundy)) & Chr(Hex_Dec(Minuty)) & Chr(Hex_Dec(Godziny)) & Chr(Hex_Dec(DzienTyg)) & Chr(Hex_Dec(Dzienmie)) & Chr(Hex_Dec(Miesiac)) & Chr(Hex_Dec(Rok)) & Chr(Hex_Dec(Dane1)) & Chr(Hex_Dec(Dane2)) & Chr(Hex_Dec(Dane3)) & Chr(Hex_Dec(Dane4)) & Chr(Hex_Dec(Dane5)) & Chr(Hex_Dec(Dane6)) & Chr(Hex_Dec(Dane7)) & Chr(Hex_Dec(Dane8)) & Chr(Hex_Dec(Dane9)) & Chr(Hex_Dec(Dane10)) & Chr(Hex_Dec(Dane11)) & Chr(Hex_Dec(Dane12)) & Chr(Hex_Dec(Dane13)) & Chr(Hex_Dec(Dane14))
+        Dim Ramka As String = Chr(Hex_Dec(Naglowek_Ramki)) & Chr(Hex_Dec(Naglowek_Ramki2)) & Chr(Hex_Dec(ROZKAZ)) & Chr(Hex_Dec(Liczba)) & Chr(Hex_Dec(Sekundy)) & Chr(Hex_Dec(Minuty)) & Chr(Hex_Dec(Godziny)) & Chr(Hex_Dec(DzienTyg)) & Chr(Hex_Dec(Dzienmie)) & Chr(Hex_Dec(Miesiac)) & Chr(Hex_Dec(Rok)) & Chr(Hex_Dec(Dane1)) & Chr(Hex_Dec(Dane2)) & Chr(Hex_Dec(Dane3)) & Chr(Hex_Dec(Dane4)) & Chr(Hex_Dec(Dane5)) & Chr(Hex_Dec(Dane6)) & Chr(Hex_Dec(Dane7)) & Chr(Hex_Dec(Dane8)) & Chr(Hex_Dec(Dane9)) & Chr(Hex_Dec(Dane10)) & Chr(Hex_Dec(Dane11)) & Chr(Hex_Dec(Dane12)) & Chr(Hex_Dec(Dane13)) & Chr(Hex_Dec(Dane14))
 
         ' This is cleared before the receive thread starts and before sending, so an earlier reply
         ' is not taken for this one.
@@ -97,7 +97,7 @@ Kontynuuj19:
         Th.Start()
         ' On a single-byte code page, Chr and Encoding.Default both use the system ANSI code page,
         ' so each character turns back into the byte it was built from.
-        BufferZnakow = System.Text.Encoding.Default.GetBytes(x_Sekundy)
+        BufferZnakow = System.Text.Encoding.Default.GetBytes(Ramka)
         Client.Send(BufferZnakow, BufferZnakow.Length, RemoteIpEndPoint)
 Czekaj100:
 
