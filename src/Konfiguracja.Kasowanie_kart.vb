@@ -5,10 +5,6 @@ Imports System.Threading
 Partial Public Class Konfiguracja
     Inherits System.Windows.Forms.Form
 
-#Region " Windows Form Designer generated code "
-
-#End Region
-
 
     ''' <summary>
     ''' Sends the erase command to controller Ktora, retrying until a reply with a matching CRC

@@ -1,10 +1,6 @@
 Partial Public Class Konfiguracja
     Inherits System.Windows.Forms.Form
 
-#Region "PRIVATES"
-
-#End Region
-
 #Region "KASOWANIE PAMIĘCI ZDARZEŃ"
 
     ''' <summary>

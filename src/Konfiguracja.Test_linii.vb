@@ -56,7 +56,7 @@ Partial Public Class Konfiguracja
         Od19A = "" : Od20A = "" : Od21A = "" : Od22A = "" : Od23A = "" : Od24A = "" : Od25A = ""
         Przyszlo_LAN = ""
         Dim thdUdpServer As Threading.Thread
-        Dim remoteEP As ipEndPoint
+        Dim remoteEP As IPEndPoint
         Dim Dane_LAN As String
         Dim EB As String
         Dim Do1 As String
@@ -122,7 +122,7 @@ Partial Public Class Konfiguracja
         ' Each value 0-255 becomes one character, which Encoding.Default turns back into one byte,
         ' so the frame must stay 25 bytes.
         Dane_LAN = Chr(Hex_Dec(EB)) & Chr(Hex_Dec(BB)) & Chr(Hex_Dec(CZ)) & Chr(Hex_Dec(NrA)) & Chr(Hex_Dec(Pa1)) & Chr(Hex_Dec(Pa2)) & Chr(Hex_Dec(Pa3)) & Chr(Hex_Dec(Pa4)) & Chr(Hex_Dec(Pa5)) & Chr(Hex_Dec(Do1)) & Chr(Hex_Dec(Do2)) & Chr(Hex_Dec(Do3)) & Chr(Hex_Dec(Do4)) & Chr(Hex_Dec(Do5)) & Chr(Hex_Dec(Do6)) & Chr(Hex_Dec(Do7)) & Chr(Hex_Dec(Do8)) & Chr(Hex_Dec(Do9)) & Chr(Hex_Dec(Do10)) & Chr(Hex_Dec(Do11)) & Chr(Hex_Dec(Do12)) & Chr(Hex_Dec(Do13)) & Chr(Hex_Dec(Do14)) & Chr(Hex_Dec(CRC_HA)) & Chr(Hex_Dec(CRC_LA))
-        remoteEP = New ipEndPoint(ipAddress.Parse(KodIP.Text), cboPort.Text)
+        remoteEP = New IPEndPoint(IPAddress.Parse(KodIP.Text), cboPort.Text)
         ' The receiver starts before the send so a fast reply is not missed. It takes one datagram
         ' and ends.
         Przyszlo_LAN = ""
