@@ -36,36 +36,16 @@ Partial Public Class Konfiguracja
             Przyszlo_LAN = ""
             Dim ThreadRec As Threading.Thread
             Dim RemoteIPEndPoint As IPEndPoint
-            Dim LAN_ID As String : LAN_ID = "EB"
-            Dim sID As String : sID = "BB"
-            Dim sCoInstr As String : sCoInstr = "52"
+            Dim Naglowek_Ramki As String : Naglowek_Ramki = "EB"
+            Dim Naglowek_Ramki2 As String : Naglowek_Ramki2 = "BB"
+            Dim Rozkaz As String : Rozkaz = "52"
 
-            Dim sOd1 As String = Par1
-            Dim sOd2 As String = Par2
-            Dim sOd3 As String = Par3
-            Dim sOd4 As String = Par4
-            Dim sOd5 As String = Par5
-            Dim sOd6 As String = Par6
-            Dim sOd7 As String = Par7
-            Dim sOd8 As String = Par8
-            Dim sOd9 As String = Par9
-            Dim sOd10 As String = Par10
-            Dim sOd11 As String = Par11
-            Dim sOd12 As String = Par12
-            Dim sOd13 As String = Par13
-            Dim sOd14 As String = Par14
-            Dim sOd15 As String = Par15
-            Dim sOd16 As String = Par16
-            Dim sOd17 As String = Par17
-            Dim sOd18 As String = Par18
-            Dim sOd19 As String = Par19
-            Dim sOd20 As String = Par20
             Dim sCRC_H As String = "00"
             Dim sCRC_L As String = "00"
 
             ' Two "00" bytes take the place of the CRC because this register form only yields the
             ' checksum after 16 extra zero bits.
-            LiczbaCCITTdoPoliczenia = LAN_ID & sID & sCoInstr & sOd1 & sOd2 & sOd3 & sOd4 & sOd5 & sOd6 & sOd7 & sOd8 & sOd9 & sOd10 & sOd11 & sOd12 & sOd13 & sOd14 & sOd15 & sOd16 & sOd17 & sOd18 & sOd19 & sOd20 & sCRC_H & sCRC_L
+            LiczbaCCITTdoPoliczenia = Naglowek_Ramki & Naglowek_Ramki2 & Rozkaz & Par1 & Par2 & Par3 & Par4 & Par5 & Par6 & Par7 & Par8 & Par9 & Par10 & Par11 & Par12 & Par13 & Par14 & Par15 & Par16 & Par17 & Par18 & Par19 & Par20 & sCRC_H & sCRC_L
             Call LICZENIE_CCITT_ELARM()
 
 
@@ -73,9 +53,9 @@ Partial Public Class Konfiguracja
             sCRC_L = Dec_Hex(CRC_L)
 
             Me.Refresh()
-            ' The frame is 25 bytes: LAN_ID, sID, sCoInstr, twenty parameters, CRC_H, CRC_L. Each
-            ' Par value must be a two-digit hex string.
-            Dim sCommand As String = Chr(Hex_Dec(LAN_ID)) & Chr(Hex_Dec(sID)) & Chr(Hex_Dec(sCoInstr)) & Chr(Hex_Dec(sOd1)) & Chr(Hex_Dec(sOd2)) & Chr(Hex_Dec(sOd3)) & Chr(Hex_Dec(sOd4)) & Chr(Hex_Dec(sOd5)) & Chr(Hex_Dec(sOd6)) & Chr(Hex_Dec(sOd7)) & Chr(Hex_Dec(sOd8)) & Chr(Hex_Dec(sOd9)) & Chr(Hex_Dec(sOd10)) & Chr(Hex_Dec(sOd11)) & Chr(Hex_Dec(sOd12)) & Chr(Hex_Dec(sOd13)) & Chr(Hex_Dec(sOd14)) & Chr(Hex_Dec(sOd15)) & Chr(Hex_Dec(sOd16)) & Chr(Hex_Dec(sOd17)) & Chr(Hex_Dec(sOd18)) & Chr(Hex_Dec(sOd19)) & Chr(Hex_Dec(sOd20)) & Chr(Hex_Dec(sCRC_H)) & Chr(Hex_Dec(sCRC_L))
+            ' The frame is 25 bytes: Naglowek_Ramki, Naglowek_Ramki2, Rozkaz, twenty parameters, CRC_H,
+            ' CRC_L. Each Par value must be a two-digit hex string.
+            Dim Ramka As String = Chr(Hex_Dec(Naglowek_Ramki)) & Chr(Hex_Dec(Naglowek_Ramki2)) & Chr(Hex_Dec(Rozkaz)) & Chr(Hex_Dec(Par1)) & Chr(Hex_Dec(Par2)) & Chr(Hex_Dec(Par3)) & Chr(Hex_Dec(Par4)) & Chr(Hex_Dec(Par5)) & Chr(Hex_Dec(Par6)) & Chr(Hex_Dec(Par7)) & Chr(Hex_Dec(Par8)) & Chr(Hex_Dec(Par9)) & Chr(Hex_Dec(Par10)) & Chr(Hex_Dec(Par11)) & Chr(Hex_Dec(Par12)) & Chr(Hex_Dec(Par13)) & Chr(Hex_Dec(Par14)) & Chr(Hex_Dec(Par15)) & Chr(Hex_Dec(Par16)) & Chr(Hex_Dec(Par17)) & Chr(Hex_Dec(Par18)) & Chr(Hex_Dec(Par19)) & Chr(Hex_Dec(Par20)) & Chr(Hex_Dec(sCRC_H)) & Chr(Hex_Dec(sCRC_L))
             RemoteIPEndPoint = New IPEndPoint(IPAddress.Parse(AdresBR), CInt(cboPort.Text))
             ' Started before Send so it is already running when the reply can arrive.
             Przyszlo_LAN = ""
@@ -84,7 +64,7 @@ Partial Public Class Konfiguracja
             ThreadRec.Start()
             ' Chr and Encoding.Default both use the system ANSI code page, so values 0-255 stay
             ' single bytes on single-byte code pages.
-            sData = System.Text.Encoding.Default.GetBytes(sCommand)
+            sData = System.Text.Encoding.Default.GetBytes(Ramka)
             Client.Send(sData, sData.Length, RemoteIPEndPoint)
             ' CzasStart is an Integer, so Timer is rounded and the wait lasts 1.5 to 2.5 s. For
             ' example, Timer 100.4 becomes 100 and the wait ends at 102.
@@ -100,9 +80,9 @@ Partial Public Class Konfiguracja
                     If Hex(Asc(Mid(Przyszlo_LAN, 1, 2))) = "EB" Then
 
 
-                        Od1A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 1, 1))) ' LAN_ID
-                        Od2A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 2, 1))) ' sID
-                        Od3A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 3, 1))) ' sCoInstr
+                        Od1A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 1, 1))) ' Naglowek_Ramki
+                        Od2A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 2, 1))) ' Naglowek_Ramki2
+                        Od3A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 3, 1))) ' Rozkaz
                         Od4A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 4, 1))) ' Od1
                         Od5A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 5, 1))) ' Od2
                         Od6A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 6, 1))) ' Od3 
