@@ -10,12 +10,12 @@ Partial Public Class Konfiguracja
         Client.Close()
         Client = New System.Net.Sockets.UdpClient(CInt(cboPort.Text))
         Blad_Odczytu_Danych = "nie"
-        Dim FromBytes As Byte()
-        ' Retries left after the current try. There are five sends in all (rroi 4 down to 0), and
-        ' after each failed one the bar shows 4 - rroi, so 1 to 4.
-        Dim rroi As Int32 = "4"
+        Dim ByteToSend As Byte()
+        ' Retries left after the current try. There are five sends in all (ile_prob 4 down to 0),
+        ' and after each failed one the bar shows 4 - ile_prob, so 1 to 4.
+        Dim ile_prob As Int32 = 4
         Tasma.Maximum = 4
-        Tasma.Value = "0"
+        Tasma.Value = 0
 9:
         Od1 = 0
         Od2 = 0
@@ -56,7 +56,7 @@ Partial Public Class Konfiguracja
         Od19A = "" : Od20A = "" : Od21A = "" : Od22A = "" : Od23A = "" : Od24A = "" : Od25A = ""
         Przyszlo_LAN = ""
         Dim thdUdpServer As Threading.Thread
-        Dim remoteEP As ipEndPoint
+        Dim remoteEP As IPEndPoint
         Dim Dane_LAN As String
         Dim EB As String
         Dim Do1 As String
@@ -122,15 +122,15 @@ Partial Public Class Konfiguracja
         ' Each value 0-255 becomes one character, which Encoding.Default turns back into one byte,
         ' so the frame must stay 25 bytes.
         Dane_LAN = Chr(Hex_Dec(EB)) & Chr(Hex_Dec(BB)) & Chr(Hex_Dec(CZ)) & Chr(Hex_Dec(NrA)) & Chr(Hex_Dec(Pa1)) & Chr(Hex_Dec(Pa2)) & Chr(Hex_Dec(Pa3)) & Chr(Hex_Dec(Pa4)) & Chr(Hex_Dec(Pa5)) & Chr(Hex_Dec(Do1)) & Chr(Hex_Dec(Do2)) & Chr(Hex_Dec(Do3)) & Chr(Hex_Dec(Do4)) & Chr(Hex_Dec(Do5)) & Chr(Hex_Dec(Do6)) & Chr(Hex_Dec(Do7)) & Chr(Hex_Dec(Do8)) & Chr(Hex_Dec(Do9)) & Chr(Hex_Dec(Do10)) & Chr(Hex_Dec(Do11)) & Chr(Hex_Dec(Do12)) & Chr(Hex_Dec(Do13)) & Chr(Hex_Dec(Do14)) & Chr(Hex_Dec(CRC_HA)) & Chr(Hex_Dec(CRC_LA))
-        remoteEP = New ipEndPoint(ipAddress.Parse(KodIP.Text), cboPort.Text)
+        remoteEP = New IPEndPoint(IPAddress.Parse(KodIP.Text), cboPort.Text)
         ' The receiver starts before the send so a fast reply is not missed. It takes one datagram
         ' and ends.
         Przyszlo_LAN = ""
         thdUdpServer = New Threading.Thread(AddressOf Receivedata)
         thdUdpServer.IsBackground = True
         thdUdpServer.Start()
-        FromBytes = System.Text.Encoding.Default.GetBytes(Dane_LAN)
-        Client.Send(FromBytes, FromBytes.Length, remoteEP)
+        ByteToSend = System.Text.Encoding.Default.GetBytes(Dane_LAN)
+        Client.Send(ByteToSend, ByteToSend.Length, remoteEP)
         ' Timer is a fractional second count, but CzasStart is Int32, so it is rounded. At 100.6
         ' it stores 101 and waits until 103 (2.4 s). At 100.4 it stores 100 and waits until 102
         ' (1.6 s).
@@ -202,12 +202,12 @@ Partial Public Class Konfiguracja
         Loop
         ' Both sides are two-digit upper-case hex text, so the match is a plain string compare.
         If Od24A & Od25A = Dec_Hex(CRC_H) & Dec_Hex(CRC_L) Then GoTo 25
-        If rroi = 0 Then
+        If ile_prob = 0 Then
             Blad_Odczytu_Danych = "tak"
             GoTo 25
         End If
-        rroi = rroi - 1
-        Tasma.Value = Tasma.Maximum - rroi
+        ile_prob = ile_prob - 1
+        Tasma.Value = Tasma.Maximum - ile_prob
         Sleep(500)
         GoTo 9
 25:

@@ -5,10 +5,6 @@ Imports System.Threading
 Partial Public Class Konfiguracja
     Inherits System.Windows.Forms.Form
 
-#Region " Windows Form Designer generated code "
-
-#End Region
-
 
     ''' <summary>
     ''' Sends the erase command to controller Ktora, retrying until a reply with a matching CRC
@@ -29,9 +25,9 @@ Partial Public Class Konfiguracja
 
         ' Counts down once per failed attempt; the try made at zero is the last, so up to five
         ' sends, and the bar reaches 4 after the fourth failure.
-        Dim Proba As Integer = ("4")
+        Dim Proba As Integer = 4
         Tasma.Maximum = 4
-        Tasma.Value = ("0")
+        Tasma.Value = 0
 
         Do ' pętla ciągła odczytu danych
 

@@ -1,10 +1,6 @@
 Partial Public Class Konfiguracja
     Inherits System.Windows.Forms.Form
 
-#Region "PRIVATES"
-
-#End Region
-
 #Region "KASOWANIE PAMIĘCI ZDARZEŃ"
 
     ''' <summary>
@@ -16,10 +12,9 @@ Partial Public Class Konfiguracja
         ' method.
         On Error Resume Next
 
-        Dim Liczba_prob_X As String
-        Dim YY As Integer
+        Dim ile_prob As Integer
         Dim GU_Threader As System.Threading.Thread
-        Dim GU_Liczba_bajtow_do_wyslania As String
+        Dim Ramka As String
 
         ' The shared UDP client is closed and bound again to the port in cboPort before each
         ' clear.
@@ -28,10 +23,9 @@ Partial Public Class Konfiguracja
         Blad_Odczytu_Danych = "nie"
         ' With 4 retries there are at most 5 sends. The progress bar maximum of 4 counts the
         ' retries, not the sends.
-        Liczba_prob_X = "4"
-        YY = CInt(Liczba_prob_X)
+        ile_prob = 4
         Me.Tasma.Maximum = 4
-        Me.Tasma.Value = CInt("0")
+        Me.Tasma.Value = 0
         Do
             Od1 = 0
             Od2 = 0
@@ -72,8 +66,8 @@ Partial Public Class Konfiguracja
             Od19A = "" : Od20A = "" : Od21A = "" : Od22A = "" : Od23A = "" : Od24A = "" : Od25A = ""
             Przyszlo_LAN = ""
 
-            Dim CMD_sedzowcystart As String = "EB" 'EB
-            Dim CMD_sedzowc As String = "BB" 'BB
+            Dim Naglowek_Ramki As String = "EB" 'EB
+            Dim Naglowek_Ramki2 As String = "BB" 'BB
             Dim CMD As String = "54" 'typ komunikatu
             Dim Nr_kontrolera As String = Dec_Hex(Ktora)
             Dim D1 As String = "00" 'DANE 1
@@ -100,7 +94,7 @@ Partial Public Class Konfiguracja
 #Region "1 - Liczenie CCITT"
             ' The CRC is computed over the whole 25-byte frame with both CRC bytes held at "00".
             ' The result then replaces them in the frame that is sent.
-            LiczbaCCITTdoPoliczenia = CMD_sedzowcystart & CMD_sedzowc & CMD & Nr_kontrolera & D1 & D2 & D3 & D4 & D5 & D1A & D2A & D3A & D4A & D5A & D6 & D7 & D8 & D9 & D10 & D6A & D7A & D8A & D9A & CRC_H_STRING & CRC_L_STRING
+            LiczbaCCITTdoPoliczenia = Naglowek_Ramki & Naglowek_Ramki2 & CMD & Nr_kontrolera & D1 & D2 & D3 & D4 & D5 & D1A & D2A & D3A & D4A & D5A & D6 & D7 & D8 & D9 & D10 & D6A & D7A & D8A & D9A & CRC_H_STRING & CRC_L_STRING
             LICZENIE_CCITT_ELARM()
             CRC_H_STRING = Dec_Hex(CRC_H)
             CRC_L_STRING = Dec_Hex(CRC_L)
@@ -108,7 +102,7 @@ Partial Public Class Konfiguracja
             Me.Refresh()
             ' The frame is 25 bytes: EB, BB, command 54, controller number, 19 zero data bytes,
             ' then CRC high and CRC low.
-            GU_Liczba_bajtow_do_wyslania = Chr(Hex_Dec(CMD_sedzowcystart)) & Chr(Hex_Dec(CMD_sedzowc)) & Chr(Hex_Dec(CMD)) & Chr(Hex_Dec(Nr_kontrolera)) & Chr(Hex_Dec(D1)) & Chr(Hex_Dec(D2)) & Chr(Hex_Dec(D3)) & Chr(Hex_Dec(D4)) & Chr(Hex_Dec(D5)) & Chr(Hex_Dec(D1A)) & Chr(Hex_Dec(D2A)) & Chr(Hex_Dec(D3A)) & Chr(Hex_Dec(D4A)) & Chr(Hex_Dec(D5A)) & Chr(Hex_Dec(D6)) & Chr(Hex_Dec(D7)) & Chr(Hex_Dec(D8)) & Chr(Hex_Dec(D9)) & Chr(Hex_Dec(D10)) & Chr(Hex_Dec(D6A)) & Chr(Hex_Dec(D7A)) & Chr(Hex_Dec(D8A)) & Chr(Hex_Dec(D9A)) & Chr(Hex_Dec(CRC_H_STRING)) & Chr(Hex_Dec(CRC_L_STRING))
+            Ramka = Chr(Hex_Dec(Naglowek_Ramki)) & Chr(Hex_Dec(Naglowek_Ramki2)) & Chr(Hex_Dec(CMD)) & Chr(Hex_Dec(Nr_kontrolera)) & Chr(Hex_Dec(D1)) & Chr(Hex_Dec(D2)) & Chr(Hex_Dec(D3)) & Chr(Hex_Dec(D4)) & Chr(Hex_Dec(D5)) & Chr(Hex_Dec(D1A)) & Chr(Hex_Dec(D2A)) & Chr(Hex_Dec(D3A)) & Chr(Hex_Dec(D4A)) & Chr(Hex_Dec(D5A)) & Chr(Hex_Dec(D6)) & Chr(Hex_Dec(D7)) & Chr(Hex_Dec(D8)) & Chr(Hex_Dec(D9)) & Chr(Hex_Dec(D10)) & Chr(Hex_Dec(D6A)) & Chr(Hex_Dec(D7A)) & Chr(Hex_Dec(D8A)) & Chr(Hex_Dec(D9A)) & Chr(Hex_Dec(CRC_H_STRING)) & Chr(Hex_Dec(CRC_L_STRING))
 
             Dim sendto As New System.Net.IPEndPoint(System.Net.IPAddress.Parse(Me.AdresBR), CInt(Me.cboPort.Text))
 
@@ -122,11 +116,11 @@ Partial Public Class Konfiguracja
 
             ' Chr and Encoding.Default both use the system ANSI code page, so bytes above 7F such
             ' as EB and BB keep their values.
-            Dim data As Byte() = System.Text.Encoding.Default.GetBytes(GU_Liczba_bajtow_do_wyslania)
+            Dim data As Byte() = System.Text.Encoding.Default.GetBytes(Ramka)
 
             Zmienne_publiczne.Client.Send(data, data.Length, sendto)
             ' A port that is no number or is taken, or a failed send, makes this try the last.
-            If Err.Number <> 0 Then YY = 0
+            If Err.Number <> 0 Then ile_prob = 0
 
             CzasStart = DateAndTime.Timer
             ' Timer counts seconds, so each try waits about 2 seconds. DoEvents keeps the form
@@ -166,31 +160,31 @@ Partial Public Class Konfiguracja
                         Od24A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 24, 1)))
                         Od25A = Dec_Hex(Asc(Mid(Przyszlo_LAN, 25, 1)))
 
-                        Od1 = CInt(Hex_Dec(Od1A))
-                        Od2 = CInt(Hex_Dec(Od2A))
-                        Od3 = CInt(Hex_Dec(Od3A))
-                        Od4 = CInt(Hex_Dec(Od4A))
-                        Od5 = CInt(Hex_Dec(Od5A))
-                        Od6 = CInt(Hex_Dec(Od6A))
-                        Od7 = CInt(Hex_Dec(Od7A))
-                        Od8 = CInt(Hex_Dec(Od8A))
-                        Od9 = CInt(Hex_Dec(Od9A))
-                        Od10 = CInt(Hex_Dec(Od10A))
-                        Od11 = CInt(Hex_Dec(Od11A))
-                        Od12 = CInt(Hex_Dec(Od12A))
-                        Od13 = CInt(Hex_Dec(Od13A))
-                        Od14 = CInt(Hex_Dec(Od14A))
-                        Od15 = CInt(Hex_Dec(Od15A))
-                        Od16 = CInt(Hex_Dec(Od16A))
-                        Od17 = CInt(Hex_Dec(Od17A))
-                        Od18 = CInt(Hex_Dec(Od18A))
-                        Od19 = CInt(Hex_Dec(Od19A))
-                        Od20 = CInt(Hex_Dec(Od20A))
-                        Od21 = CInt(Hex_Dec(Od21A))
-                        Od22 = CInt(Hex_Dec(Od22A))
-                        Od23 = CInt(Hex_Dec(Od23A))
-                        Od24 = CInt(Hex_Dec(Od24A))
-                        Od25 = CInt(Hex_Dec(Od25A))
+                        Od1 = Hex_Dec(Od1A)
+                        Od2 = Hex_Dec(Od2A)
+                        Od3 = Hex_Dec(Od3A)
+                        Od4 = Hex_Dec(Od4A)
+                        Od5 = Hex_Dec(Od5A)
+                        Od6 = Hex_Dec(Od6A)
+                        Od7 = Hex_Dec(Od7A)
+                        Od8 = Hex_Dec(Od8A)
+                        Od9 = Hex_Dec(Od9A)
+                        Od10 = Hex_Dec(Od10A)
+                        Od11 = Hex_Dec(Od11A)
+                        Od12 = Hex_Dec(Od12A)
+                        Od13 = Hex_Dec(Od13A)
+                        Od14 = Hex_Dec(Od14A)
+                        Od15 = Hex_Dec(Od15A)
+                        Od16 = Hex_Dec(Od16A)
+                        Od17 = Hex_Dec(Od17A)
+                        Od18 = Hex_Dec(Od18A)
+                        Od19 = Hex_Dec(Od19A)
+                        Od20 = Hex_Dec(Od20A)
+                        Od21 = Hex_Dec(Od21A)
+                        Od22 = Hex_Dec(Od22A)
+                        Od23 = Hex_Dec(Od23A)
+                        Od24 = Hex_Dec(Od24A)
+                        Od25 = Hex_Dec(Od25A)
 #Region "1 - Liczenie CCITT"
                         ' The reply's CRC is computed the same way as the sent one: bytes 1 to 23
                         ' followed by "0000" standing in for the two CRC bytes.
@@ -208,14 +202,14 @@ Partial Public Class Konfiguracja
                 Exit Do
             Else
                 ' Blad_Odczytu_Danych becomes "tak" only after the last try has failed.
-                If YY = 0 Then
+                If ile_prob = 0 Then
                     Blad_Odczytu_Danych = "tak"
                     Exit Do
                 Else
-                    YY = YY - 1
+                    ile_prob = ile_prob - 1
                     ' The bar moves one step per failed try, from 1 after the first failure to 4
                     ' before the last send.
-                    Me.Tasma.Value = Me.Tasma.Maximum - YY
+                    Me.Tasma.Value = Me.Tasma.Maximum - ile_prob
                     ' Pause before sending again.
                     Sleep(500)
                 End If
@@ -333,7 +327,7 @@ Partial Public Class Konfiguracja
 
             If Not (Spr Is Nothing) Then
                 ' The path is kept only for the .mdb filter, which is the only filter offered.
-                If SaveFile1.FilterIndex = "1" Then
+                If SaveFile1.FilterIndex = 1 Then
                     Scieszka_do_MDB = SaveFile1.FileName
 
                 End If

@@ -21,7 +21,7 @@ Partial Public Class Konfiguracja
         Frame2400H.Visible = False
         ' "999" lies outside the 0–200 range tested below, so no line counts as selected until the
         ' grid value is read.
-        Ktora = "999"
+        Ktora = 999
         Tasma.Value = 0
         ' The grid stays disabled while this runs so a second click cannot start another load. It
         ' is re-enabled on the empty-address exit and at the end.
@@ -66,7 +66,7 @@ Partial Public Class Konfiguracja
         Od18A = ""
 
         Klawisz_Zmien_IP.Visible = True
-        Ktora = "999"
+        Ktora = 999
         ' "XX" marks a field not yet loaded from the database.
         AdresBR = "XX"
         NazwaBR = "XX"
@@ -115,8 +115,7 @@ Partial Public Class Konfiguracja
             Dim rstg0 As ADODB.Recordset
             rstg0 = New ADODB.Recordset
             rstg0.ActiveConnection = Ustawienia_cnn
-            ' 3 and 3 are adOpenStatic and adLockOptimistic.
-            rstg0.Open(cmdstg0, Ustawienia_cnn, 3, 3)
+            rstg0.Open(cmdstg0, Ustawienia_cnn, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
             KodIP.Text = rstg0.Fields("Adres").Value
             AdresBR = rstg0.Fields("Adres").Value
             cboPort.Text = rstg0.Fields("Port").Value
@@ -163,7 +162,7 @@ Partial Public Class Konfiguracja
             If Len(KodIP.Text) > 0 Then
                 Test_linii_LAN_X()
             Else
-                MsgBox("Proszę wpisać adres IP", 16, "Zalvanix")
+                MsgBox("Proszę wpisać adres IP", MsgBoxStyle.Critical, "Zalvanix")
                 Ustawienia_cnn.Close()
                 Kontrolery.Enabled = True
                 Exit Sub
@@ -178,12 +177,10 @@ Partial Public Class Konfiguracja
                 Kontrolery.CurrentRow.Cells("Data").Value = "20" & Od6A & "-" & Od7A & "-" & Od8A
                 Kontrolery.CurrentRow.Cells("Godzina").Value = Od9A & ":" & Od10A
 
-                Dim cmdstg0_update As String
                 Dim rsud As ADODB.Recordset
-                cmdstg0_update = "SELECT * FROM hotelgate WHERE [Num] LIKE '" & Ktora & "' "
                 rsud = New ADODB.Recordset
                 rsud.ActiveConnection = Ustawienia_cnn
-                rsud.Open(cmdstg0, Ustawienia_cnn, 3, 3)
+                rsud.Open(cmdstg0, Ustawienia_cnn, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
                 ' On success the stored Status is cleared and Typ takes the model code Od2A from
                 ' the reply.
                 rsud.Fields("Status").Value = ""
@@ -470,7 +467,6 @@ Partial Public Class Konfiguracja
                 TypBR = "E4"
 
                 RodzajBR = "00"
-                Dim Typ_2440 As String = Od4A
                 Frame2440.Text = Od2A & Od3A & Od4A & Od5A & "-" & Od15A & Od16A & Od17A & Od18A & Od19A & Od20A
                 DS2440Ln0_rodzaj.Items.Clear()
                 DS2440Ln0_rodzaj.Items.Add("0")
