@@ -390,13 +390,9 @@ Partial Public Class Zdarzenia
     Private Od1A, Od2A, Od3A, Od4A, Od5A, Od6A, Od7A, Od8A, Od9A, Od10A, Od11A, Od12A, Od13A, Od14A, Od15A, Od16A, Od17A, Od18A, Od19A, Od20A, Od21A, Od22A, Od23A, Od24A, Od25A As String
     Private Od1, Od2, Od3, Od4, Od5, Od6, Od7, Od8, Od9, Od10, Od11, Od12, Od13, Od14, Od15, Od16, Od17, Od18, Od19, Od20, Od21, Od22, Od23, Od24, Od25 As Integer
     Private Przyszlo_LAN, AdresBR, PortBR, NazwaBR, StatusBR, TypBR, RodzajBR As String
-    ''' <summary>
-    ''' The text is parsed when the form is built, giving 999; text that is not a number here would
-    ''' throw InvalidCastException at construction.
-    ''' </summary>
-    Private Ktora As Integer = CInt("999")
-    Private Autonumer As Integer = CInt("99999")
-    Private KtoryGS As Integer = CInt("99")
+    Private Ktora As Integer = 999
+    Private Autonumer As Integer = 99999
+    Private KtoryGS As Integer = 99
     Private Karta, Uprawnienia, KodDni, KodPom, Koniec As String
     Private KartaX As Object
     ''' <summary>
