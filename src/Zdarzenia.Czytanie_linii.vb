@@ -49,10 +49,10 @@ Partial Public Class Zdarzenia
         Dim thdReceivedata As System.Threading.Thread
 
         Tasma.Maximum = 4
-        Tasma.Value = "0"
-        Adres_HHI = "0"
-        Adres_HI = "0"
-        Adres_LO = "0"
+        Tasma.Value = 0
+        Adres_HHI = 0
+        Adres_HI = 0
+        Adres_LO = 0
 ' This label is the target both for a retry of the same address and for reading the next address.
 Dokladne_sprawdzanie_pierwsze_EC:
 

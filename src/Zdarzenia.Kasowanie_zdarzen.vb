@@ -21,9 +21,9 @@ Partial Public Class Zdarzenia
         Dim DataGram() As Byte
         ' Five sends at most. The first failure leaves ileprob at 3 and the bar at 4 - 3 = 1. The
         ' fourth leaves 0 and the bar at 4. The fifth sets the error flag.
-        Dim ileprob As Integer = "4"
+        Dim ileprob As Integer = 4
         Tasma.Maximum = 4
-        Tasma.Value = "0"
+        Tasma.Value = 0
 Kasowanie_pocz:
         Od1 = 0 : Od2 = 0 : Od3 = 0 : Od4 = 0 : Od5 = 0 : Od6 = 0 : Od7 = 0 : Od8 = 0 : Od9 = 0 : Od10 = 0 : Od11 = 0 : Od12 = 0 : Od13 = 0 : Od14 = 0 : Od15 = 0 : Od16 = 0 : Od17 = 0 : Od18 = 0
         Od1A = "" : Od2A = "" : Od3A = "" : Od4A = "" : Od5A = "" : Od6A = "" : Od7A = "" : Od8A = "" : Od9A = "" : Od10A = ""

@@ -21,10 +21,10 @@ Partial Public Class Zdarzenia
         Dim dataSend() As Byte
         ' Five sends in all, the first plus four retries. The worst case is 5 × 3 s of waiting
         ' plus 4 × 0.5 s of pauses, about 17 s.
-        Dim LiczbaPonownychPobran As Integer = "4"
+        Dim LiczbaPonownychPobran As Integer = 4
         ' The bar advances one step per failed attempt: 1, 2, 3, 4.
         Tasma.Maximum = LiczbaPonownychPobran
-        Tasma.Value = "0"
+        Tasma.Value = 0
 ponownie_Start:
         Od1 = 0
         Od2 = 0
@@ -203,7 +203,7 @@ ponownie_Start:
         End If
 
         ' This is tested before decrementing, so a count of 0 still allowed one last send.
-        If LiczbaPonownychPobran = "0" Then
+        If LiczbaPonownychPobran = 0 Then
             Blad_Odczytu_Danych = "tak"
             GoTo koniec
         End If

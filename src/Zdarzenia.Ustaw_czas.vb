@@ -56,9 +56,9 @@ Partial Public Class Zdarzenia
         Blad_Odczytu_Danych = "nie"
         ' Counts down from 4. The frame is sent once and then resent up to four times, so there
         ' are five sends in all before Blad_Odczytu_Danych becomes "tak".
-        Ilosc_Ramek_Poprawnych = "4"
+        Ilosc_Ramek_Poprawnych = 4
         Tasma.Maximum = 4
-        Tasma.Value = "0"
+        Tasma.Value = 0
 PONOWNIE_WYSLIJ:
         'PONOWNE WCZYTANIE WYSŁANIE
         Od1 = 0
