@@ -40,8 +40,6 @@ Partial Public Class Zdarzenia
         Tasma.Maximum = 11
         Tasma.Value = 0
         Dim sendBytes() As [Byte]
-        Dim testcode As Short
-        testcode = 10
         Dim Licznik As Short = 0
         Dim EndPoint As IPEndPoint
         Blad_Odczytu_Danych = "nie"
