@@ -99,12 +99,12 @@ Dokladne_sprawdzanie_pierwsze_EC:
         Dim BB As String ' dziesiątkowa 187
         Dim NrLinii As String
         Dim Ktora_LiczbaHex As String
-        Dim Ktora_Hex_HHI As String
-        Dim Ktora_Hex_HI As String
-        Dim Ktora_Hex_LO As String
+        Dim Adres_Hex_HHI As String
+        Dim Adres_Hex_HI As String
+        Dim Adres_Hex_LO As String
         Dim Liczba_pusta_HHI As String
         Dim Liczba_pusta_HI As String
-        Dim Znak_konca As String
+        Dim Komenda As String
         Dim In1E As String
         Dim In2E As String
         Dim In3E As String
@@ -124,13 +124,13 @@ Dokladne_sprawdzanie_pierwsze_EC:
 
         EB = "EB"
         BB = "BB"
-        Znak_konca = "58"
+        Komenda = "58"
 
         Ktora_LiczbaHex = Dec_Hex(Ktora)
 
-        Ktora_Hex_HHI = Dec_Hex(Adres_HHI)
-        Ktora_Hex_HI = Dec_Hex(Adres_HI)
-        Ktora_Hex_LO = Dec_Hex(Adres_LO)
+        Adres_Hex_HHI = Dec_Hex(Adres_HHI)
+        Adres_Hex_HI = Dec_Hex(Adres_HI)
+        Adres_Hex_LO = Dec_Hex(Adres_LO)
 
 
         Liczba_pusta_HHI = "00"
@@ -157,17 +157,17 @@ Dokladne_sprawdzanie_pierwsze_EC:
         ' The request frame is 25 bytes written as hex text: EB BB 58, Ktora, the address bytes
         ' HHI HI LO, two zero bytes, 14 zero bytes, and two checksum bytes left at 00 while the
         ' checksum is computed.
-        LiczbaCCITTdoPoliczenia = EB & BB & Znak_konca & Ktora_LiczbaHex & Ktora_Hex_HHI & Ktora_Hex_HI & Ktora_Hex_LO & Liczba_pusta_HHI & Liczba_pusta_HI & In1E & In2E & In3E & In4E & In5E & In6E & In7E & In8E & In9E & In10E & In11E & In12E & In13E & In14E & CRC_Hex_H & CRC_Hex_L
+        LiczbaCCITTdoPoliczenia = EB & BB & Komenda & Ktora_LiczbaHex & Adres_Hex_HHI & Adres_Hex_HI & Adres_Hex_LO & Liczba_pusta_HHI & Liczba_pusta_HI & In1E & In2E & In3E & In4E & In5E & In6E & In7E & In8E & In9E & In10E & In11E & In12E & In13E & In14E & CRC_Hex_H & CRC_Hex_L
         ' Sets CRC_H and CRC_L, which fill the last two bytes of the frame below.
         LICZENIE_CCITT_ZALVANIX()
         CRC_Hex_H = Dec_Hex(CRC_H)
         CRC_Hex_L = Dec_Hex(CRC_L)
         Refresh()
 
-        Dim Odpowiedz_test As String
+        Dim Ciag_wysylany As String
         ' Chr here and Encoding.Default at the send both use the system ANSI code page, so they
         ' must stay paired for each hex pair to go out as one byte.
-        Odpowiedz_test = Chr((Hex_Dec(EB))) & Chr((Hex_Dec(BB))) & Chr((Hex_Dec(Znak_konca))) & Chr((Hex_Dec(Ktora_LiczbaHex))) & Chr((Hex_Dec(Ktora_Hex_HHI))) & Chr((Hex_Dec(Ktora_Hex_HI))) & Chr((Hex_Dec(Ktora_Hex_LO))) & Chr((Hex_Dec(Liczba_pusta_HHI))) & Chr((Hex_Dec(Liczba_pusta_HI))) & Chr((Hex_Dec(In1E))) & Chr((Hex_Dec(In2E))) & Chr((Hex_Dec(In3E))) & Chr((Hex_Dec(In4E))) & Chr((Hex_Dec(In5E))) & Chr((Hex_Dec(In6E))) & Chr((Hex_Dec(In7E))) & Chr((Hex_Dec(In8E))) & Chr((Hex_Dec(In9E))) & Chr((Hex_Dec(In10E))) & Chr((Hex_Dec(In11E))) & Chr((Hex_Dec(In12E))) & Chr((Hex_Dec(In13E))) & Chr((Hex_Dec(In14E))) & Chr((Hex_Dec(CRC_Hex_H))) & Chr((Hex_Dec(CRC_Hex_L)))
+        Ciag_wysylany = Chr((Hex_Dec(EB))) & Chr((Hex_Dec(BB))) & Chr((Hex_Dec(Komenda))) & Chr((Hex_Dec(Ktora_LiczbaHex))) & Chr((Hex_Dec(Adres_Hex_HHI))) & Chr((Hex_Dec(Adres_Hex_HI))) & Chr((Hex_Dec(Adres_Hex_LO))) & Chr((Hex_Dec(Liczba_pusta_HHI))) & Chr((Hex_Dec(Liczba_pusta_HI))) & Chr((Hex_Dec(In1E))) & Chr((Hex_Dec(In2E))) & Chr((Hex_Dec(In3E))) & Chr((Hex_Dec(In4E))) & Chr((Hex_Dec(In5E))) & Chr((Hex_Dec(In6E))) & Chr((Hex_Dec(In7E))) & Chr((Hex_Dec(In8E))) & Chr((Hex_Dec(In9E))) & Chr((Hex_Dec(In10E))) & Chr((Hex_Dec(In11E))) & Chr((Hex_Dec(In12E))) & Chr((Hex_Dec(In13E))) & Chr((Hex_Dec(In14E))) & Chr((Hex_Dec(CRC_Hex_H))) & Chr((Hex_Dec(CRC_Hex_L)))
 
 
         EndPoint = New IPEndPoint(IPAddress.Parse(AdresBR), PortBR)
@@ -179,7 +179,7 @@ Dokladne_sprawdzanie_pierwsze_EC:
         thdReceivedata.IsBackground = True
         thdReceivedata.Start()
 
-        sendBytes = Encoding.Default.GetBytes(Odpowiedz_test)
+        sendBytes = Encoding.Default.GetBytes(Ciag_wysylany)
         Client.Send(sendBytes, sendBytes.Length, EndPoint)
 
         ' Waits about 3 seconds for a reply, with DateAndTime.Timer counting seconds since
