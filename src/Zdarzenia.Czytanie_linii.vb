@@ -167,7 +167,7 @@ Dokladne_sprawdzanie_pierwsze_EC:
         Dim Ciag_wysylany As String
         ' Chr here and Encoding.Default at the send both use the system ANSI code page, so they
         ' must stay paired for each hex pair to go out as one byte.
-        Ciag_wysylany = Chr((Hex_Dec(EB))) & Chr((Hex_Dec(BB))) & Chr((Hex_Dec(Komenda))) & Chr((Hex_Dec(Ktora_LiczbaHex))) & Chr((Hex_Dec(Adres_Hex_HHI))) & Chr((Hex_Dec(Adres_Hex_HI))) & Chr((Hex_Dec(Adres_Hex_LO))) & Chr((Hex_Dec(Liczba_pusta_HHI))) & Chr((Hex_Dec(Liczba_pusta_HI))) & Chr((Hex_Dec(In1E))) & Chr((Hex_Dec(In2E))) & Chr((Hex_Dec(In3E))) & Chr((Hex_Dec(In4E))) & Chr((Hex_Dec(In5E))) & Chr((Hex_Dec(In6E))) & Chr((Hex_Dec(In7E))) & Chr((Hex_Dec(In8E))) & Chr((Hex_Dec(In9E))) & Chr((Hex_Dec(In10E))) & Chr((Hex_Dec(In11E))) & Chr((Hex_Dec(In12E))) & Chr((Hex_Dec(In13E))) & Chr((Hex_Dec(In14E))) & Chr((Hex_Dec(CRC_Hex_H))) & Chr((Hex_Dec(CRC_Hex_L)))
+        Ciag_wysylany = Chr(Hex_Dec(EB)) & Chr(Hex_Dec(BB)) & Chr(Hex_Dec(Komenda)) & Chr(Hex_Dec(Ktora_LiczbaHex)) & Chr(Hex_Dec(Adres_Hex_HHI)) & Chr(Hex_Dec(Adres_Hex_HI)) & Chr(Hex_Dec(Adres_Hex_LO)) & Chr(Hex_Dec(Liczba_pusta_HHI)) & Chr(Hex_Dec(Liczba_pusta_HI)) & Chr(Hex_Dec(In1E)) & Chr(Hex_Dec(In2E)) & Chr(Hex_Dec(In3E)) & Chr(Hex_Dec(In4E)) & Chr(Hex_Dec(In5E)) & Chr(Hex_Dec(In6E)) & Chr(Hex_Dec(In7E)) & Chr(Hex_Dec(In8E)) & Chr(Hex_Dec(In9E)) & Chr(Hex_Dec(In10E)) & Chr(Hex_Dec(In11E)) & Chr(Hex_Dec(In12E)) & Chr(Hex_Dec(In13E)) & Chr(Hex_Dec(In14E)) & Chr(Hex_Dec(CRC_Hex_H)) & Chr(Hex_Dec(CRC_Hex_L))
 
 
         EndPoint = New IPEndPoint(IPAddress.Parse(AdresBR), PortBR)
