@@ -64,7 +64,7 @@ ponownie_Start:
         Od18A = ""
 
         Przyszlo_LAN = ""
-        Dim Cig_wysylany As String
+        Dim Ciag_wysylany As String
 
         '----------------------------------------------------------------------------------------
         '************************** budowanie ciągu wysyłanego *******************************
@@ -111,7 +111,7 @@ ponownie_Start:
         Refresh()
 
         ' 25-byte frame: EB BB 50, the Ktora byte, 19 zero bytes, then CRC high and CRC low.
-        Cig_wysylany = Chr(Zmienne_publiczne.Hex_Dec(EBh)) & Chr(Zmienne_publiczne.Hex_Dec(BBh)) & Chr(Zmienne_publiczne.Hex_Dec(W50h)) & Chr(Zmienne_publiczne.Hex_Dec(ktorah)) & Chr(Zmienne_publiczne.Hex_Dec(CH1h)) & Chr(Zmienne_publiczne.Hex_Dec(CH2h)) & Chr(Zmienne_publiczne.Hex_Dec(CH3h)) & Chr(Zmienne_publiczne.Hex_Dec(CH4h)) & Chr(Zmienne_publiczne.Hex_Dec(CH5h)) & Chr(Zmienne_publiczne.Hex_Dec(CH6h)) & Chr(Zmienne_publiczne.Hex_Dec(CH7h)) & Chr(Zmienne_publiczne.Hex_Dec(CH8h)) & Chr(Zmienne_publiczne.Hex_Dec(CH9h)) & Chr(Zmienne_publiczne.Hex_Dec(CH10h)) & Chr(Zmienne_publiczne.Hex_Dec(CH11h)) & Chr(Zmienne_publiczne.Hex_Dec(CH12h)) & Chr(Zmienne_publiczne.Hex_Dec(CH13h)) & Chr(Zmienne_publiczne.Hex_Dec(CH14h)) & Chr(Zmienne_publiczne.Hex_Dec(CH15h)) & Chr(Zmienne_publiczne.Hex_Dec(CH16h)) & Chr(Zmienne_publiczne.Hex_Dec(CH17h)) & Chr(Zmienne_publiczne.Hex_Dec(CH18h)) & Chr(Zmienne_publiczne.Hex_Dec(CH19h)) & Chr(Zmienne_publiczne.Hex_Dec(sumaCRCh)) & Chr(Zmienne_publiczne.Hex_Dec(sumaCRCl))
+        Ciag_wysylany = Chr(Zmienne_publiczne.Hex_Dec(EBh)) & Chr(Zmienne_publiczne.Hex_Dec(BBh)) & Chr(Zmienne_publiczne.Hex_Dec(W50h)) & Chr(Zmienne_publiczne.Hex_Dec(ktorah)) & Chr(Zmienne_publiczne.Hex_Dec(CH1h)) & Chr(Zmienne_publiczne.Hex_Dec(CH2h)) & Chr(Zmienne_publiczne.Hex_Dec(CH3h)) & Chr(Zmienne_publiczne.Hex_Dec(CH4h)) & Chr(Zmienne_publiczne.Hex_Dec(CH5h)) & Chr(Zmienne_publiczne.Hex_Dec(CH6h)) & Chr(Zmienne_publiczne.Hex_Dec(CH7h)) & Chr(Zmienne_publiczne.Hex_Dec(CH8h)) & Chr(Zmienne_publiczne.Hex_Dec(CH9h)) & Chr(Zmienne_publiczne.Hex_Dec(CH10h)) & Chr(Zmienne_publiczne.Hex_Dec(CH11h)) & Chr(Zmienne_publiczne.Hex_Dec(CH12h)) & Chr(Zmienne_publiczne.Hex_Dec(CH13h)) & Chr(Zmienne_publiczne.Hex_Dec(CH14h)) & Chr(Zmienne_publiczne.Hex_Dec(CH15h)) & Chr(Zmienne_publiczne.Hex_Dec(CH16h)) & Chr(Zmienne_publiczne.Hex_Dec(CH17h)) & Chr(Zmienne_publiczne.Hex_Dec(CH18h)) & Chr(Zmienne_publiczne.Hex_Dec(CH19h)) & Chr(Zmienne_publiczne.Hex_Dec(sumaCRCh)) & Chr(Zmienne_publiczne.Hex_Dec(sumaCRCl))
 
         Dim host1 As New Net.IPEndPoint(Net.IPAddress.Parse(AdresBR), PortBR)
 
@@ -121,7 +121,7 @@ ponownie_Start:
         oThread.Start()
 
         'wysłanie danych do ECF
-        dataSend = System.Text.Encoding.Default.GetBytes(Cig_wysylany)
+        dataSend = System.Text.Encoding.Default.GetBytes(Ciag_wysylany)
         Client.Send(dataSend, dataSend.Length, host1)
 
         'odczyt czasu  aby skontrolować ew. zawieszenie sie programu i komunikatu błędu
