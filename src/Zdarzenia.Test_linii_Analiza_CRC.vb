@@ -225,70 +225,70 @@ koniec:
     ''' </summary>
     Private Sub Analiza_HOTEL()
         On Error Resume Next
-        Dim ILerew As Integer = 0
+        Dim IleRekordow As Integer = 0
         ' The first pass only counts records to size the progress bar. The file is reopened
         ' afterwards because Input cannot rewind. With no records, the method returns before the
         ' database is opened.
         FileOpen(1, FolderPlikow & "\tmp.txt", OpenMode.Input)
-        Dim XXstrok As String
+        Dim Liczony_rekord As String
         Do
-            XXstrok = ""
-            Input(1, XXstrok)
-            If Len(XXstrok) > 10 Then
-                ILerew = ILerew + 1
+            Liczony_rekord = ""
+            Input(1, Liczony_rekord)
+            If Len(Liczony_rekord) > 10 Then
+                IleRekordow = IleRekordow + 1
             Else
                 Exit Do
             End If
         Loop
 
         FileClose(1)
-        If ILerew = 0 Then
+        If IleRekordow = 0 Then
             Exit Sub
         End If
         Tasma.Minimum = 0
-        Tasma.Maximum = ILerew
+        Tasma.Maximum = IleRekordow
         Tasma.Value = 0
 
         Dim polacz_LL As New ADODB.Connection
         polacz_LL.Open(string_bazy)
 
-        Dim SQL_dane_op44 As String
+        Dim SQL_raport As String
 
-        SQL_dane_op44 = "SELECT * FROM hotelraport"
-        Dim dane_op44 = New ADODB.Recordset
-        dane_op44.ActiveConnection = polacz_LL
-        dane_op44.Open(SQL_dane_op44, polacz_LL, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
+        SQL_raport = "SELECT * FROM hotelraport"
+        Dim Raport = New ADODB.Recordset
+        Raport.ActiveConnection = polacz_LL
+        Raport.Open(SQL_raport, polacz_LL, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
         FileOpen(1, FolderPlikow & "\tmp.txt", OpenMode.Input)
-        Dim XXstr As String
+        Dim Rekord As String
         Do
-            XXstr = ""
-            Input(1, XXstr)
-            If Len(XXstr) > 10 Then
+            Rekord = ""
+            Input(1, Rekord)
+            If Len(Rekord) > 10 Then
                 ' Only records starting with EC are stored, but the bar advances for every record
                 ' so it ends at Maximum.
-                If Mid(XXstr, 1, 2) = "EC" Then
-                    dane_op44.AddNew()
-                    dane_op44.Fields("Typ").Value = Mid(XXstr, 3, 2)
-                    dane_op44.Fields("Linia").Value = Mid(XXstr, 9, 2)
+                If Mid(Rekord, 1, 2) = "EC" Then
+                    Raport.AddNew()
+                    Raport.Fields("Typ").Value = Mid(Rekord, 3, 2)
+                    Raport.Fields("Linia").Value = Mid(Rekord, 9, 2)
                     ' Fields sit at fixed positions, and characters 5–8, 21–26 and 37–38 are not
                     ' stored. A record shorter than 40 characters yields short or empty values,
                     ' since Mid returns only what exists.
-                    dane_op44.Fields("NrKarty").Value = Mid(XXstr, 13, 8)
+                    Raport.Fields("NrKarty").Value = Mid(Rekord, 13, 8)
                     ' The six characters get the "20" prefix, giving eight.
-                    dane_op44.Fields("Data").Value = "20" & Mid(XXstr, 27, 6)
+                    Raport.Fields("Data").Value = "20" & Mid(Rekord, 27, 6)
 
-                    dane_op44.Fields("Godzina").Value = Mid(XXstr, 33, 4)
-                    dane_op44.Fields("GS").Value = Mid(XXstr, 11, 2)
-                    dane_op44.Fields("Zdarz").Value = Mid(XXstr, 39, 2)
-                    dane_op44.Fields("Uwagi").Value = "0"
-                    dane_op44.Update()
+                    Raport.Fields("Godzina").Value = Mid(Rekord, 33, 4)
+                    Raport.Fields("GS").Value = Mid(Rekord, 11, 2)
+                    Raport.Fields("Zdarz").Value = Mid(Rekord, 39, 2)
+                    Raport.Fields("Uwagi").Value = "0"
+                    Raport.Update()
                 End If
                 Tasma.Value = Tasma.Value + 1
             Else
                 Exit Do
             End If
         Loop
-        dane_op44.Close()
+        Raport.Close()
         polacz_LL.Close()
 
         FileClose(1)
