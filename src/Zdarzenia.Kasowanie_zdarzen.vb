@@ -29,7 +29,7 @@ Kasowanie_pocz:
         Od1A = "" : Od2A = "" : Od3A = "" : Od4A = "" : Od5A = "" : Od6A = "" : Od7A = "" : Od8A = "" : Od9A = "" : Od10A = ""
         Od11A = "" : Od12A = "" : Od13A = "" : Od14A = "" : Od15A = "" : Od16A = "" : Od17A = "" : Od18A = ""
         Przyszlo_LAN = ""
-        Dim URL_EL As String
+        Dim Ciag_wysylany As String
         Dim IPEndPointServer As IPEndPoint
         Dim thdListner As Thread
         Dim T1, T2, T3, T4, L1, L2, A1, A2, w1, w2, z1, z2, x1, y1, y2, v1, v2, u1, u2, s1, s2, r1, r2, CRC_HA, CRC_LA As String
@@ -50,7 +50,7 @@ Kasowanie_pocz:
 
         ' Chr and Encoding.Default both use the ANSI code page, so each 0–255 value is expected to
         ' come back as the same byte.
-        URL_EL = Chr(Hex_Dec(T1)) & Chr(Hex_Dec(T2)) & Chr(Hex_Dec(T3)) & Chr(Hex_Dec(T4)) & Chr(Hex_Dec(L1)) & Chr(Hex_Dec(L2)) & Chr(Hex_Dec(A1)) & Chr(Hex_Dec(A2)) & Chr(Hex_Dec(w1)) & Chr(Hex_Dec(x1)) & Chr(Hex_Dec(z1)) & Chr(Hex_Dec(z2)) & Chr(Hex_Dec(w2)) & Chr(Hex_Dec(y1)) & Chr(Hex_Dec(y2)) & Chr(Hex_Dec(v1)) & Chr(Hex_Dec(v2)) & Chr(Hex_Dec(u1)) & Chr(Hex_Dec(u2)) & Chr(Hex_Dec(s1)) & Chr(Hex_Dec(s2)) & Chr(Hex_Dec(r1)) & Chr(Hex_Dec(r2)) & Chr(Hex_Dec(CRC_HA)) & Chr(Hex_Dec(CRC_LA))
+        Ciag_wysylany = Chr(Hex_Dec(T1)) & Chr(Hex_Dec(T2)) & Chr(Hex_Dec(T3)) & Chr(Hex_Dec(T4)) & Chr(Hex_Dec(L1)) & Chr(Hex_Dec(L2)) & Chr(Hex_Dec(A1)) & Chr(Hex_Dec(A2)) & Chr(Hex_Dec(w1)) & Chr(Hex_Dec(x1)) & Chr(Hex_Dec(z1)) & Chr(Hex_Dec(z2)) & Chr(Hex_Dec(w2)) & Chr(Hex_Dec(y1)) & Chr(Hex_Dec(y2)) & Chr(Hex_Dec(v1)) & Chr(Hex_Dec(v2)) & Chr(Hex_Dec(u1)) & Chr(Hex_Dec(u2)) & Chr(Hex_Dec(s1)) & Chr(Hex_Dec(s2)) & Chr(Hex_Dec(r1)) & Chr(Hex_Dec(r2)) & Chr(Hex_Dec(CRC_HA)) & Chr(Hex_Dec(CRC_LA))
 
         IPEndPointServer = New IPEndPoint(IPAddress.Parse(AdresBR), PortBR)
 
@@ -60,7 +60,7 @@ Kasowanie_pocz:
         thdListner.IsBackground = True
         thdListner.Start()
 
-        DataGram = Encoding.Default.GetBytes(URL_EL)
+        DataGram = Encoding.Default.GetBytes(Ciag_wysylany)
         Client.Send(DataGram, DataGram.Length, IPEndPointServer)
 
         ' Timer is seconds since midnight. Storing it in an Integer rounds it, so the wait lasts
@@ -126,11 +126,11 @@ Kasowanie_pocz:
                     ' and must match bytes 24 and 25.
                     LiczbaCCITTdoPoliczenia = Od1A & Od2A & Od3A & Od4A & Od5A & Od6A & Od7A & Od8A & Od9A & Od10A & Od11A & Od12A & Od13A & Od14A & Od15A & Od16A & Od17A & Od18A & Od19A & Od20A & Od21A & Od22A & Od23A & "0000"
                     LICZENIE_CCITT_ZALVANIX()
-                    GoTo Kasami
+                    GoTo Sprawdzenie_CRC
                 End If
             End If
         Loop
-Kasami:
+Sprawdzenie_CRC:
         If Od24A & Od25A = Dec_Hex(CRC_H) & Dec_Hex(CRC_L) Then
 
         Else
