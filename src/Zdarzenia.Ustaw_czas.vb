@@ -15,13 +15,13 @@ Partial Public Class Zdarzenia
         ' Any failing statement, such as IPAddress.Parse on a bad address or CInt on a bad port,
         ' is skipped and execution continues.
         On Error Resume Next
-        Dim A1 As String
+        Dim Ciag_wysylany As String
         Dim Client_connection As IPEndPoint
         Dim Client_thre As System.Threading.Thread
         Dim Frame As String
         Dim Start As String
         Dim Komenda As String
-        Dim Numer_Komody As String
+        Dim Numer_sterownika As String
         Dim SECOND As String
         Dim MINUTE As String
         Dim HOUR As String
@@ -43,9 +43,9 @@ Partial Public Class Zdarzenia
         Dim REZERWA2 As String
         Dim CRC_H_HEX As String
         Dim CRC_L_HEX As String
-        Dim Ilosc_Ramek_Poprawnych As Integer
+        Dim LiczbaPonownychPobran As Integer
         Dim Data_i_czas As DateTime
-        Dim Recive As Byte()
+        Dim DataGram As Byte()
         ' Prefixing "a" makes Nothing and an empty string both compare equal to "a".
         If ("a" & AdresBR) = "a" Then
             MsgBox("nie został określony adres IP", MsgBoxStyle.Critical, "Zalvanix")
@@ -56,7 +56,7 @@ Partial Public Class Zdarzenia
         Blad_Odczytu_Danych = "nie"
         ' Counts down from 4. The frame is sent once and then resent up to four times, so there
         ' are five sends in all before Blad_Odczytu_Danych becomes "tak".
-        Ilosc_Ramek_Poprawnych = 4
+        LiczbaPonownychPobran = 4
         Tasma.Maximum = 4
         Tasma.Value = 0
 PONOWNIE_WYSLIJ:
@@ -115,7 +115,7 @@ PONOWNIE_WYSLIJ:
         Frame = "EB" '4 DO 25  EB 01 42 08 01 D1 51 32 45 59 05 09 13 13 14 20 35 01 00 00 D9 45
         Start = "BB" '4 DO 5  BB 00 00 20 10 01 51 32 31 59 04 09 13 14 20 35 01 00 00 C7 7B
         Komenda = "51" 'NUMER KOMENDY 51 DO 51 =51
-        Numer_Komody = Dec_Hex(Ktora) 'KTORA "BB 01 20 C8 E6 51 51 32 31 59 04 09 13 14 20 35 01 00 43 62"
+        Numer_sterownika = Dec_Hex(Ktora) 'KTORA "BB 01 20 C8 E6 51 51 32 31 59 04 09 13 14 20 35 01 00 43 62"
         ' Adding 100 and taking two characters zero-pads the value: second 7 gives "107", then
         ' "07". The decimal digits then go through Hex_Dec like the hex constants, so 59 seconds
         ' is sent from the text "59".
@@ -144,7 +144,7 @@ PONOWNIE_WYSLIJ:
         CRC_H_HEX = "00"
         CRC_L_HEX = "00"
         'LICZENIE COMEND I CRC
-        LiczbaCCITTdoPoliczenia = Frame & Start & Komenda & Numer_Komody & SECOND & MINUTE & HOUR & DAY_OF_WEEK & DAY_OF_MONTH & MONTH & YEAR & MODE1 & MODE2 & MODE3 & MODE4 & DST1 & DST1_START & DST1_STOP & DST2 & DST2_START & DST2_STOP & REZERWA1 & REZERWA2 & CRC_H_HEX & CRC_L_HEX
+        LiczbaCCITTdoPoliczenia = Frame & Start & Komenda & Numer_sterownika & SECOND & MINUTE & HOUR & DAY_OF_WEEK & DAY_OF_MONTH & MONTH & YEAR & MODE1 & MODE2 & MODE3 & MODE4 & DST1 & DST1_START & DST1_STOP & DST2 & DST2_START & DST2_STOP & REZERWA1 & REZERWA2 & CRC_H_HEX & CRC_L_HEX
         LICZENIE_CCITT_ZALVANIX()
         CRC_H_HEX = Dec_Hex(CRC_H)
         CRC_L_HEX = Dec_Hex(CRC_L)
@@ -155,7 +155,7 @@ ODBCZ:
         Frame = Chr(Hex_Dec(Frame))
         Start = Chr(Hex_Dec(Start))
         Komenda = Chr(Hex_Dec(Komenda))
-        Numer_Komody = Chr(Hex_Dec(Numer_Komody))
+        Numer_sterownika = Chr(Hex_Dec(Numer_sterownika))
         SECOND = Chr(Hex_Dec(SECOND))
         MINUTE = Chr(Hex_Dec(MINUTE))
         HOUR = Chr(Hex_Dec(HOUR))
@@ -177,7 +177,7 @@ ODBCZ:
         REZERWA2 = Chr(Hex_Dec(REZERWA2))
         CRC_H_HEX = Chr(Hex_Dec(CRC_H_HEX))
         CRC_L_HEX = Chr(Hex_Dec(CRC_L_HEX))
-        A1 = Frame & Start & Komenda & Numer_Komody & SECOND & MINUTE & HOUR & DAY_OF_WEEK & DAY_OF_MONTH & MONTH & YEAR & MODE1 & MODE2 & MODE3 & MODE4 & DST1 & DST1_START & DST1_STOP & DST2 & DST2_START & DST2_STOP & REZERWA1 & REZERWA2 & CRC_H_HEX & CRC_L_HEX
+        Ciag_wysylany = Frame & Start & Komenda & Numer_sterownika & SECOND & MINUTE & HOUR & DAY_OF_WEEK & DAY_OF_MONTH & MONTH & YEAR & MODE1 & MODE2 & MODE3 & MODE4 & DST1 & DST1_START & DST1_STOP & DST2 & DST2_START & DST2_STOP & REZERWA1 & REZERWA2 & CRC_H_HEX & CRC_L_HEX
         ' Cleared before the receiver thread starts, so data left from an earlier attempt is not
         ' taken for this one.
         Przyszlo_LAN = ""
@@ -187,8 +187,8 @@ ODBCZ:
         Client_thre.Start()
         ' Encoding.Default is used both here and in Receivedata. Changing one side alone breaks
         ' the byte-for-byte match of sent and received characters.
-        Recive = System.Text.Encoding.Default.GetBytes(A1)
-        Client.Send(Recive, Recive.Length, Client_connection)
+        DataGram = System.Text.Encoding.Default.GetBytes(Ciag_wysylany)
+        Client.Send(DataGram, DataGram.Length, Client_connection)
         ' Timer counts seconds, so the wait below lasts about 3 seconds per attempt (less when
         ' Timer wraps to 0 at midnight).
         CzasStart = DateAndTime.Timer
@@ -268,13 +268,13 @@ CZEKAJ_NA_ODPOWIEDZ:
         If Od24A & Od25A = Dec_Hex(CRC_H) & Dec_Hex(CRC_L) Then
             GoTo KONIEC_ODCZYTU
         Else
-            If Ilosc_Ramek_Poprawnych = 0 Then
+            If LiczbaPonownychPobran = 0 Then
                 Blad_Odczytu_Danych = "tak" 'uruchamia info awaria
                 GoTo KONIEC_ODCZYTU
             End If
-            Ilosc_Ramek_Poprawnych = Ilosc_Ramek_Poprawnych - 1
+            LiczbaPonownychPobran = LiczbaPonownychPobran - 1
             ' After the first failure 4 - 3 = 1, so the bar advances one step per resend.
-            Tasma.Value = Tasma.Maximum - Ilosc_Ramek_Poprawnych
+            Tasma.Value = Tasma.Maximum - LiczbaPonownychPobran
             Sleep(500)
             GoTo PONOWNIE_WYSLIJ
         End If
