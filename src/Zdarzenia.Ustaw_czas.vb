@@ -7,10 +7,6 @@ Imports System.Net
 Partial Public Class Zdarzenia
     Inherits System.Windows.Forms.Form
 
-#Region "Pola_deklaracje"
-
-#End Region
-
     Private Sub Ustaw_Czas_LAN_X()
         ' Any failing statement, such as IPAddress.Parse on a bad address or CInt on a bad port,
         ' is skipped and execution continues.
