@@ -34,7 +34,6 @@ Partial Public Class Zdarzenia
 		End If
 
 		BazaTimera = New ADODB.Connection
-		BazaTimera = New ADODB.Connection
 		BazaTimera.Open(Zmienne_publiczne.string_bazy)
 		If Err.Number <> 0 Then MsgBox("Brak dostępu do bazy danych", MsgBoxStyle.Critical, "Zalvanix") : Exit Sub
 		Dim Hotel_R As New ADODB.Recordset
