@@ -13,7 +13,7 @@ Partial Public Class Zdarzenia
 		On Error Resume Next
 		' The grid is cleared before the range check, so a rejected range leaves it empty.
 		TabelaRp.Rows.Clear()
-		Dim BazaTimera As ADODB.Connection
+		Dim Baza As ADODB.Connection
 		Dim data As New DateTime
 		data = Od_dnia.Value 'OD DNIA
 		' Month+100 and Mid(…,2,2) zero-pad to two digits, e.g. month 3 gives "103" and then "03".
@@ -33,34 +33,34 @@ Partial Public Class Zdarzenia
 			Exit Sub
 		End If
 
-		BazaTimera = New ADODB.Connection
-		BazaTimera.Open(Zmienne_publiczne.string_bazy)
+		Baza = New ADODB.Connection
+		Baza.Open(Zmienne_publiczne.string_bazy)
 		If Err.Number <> 0 Then MsgBox("Brak dostępu do bazy danych", MsgBoxStyle.Critical, "Zalvanix") : Exit Sub
 		Dim Hotel_R As New ADODB.Recordset
-		Hotel_R.ActiveConnection = BazaTimera
+		Hotel_R.ActiveConnection = Baza
 		' The door table is read once and scanned again for every event. A static cursor is used
 		' so MoveFirst can rewind it.
-		Hotel_R.Open("SELECT * FROM hotelgate ORDER BY Lp", BazaTimera, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
+		Hotel_R.Open("SELECT * FROM hotelgate ORDER BY Lp", Baza, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
 		'jeżeli są różne
-		Dim Z As String
+		Dim SqlStatement As String
 		Dim Zap As ADODB.Recordset
 		If dzien = DzienPo Then
 			' With no wildcard characters in the pattern, LIKE matches exactly that one yyyyMMdd
 			' value, so a single-day range selects only that day.
-			Z = "SELECT * FROM hotelraport WHERE [Data] like '" & dzien & "' ORDER BY Lp"
+			SqlStatement = "SELECT * FROM hotelraport WHERE [Data] like '" & dzien & "' ORDER BY Lp"
 		Else
 			' Both bounds are quoted, so the database compares [Data] as text. That matches date
 			' order only while every stored value is an 8-digit yyyyMMdd string.
-			Z = "SELECT * FROM hotelraport WHERE [Data] >= '" & dzien & "' AND [Data] <= '" & DzienPo & "' ORDER BY Lp"
+			SqlStatement = "SELECT * FROM hotelraport WHERE [Data] >= '" & dzien & "' AND [Data] <= '" & DzienPo & "' ORDER BY Lp"
 		End If
 
 		Zap = New ADODB.Recordset
-		Zap.ActiveConnection = BazaTimera
-		Zap.Open(Z, BazaTimera, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
-		Dim tekst As String
-		' tekst holds the row number. With Option Strict Off, tekst += 1 converts "1" to a number,
-		' adds one and stores "2", so rows run 1, 2, 3 and so on.
-		tekst = "1"
+		Zap.ActiveConnection = Baza
+		Zap.Open(SqlStatement, Baza, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
+		Dim NrWiersza As String
+		' With Option Strict Off, NrWiersza += 1 converts "1" to a number, adds one and stores "2",
+		' so rows run 1, 2, 3 and so on.
+		NrWiersza = "1"
 		' The count is known up front because the cursor is static. An empty result shows the
 		' message below and adds no rows.
 		If Zap.RecordCount > 0 Then
@@ -386,8 +386,8 @@ Partial Public Class Zdarzenia
 
 				' Data is expected as yyyyMMdd and Godzina as HHmm, e.g. "20071006" and "0930"
 				' display as "2007-10-06" and "09:30".
-				TabelaRp.Rows.Add(tekst, (Mid(Zap.Fields("Data").Value, 1, 4) & "-" & Mid(Zap.Fields("Data").Value, 5, 2) & "-" & Mid(Zap.Fields("Data").Value, 7, 2)), (Mid(Zap.Fields("Godzina").Value, 1, 2) & ":" & Mid(Zap.Fields("Godzina").Value, 3, 2)), zdarzenie)
-				tekst += 1
+				TabelaRp.Rows.Add(NrWiersza, (Mid(Zap.Fields("Data").Value, 1, 4) & "-" & Mid(Zap.Fields("Data").Value, 5, 2) & "-" & Mid(Zap.Fields("Data").Value, 7, 2)), (Mid(Zap.Fields("Godzina").Value, 1, 2) & ":" & Mid(Zap.Fields("Godzina").Value, 3, 2)), zdarzenie)
+				NrWiersza += 1
 				Zap.MoveNext()
 			Loop
 		Else
@@ -396,7 +396,7 @@ Partial Public Class Zdarzenia
 		' The recordsets are closed before the connection they use.
 		Hotel_R.Close()
 		Zap.Close()
-		BazaTimera.Close()
+		Baza.Close()
 
 	End Sub
 #End Region
