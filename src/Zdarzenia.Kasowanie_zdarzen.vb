@@ -32,16 +32,16 @@ Kasowanie_pocz:
         Dim Ciag_wysylany As String
         Dim IPEndPointServer As IPEndPoint
         Dim thdListner As Thread
-        Dim T1, T2, T3, T4, L1, L2, A1, A2, w1, w2, z1, z2, x1, y1, y2, v1, v2, u1, u2, s1, s2, r1, r2, CRC_HA, CRC_LA As String
+        Dim EB, BB, Komenda, Numer_sterownika, CH1h, CH2h, CH3h, CH4h, CH5h, CH6h, CH7h, CH8h, CH9h, CH10h, CH11h, CH12h, CH13h, CH14h, CH15h, CH16h, CH17h, CH18h, CH19h, CRC_HA, CRC_LA As String
         ' Request frame of 25 bytes: EB BB 54, the Ktora byte, then zeros. The last two bytes hold
         ' the CRC.
-        T1 = "EB" : T2 = "BB" : T3 = "54" : T4 = Dec_Hex(Ktora) : L1 = "00" : L2 = "00" : A1 = "00" : A2 = "00" : w1 = "00"
-        x1 = "00" : z1 = "00" : z2 = "00" : w2 = "00" : y1 = "00" : y2 = "00" : v1 = "00" : v2 = "00" : u1 = "00" : u2 = "00"
-        s1 = "00" : s2 = "00" : r1 = "00" : r2 = "00" : CRC_HA = "00" : CRC_LA = "00"
+        EB = "EB" : BB = "BB" : Komenda = "54" : Numer_sterownika = Dec_Hex(Ktora) : CH1h = "00" : CH2h = "00" : CH3h = "00" : CH4h = "00" : CH5h = "00"
+        CH6h = "00" : CH7h = "00" : CH8h = "00" : CH9h = "00" : CH10h = "00" : CH11h = "00" : CH12h = "00" : CH13h = "00" : CH14h = "00" : CH15h = "00"
+        CH16h = "00" : CH17h = "00" : CH18h = "00" : CH19h = "00" : CRC_HA = "00" : CRC_LA = "00"
 
         ' The CRC bytes are still 00 here, so the checksum covers the frame with a zeroed CRC
         ' field.
-        LiczbaCCITTdoPoliczenia = T1 & T2 & T3 & T4 & L1 & L2 & A1 & A2 & w1 & x1 & z1 & z2 & w2 & y1 & y2 & v1 & v2 & u1 & u2 & s1 & s2 & r1 & r2 & CRC_HA & CRC_LA
+        LiczbaCCITTdoPoliczenia = EB & BB & Komenda & Numer_sterownika & CH1h & CH2h & CH3h & CH4h & CH5h & CH6h & CH7h & CH8h & CH9h & CH10h & CH11h & CH12h & CH13h & CH14h & CH15h & CH16h & CH17h & CH18h & CH19h & CRC_HA & CRC_LA
 
         LICZENIE_CCITT_ZALVANIX()
         CRC_HA = Dec_Hex(CRC_H)
@@ -50,7 +50,7 @@ Kasowanie_pocz:
 
         ' Chr and Encoding.Default both use the ANSI code page, so each 0–255 value is expected to
         ' come back as the same byte.
-        Ciag_wysylany = Chr(Hex_Dec(T1)) & Chr(Hex_Dec(T2)) & Chr(Hex_Dec(T3)) & Chr(Hex_Dec(T4)) & Chr(Hex_Dec(L1)) & Chr(Hex_Dec(L2)) & Chr(Hex_Dec(A1)) & Chr(Hex_Dec(A2)) & Chr(Hex_Dec(w1)) & Chr(Hex_Dec(x1)) & Chr(Hex_Dec(z1)) & Chr(Hex_Dec(z2)) & Chr(Hex_Dec(w2)) & Chr(Hex_Dec(y1)) & Chr(Hex_Dec(y2)) & Chr(Hex_Dec(v1)) & Chr(Hex_Dec(v2)) & Chr(Hex_Dec(u1)) & Chr(Hex_Dec(u2)) & Chr(Hex_Dec(s1)) & Chr(Hex_Dec(s2)) & Chr(Hex_Dec(r1)) & Chr(Hex_Dec(r2)) & Chr(Hex_Dec(CRC_HA)) & Chr(Hex_Dec(CRC_LA))
+        Ciag_wysylany = Chr(Hex_Dec(EB)) & Chr(Hex_Dec(BB)) & Chr(Hex_Dec(Komenda)) & Chr(Hex_Dec(Numer_sterownika)) & Chr(Hex_Dec(CH1h)) & Chr(Hex_Dec(CH2h)) & Chr(Hex_Dec(CH3h)) & Chr(Hex_Dec(CH4h)) & Chr(Hex_Dec(CH5h)) & Chr(Hex_Dec(CH6h)) & Chr(Hex_Dec(CH7h)) & Chr(Hex_Dec(CH8h)) & Chr(Hex_Dec(CH9h)) & Chr(Hex_Dec(CH10h)) & Chr(Hex_Dec(CH11h)) & Chr(Hex_Dec(CH12h)) & Chr(Hex_Dec(CH13h)) & Chr(Hex_Dec(CH14h)) & Chr(Hex_Dec(CH15h)) & Chr(Hex_Dec(CH16h)) & Chr(Hex_Dec(CH17h)) & Chr(Hex_Dec(CH18h)) & Chr(Hex_Dec(CH19h)) & Chr(Hex_Dec(CRC_HA)) & Chr(Hex_Dec(CRC_LA))
 
         IPEndPointServer = New IPEndPoint(IPAddress.Parse(AdresBR), PortBR)
 
