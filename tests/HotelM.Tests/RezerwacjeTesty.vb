@@ -86,7 +86,7 @@ Public Class RezerwacjeTesty
     End Function
 
     <Fact>
-    Public Sub R1_R2_R3_LinieIKalendarz()
+    Public Sub LinieIKalendarz()
         Dim okno = Otworz()
         Assert.Equal({"Pokoj 1", "Pokoj 4"}, Kolumna(okno.Tabela_PIN, 0))
         Assert.Equal({"Pokoj 1", "Pokoj 4"}, Kolumna(okno.Tabela_PIN_staly, 0))
@@ -109,7 +109,7 @@ Public Class RezerwacjeTesty
 
     ' On controller 1, whose stay hours (14 to 10) differ from controller 0's.
     <Fact>
-    Public Sub R4_R5_R6_RezerwacjaGoscia()
+    Public Sub RezerwacjaGoscia()
         Dim okno = Otworz(True)
         Klik(okno, okno.Tabela_PIN, 2)
         ' Without the database a free day says so, instead of offering an unchecked PIN.
@@ -158,7 +158,7 @@ Public Class RezerwacjeTesty
     End Sub
 
     <Fact>
-    Public Sub R7_R8_R9_PINRezerwacjiWSterowniku()
+    Public Sub PINRezerwacjiWSterowniku()
         Dim okno = Otworz()
         Rezerwuj(okno, 0, Date.Today.AddDays(-1), 3, 2, "2")
         okno.Klawisz_wpisz_PIN.PerformClick()
@@ -185,7 +185,7 @@ Public Class RezerwacjeTesty
     End Sub
 
     <Fact>
-    Public Sub R10_StalyPIN()
+    Public Sub StalyPIN()
         Dim okno = Otworz()
         okno.Ksiega_rezerwacje.SelectedTab = okno.zakladka_stale_kody_PIN
         okno.txtPIN_do_wpisania.Text = "1234"
@@ -219,7 +219,7 @@ Public Class RezerwacjeTesty
     End Sub
 
     <Fact>
-    Public Sub R11_R12_TemperaturaIWolnyDo()
+    Public Sub TemperaturaIWolnyDo()
         Dim okno = Otworz()
         Parter.StandardInput.WriteLine("temperatura 3 23")
         Parter.StandardInput.WriteLine("okno 3 1")
@@ -249,7 +249,7 @@ Public Class RezerwacjeTesty
     End Sub
 
     <Fact>
-    Public Sub R13_UstawianieCzasuWszystkichSterownikow()
+    Public Sub UstawianieCzasuWszystkichSterownikow()
         Dim okno = Otworz(True)
         okno.Klawisz_testowanie_polaczenia.PerformClick()
         Assert.Equal("czas ustawiony", okno.txt_Test_Polaczenia.Text)
@@ -257,7 +257,7 @@ Public Class RezerwacjeTesty
 
     ' A current PIN takes address 0 and a stay that ended yesterday address 1: the search finds 1.
     <Fact>
-    Public Sub R14_StaryPINWRamceTEST()
+    Public Sub StaryPINWRamceTEST()
         Dim okno = Otworz()
         Rezerwuj(okno, 1, Date.Today.AddDays(-2), 3, 2, "1")
         okno.Klawisz_wpisz_PIN.PerformClick()
