@@ -2,7 +2,7 @@ Imports ADODB
 Partial Public Class Rezerwacje
     Inherits System.Windows.Forms.Form
 
-    Private Sub Depozytor_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
+    Private Sub Rezerwacje_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
         On Error Resume Next
         Me.Tabela_rezerwacje.Size = New Point(90, 367)
         Me.Tabela_rezerwacje.Visible = False
