@@ -152,8 +152,8 @@ Partial Public Class Rezerwacje
             Dim DataDo_M As String = Mid(Rezerwacja_DO.Text, 6, 2)
             Dim DataDo_D As String = Mid(Rezerwacja_DO.Text, 9, 2)
             Dim DobaUprawnien_hh As String = txtDobaDO.Text
-            Dim NrPiTgrupy As String = Mid(Rezerwacja_Kod_PIN.Text, 1, 2)
-            Dim PiTgrupy As String = Mid(Rezerwacja_Kod_PIN.Text, 3, 2)
+            Dim PIN_para1 As String = Mid(Rezerwacja_Kod_PIN.Text, 1, 2)
+            Dim PIN_para2 As String = Mid(Rezerwacja_Kod_PIN.Text, 3, 2)
             Dim GrupaPrzejsc1 As String = GrupaPrzejsc
             Dim DataOd_R As String = Mid(Rezerwacja_OD.Text, 3, 2)
             Dim DataOd_M As String = Mid(Rezerwacja_OD.Text, 6, 2)
@@ -172,7 +172,7 @@ Partial Public Class Rezerwacje
 
             ' The CRC is computed over all 25 bytes with the two CRC bytes still "00". The results
             ' then replace Rezerwa9 and Rezerwa10, high byte first.
-            LiczbaCCITTdoPoliczenia = Start1 & Start2 & DlugoscCalegoPakietu & NrKtory & DataDo_R & DataDo_M & DataDo_D & DobaUprawnien_hh & NrPiTgrupy & PiTgrupy & GrupaPrzejsc1 & DataOd_R & DataOd_M & DataOd_D & DobaUprawnien_OD_hh & Rezerwa1 & Rezerwa2 & Rezerwa3 & Rezerwa4 & Rezerwa5 & Rezerwa6 & Rezerwa7 & Rezerwa8 & Rezerwa9 & Rezerwa10
+            LiczbaCCITTdoPoliczenia = Start1 & Start2 & DlugoscCalegoPakietu & NrKtory & DataDo_R & DataDo_M & DataDo_D & DobaUprawnien_hh & PIN_para1 & PIN_para2 & GrupaPrzejsc1 & DataOd_R & DataOd_M & DataOd_D & DobaUprawnien_OD_hh & Rezerwa1 & Rezerwa2 & Rezerwa3 & Rezerwa4 & Rezerwa5 & Rezerwa6 & Rezerwa7 & Rezerwa8 & Rezerwa9 & Rezerwa10
 
             LICZENIE_CCITT_ZALVANIX()
             Rezerwa9 = Zmienne_publiczne.Dec_Hex(CRC_H)
@@ -184,7 +184,7 @@ Partial Public Class Rezerwacje
             ' Every two-character field goes through Hex_Dec, so date and hour digits are sent as
             ' their hex reading. Bytes such as EB and BB only come out unchanged if Chr and
             ' Encoding.Default use the same ANSI code page.
-            sendBytes = Encoding.Default.GetBytes(Chr(Zmienne_publiczne.Hex_Dec(Start1)) & Chr(Zmienne_publiczne.Hex_Dec(Start2)) & Chr(Zmienne_publiczne.Hex_Dec(DlugoscCalegoPakietu)) & Chr(Zmienne_publiczne.Hex_Dec(NrKtory)) & Chr(Zmienne_publiczne.Hex_Dec(DataDo_R)) & Chr(Zmienne_publiczne.Hex_Dec(DataDo_M)) & Chr(Zmienne_publiczne.Hex_Dec(DataDo_D)) & Chr(Zmienne_publiczne.Hex_Dec(DobaUprawnien_hh)) & Chr(Zmienne_publiczne.Hex_Dec(NrPiTgrupy)) & Chr(Zmienne_publiczne.Hex_Dec(PiTgrupy)) & Chr(Zmienne_publiczne.Hex_Dec(GrupaPrzejsc1)) & Chr(Zmienne_publiczne.Hex_Dec(DataOd_R)) & Chr(Zmienne_publiczne.Hex_Dec(DataOd_M)) & Chr(Zmienne_publiczne.Hex_Dec(DataOd_D)) & Chr(Zmienne_publiczne.Hex_Dec(DobaUprawnien_OD_hh)) & Chr(Zmienne_publiczne.Hex_Dec(Rezerwa1)) & Chr(Zmienne_publiczne.Hex_Dec(Rezerwa2)) & Chr(Zmienne_publiczne.Hex_Dec(Rezerwa3)) & Chr(Zmienne_publiczne.Hex_Dec(Rezerwa4)) & Chr(Zmienne_publiczne.Hex_Dec(Rezerwa5)) & Chr(Zmienne_publiczne.Hex_Dec(Rezerwa6)) & Chr(Zmienne_publiczne.Hex_Dec(Rezerwa7)) & Chr(Zmienne_publiczne.Hex_Dec(Rezerwa8)) & Chr(Zmienne_publiczne.Hex_Dec(Rezerwa9)) & Chr(Zmienne_publiczne.Hex_Dec(Rezerwa10)))
+            sendBytes = Encoding.Default.GetBytes(Chr(Zmienne_publiczne.Hex_Dec(Start1)) & Chr(Zmienne_publiczne.Hex_Dec(Start2)) & Chr(Zmienne_publiczne.Hex_Dec(DlugoscCalegoPakietu)) & Chr(Zmienne_publiczne.Hex_Dec(NrKtory)) & Chr(Zmienne_publiczne.Hex_Dec(DataDo_R)) & Chr(Zmienne_publiczne.Hex_Dec(DataDo_M)) & Chr(Zmienne_publiczne.Hex_Dec(DataDo_D)) & Chr(Zmienne_publiczne.Hex_Dec(DobaUprawnien_hh)) & Chr(Zmienne_publiczne.Hex_Dec(PIN_para1)) & Chr(Zmienne_publiczne.Hex_Dec(PIN_para2)) & Chr(Zmienne_publiczne.Hex_Dec(GrupaPrzejsc1)) & Chr(Zmienne_publiczne.Hex_Dec(DataOd_R)) & Chr(Zmienne_publiczne.Hex_Dec(DataOd_M)) & Chr(Zmienne_publiczne.Hex_Dec(DataOd_D)) & Chr(Zmienne_publiczne.Hex_Dec(DobaUprawnien_OD_hh)) & Chr(Zmienne_publiczne.Hex_Dec(Rezerwa1)) & Chr(Zmienne_publiczne.Hex_Dec(Rezerwa2)) & Chr(Zmienne_publiczne.Hex_Dec(Rezerwa3)) & Chr(Zmienne_publiczne.Hex_Dec(Rezerwa4)) & Chr(Zmienne_publiczne.Hex_Dec(Rezerwa5)) & Chr(Zmienne_publiczne.Hex_Dec(Rezerwa6)) & Chr(Zmienne_publiczne.Hex_Dec(Rezerwa7)) & Chr(Zmienne_publiczne.Hex_Dec(Rezerwa8)) & Chr(Zmienne_publiczne.Hex_Dec(Rezerwa9)) & Chr(Zmienne_publiczne.Hex_Dec(Rezerwa10)))
 
             ' Przyszlo_LAN is polled below, so it is emptied before sending to discard any earlier
             ' reply.

@@ -140,9 +140,9 @@ Partial Public Class Rezerwacje
 
         ' Characters 3-4, 6-7 and 9-10 of the date text are used as year, month and day. The same
         ' positions are read for the start date.
-        Dim MCU_rok_co_nadjechae As String = Mid(Rezerwacja_DO.Text, 3, 2)
-        Dim MCU_miesiac_co_nadjechau As String = Mid(Rezerwacja_DO.Text, 6, 2)
-        Dim MCU_dzien_co_nadjechae As String = Mid(Rezerwacja_DO.Text, 9, 2)
+        Dim MCU_rok_do As String = Mid(Rezerwacja_DO.Text, 3, 2)
+        Dim MCU_miesiac_do As String = Mid(Rezerwacja_DO.Text, 6, 2)
+        Dim MCU_dzien_do As String = Mid(Rezerwacja_DO.Text, 9, 2)
         Dim MCU_DOBA_do As String = txtDobaDO.Text
 
 
@@ -172,7 +172,7 @@ Partial Public Class Rezerwacje
         ' and doba, the PIN, the mask, the start date and doba, eight zero bytes, then two
         ' checksum bytes. The checksum bytes are still "00" here, so they are included in the
         ' calculation as zeros.
-        LiczbaCCITTdoPoliczenia = bajt1 & bajt2 & bajt3 & bajt4 & MCU_rok_co_nadjechae & MCU_miesiac_co_nadjechau & MCU_dzien_co_nadjechae & MCU_DOBA_do & bajt5 & bajt6 & bajt7 & bajt8 & bajt9 & bajt10 & MCU_DOBA_od & bajt11 & bajt12 & bajt13 & bajt14 & bajt15 & bajt16 & bajt17 & bajt18 & bajt19 & bajt20
+        LiczbaCCITTdoPoliczenia = bajt1 & bajt2 & bajt3 & bajt4 & MCU_rok_do & MCU_miesiac_do & MCU_dzien_do & MCU_DOBA_do & bajt5 & bajt6 & bajt7 & bajt8 & bajt9 & bajt10 & MCU_DOBA_od & bajt11 & bajt12 & bajt13 & bajt14 & bajt15 & bajt16 & bajt17 & bajt18 & bajt19 & bajt20
 
         LICZENIE_CCITT_ZALVANIX()
         ' The checksum result replaces the last two zero bytes, high byte first.
@@ -181,7 +181,7 @@ Partial Public Class Rezerwacje
 
         Me.Refresh()
 
-        Dim linia_do_przeslania As String = Chr(Hex_Dec(bajt1)) & Chr(Hex_Dec(bajt2)) & Chr(Hex_Dec(bajt3)) & Chr(Hex_Dec(bajt4)) & Chr(Hex_Dec(MCU_rok_co_nadjechae)) & Chr(Hex_Dec(MCU_miesiac_co_nadjechau)) & Chr(Hex_Dec(MCU_dzien_co_nadjechae)) & Chr(Hex_Dec(MCU_DOBA_do)) & Chr(Hex_Dec(bajt5)) & Chr(Hex_Dec(bajt6)) & Chr(Hex_Dec(bajt7)) & Chr(Hex_Dec(bajt8)) & Chr(Hex_Dec(bajt9)) & Chr(Hex_Dec(bajt10)) & Chr(Hex_Dec(MCU_DOBA_od)) & Chr(Hex_Dec(bajt11)) & Chr(Hex_Dec(bajt12)) & Chr(Hex_Dec(bajt13)) & Chr(Hex_Dec(bajt14)) & Chr(Hex_Dec(bajt15)) & Chr(Hex_Dec(bajt16)) & Chr(Hex_Dec(bajt17)) & Chr(Hex_Dec(bajt18)) & Chr(Hex_Dec(bajt19)) & Chr(Hex_Dec(bajt20))
+        Dim linia_do_przeslania As String = Chr(Hex_Dec(bajt1)) & Chr(Hex_Dec(bajt2)) & Chr(Hex_Dec(bajt3)) & Chr(Hex_Dec(bajt4)) & Chr(Hex_Dec(MCU_rok_do)) & Chr(Hex_Dec(MCU_miesiac_do)) & Chr(Hex_Dec(MCU_dzien_do)) & Chr(Hex_Dec(MCU_DOBA_do)) & Chr(Hex_Dec(bajt5)) & Chr(Hex_Dec(bajt6)) & Chr(Hex_Dec(bajt7)) & Chr(Hex_Dec(bajt8)) & Chr(Hex_Dec(bajt9)) & Chr(Hex_Dec(bajt10)) & Chr(Hex_Dec(MCU_DOBA_od)) & Chr(Hex_Dec(bajt11)) & Chr(Hex_Dec(bajt12)) & Chr(Hex_Dec(bajt13)) & Chr(Hex_Dec(bajt14)) & Chr(Hex_Dec(bajt15)) & Chr(Hex_Dec(bajt16)) & Chr(Hex_Dec(bajt17)) & Chr(Hex_Dec(bajt18)) & Chr(Hex_Dec(bajt19)) & Chr(Hex_Dec(bajt20))
 
 
         ' The reply buffer is cleared before the receive thread starts, so an earlier reply cannot

@@ -92,11 +92,11 @@ Partial Public Class Rezerwacje
 
         Zasieg1 = "6E"
 
-        ' Ktora goes through Dec_Hex, while HI, HHI and LO are used exactly as typed, two hex
+        ' Ktora goes through Dec_Hex, while HHI, HI and LO are used exactly as typed, two hex
         ' digits each.
         Ktora = Dec_Hex(texKtora.Text)
-        HI = texHHI.Text
-        HHI = texHI.Text
+        HHI = texHHI.Text
+        HI = texHI.Text
         LO = texLO.Text
         Dzien1 = "00"
         Dzien2 = "00"
@@ -123,10 +123,10 @@ Partial Public Class Rezerwacje
         Dzien17 = "00"
         Dzien18 = "00"
 
-        ' Frame layout is 3 fixed bytes, then Ktora, HI, HHI and LO, then 18 Dzien bytes, which
+        ' Frame layout is 3 fixed bytes, then Ktora, HHI, HI and LO, then 18 Dzien bytes, which
         ' makes 25 bytes. Dzien17 and Dzien18 are still 00 here, so the checksum covers the frame
         ' with its own slot zeroed.
-        LiczbaCCITTdoPoliczenia = Naglowek & Zasieg & Zasieg1 & Ktora & HI & HHI & LO & Dzien1 & Dzien2 & Dzien3 & Dzien4 & Dzien5 & Dzien6 & Dzien7 & Dzien8 & Dzien9 & Dzien10 & Dzien11 & Dzien12 & Dzien13 & Dzien14 & Dzien15 & Dzien16 & Dzien17 & Dzien18
+        LiczbaCCITTdoPoliczenia = Naglowek & Zasieg & Zasieg1 & Ktora & HHI & HI & LO & Dzien1 & Dzien2 & Dzien3 & Dzien4 & Dzien5 & Dzien6 & Dzien7 & Dzien8 & Dzien9 & Dzien10 & Dzien11 & Dzien12 & Dzien13 & Dzien14 & Dzien15 & Dzien16 & Dzien17 & Dzien18
 
         LICZENIE_CCITT_ZALVANIX()
 
@@ -139,7 +139,7 @@ Partial Public Class Rezerwacje
 
         ' Chr and Encoding.Default both map 80–FF through an ANSI code page, so bytes above 7F
         ' reach the wire unchanged only while those code pages agree.
-        Laczenie = Chr(Hex_Dec(Naglowek)) & Chr(Hex_Dec(Zasieg)) & Chr(Hex_Dec(Zasieg1)) & Chr(Hex_Dec(Ktora)) & Chr(Hex_Dec(HI)) & Chr(Hex_Dec(HHI)) & Chr(Hex_Dec(LO)) & Chr(Hex_Dec(Dzien1)) & Chr(Hex_Dec(Dzien2)) & Chr(Hex_Dec(Dzien3)) & Chr(Hex_Dec(Dzien4)) & Chr(Hex_Dec(Dzien5)) & Chr(Hex_Dec(Dzien6)) & Chr(Hex_Dec(Dzien7)) & Chr(Hex_Dec(Dzien8)) & Chr(Hex_Dec(Dzien9)) & Chr(Hex_Dec(Dzien10)) & Chr(Hex_Dec(Dzien11)) & Chr(Hex_Dec(Dzien12)) & Chr(Hex_Dec(Dzien13)) & Chr(Hex_Dec(Dzien14)) & Chr(Hex_Dec(Dzien15)) & Chr(Hex_Dec(Dzien16)) & Chr(Hex_Dec(Dzien17)) & Chr(Hex_Dec(Dzien18))
+        Laczenie = Chr(Hex_Dec(Naglowek)) & Chr(Hex_Dec(Zasieg)) & Chr(Hex_Dec(Zasieg1)) & Chr(Hex_Dec(Ktora)) & Chr(Hex_Dec(HHI)) & Chr(Hex_Dec(HI)) & Chr(Hex_Dec(LO)) & Chr(Hex_Dec(Dzien1)) & Chr(Hex_Dec(Dzien2)) & Chr(Hex_Dec(Dzien3)) & Chr(Hex_Dec(Dzien4)) & Chr(Hex_Dec(Dzien5)) & Chr(Hex_Dec(Dzien6)) & Chr(Hex_Dec(Dzien7)) & Chr(Hex_Dec(Dzien8)) & Chr(Hex_Dec(Dzien9)) & Chr(Hex_Dec(Dzien10)) & Chr(Hex_Dec(Dzien11)) & Chr(Hex_Dec(Dzien12)) & Chr(Hex_Dec(Dzien13)) & Chr(Hex_Dec(Dzien14)) & Chr(Hex_Dec(Dzien15)) & Chr(Hex_Dec(Dzien16)) & Chr(Hex_Dec(Dzien17)) & Chr(Hex_Dec(Dzien18))
 
         ' The wait loop reads Przyszlo_LAN, so it is emptied before the receiver starts and an old
         ' reply is never taken.

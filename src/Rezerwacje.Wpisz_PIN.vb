@@ -84,34 +84,34 @@ a:
             Od24A = ""
             Od25A = ""
 
-            Dim bajt_19, bajt_18, bajt_17, bajt_16, bajt_15, bajt_14, bajt_13, bajt_12, bajt_11, bajt_10, bajt_9 As String
+            Dim bajt_9, bajt_10, bajt_11, bajt_12, bajt_13, bajt_14, bajt_15, bajt_16, bajt_17, bajt_18, bajt_19 As String
             Dim bajt_20, bajt_21, bajt_22, bajt_23, bajt_24, bajt_25 As String
 
-            Dim bajt_8 As String = "EB"
-            Dim bajt_7 As String = "BB"
-            Dim bajt_6 As String = "68"
+            Dim bajt_1 As String = "EB"
+            Dim bajt_2 As String = "BB"
+            Dim bajt_3 As String = "68"
 
-            ' bajt_5 is converted from decimal. The date pairs below are copied as typed and
+            ' bajt_4 is converted from decimal. The date pairs below are copied as typed and
             ' passed to Hex_Dec unchanged. Positions 3, 6 and 9 of text laid out as yyyy-mm-dd
             ' give the two-digit year, the month and the day.
-            Dim bajt_5 As String = Dec_Hex(texKtora.Text)
-            Dim bajt_4 As String = Mid(Me.Rezerwacja_DO.Text, 3, 2)
-            Dim bajt_3 As String = Mid(Me.Rezerwacja_DO.Text, 6, 2)
-            Dim bajt_2 As String = Mid(Me.Rezerwacja_DO.Text, 9, 2)
-            Dim bajt_1 As String = Me.txtDobaDO.Text
+            Dim bajt_4 As String = Dec_Hex(texKtora.Text)
+            Dim bajt_5 As String = Mid(Me.Rezerwacja_DO.Text, 3, 2)
+            Dim bajt_6 As String = Mid(Me.Rezerwacja_DO.Text, 6, 2)
+            Dim bajt_7 As String = Mid(Me.Rezerwacja_DO.Text, 9, 2)
+            Dim bajt_8 As String = Me.txtDobaDO.Text
 
             ' The first and second PIN digit pairs become packet bytes 9 and 10.
-            bajt_19 = Mid(Me.Rezerwacja_Kod_PIN.Text, 1, 2)
-            bajt_18 = Mid(Me.Rezerwacja_Kod_PIN.Text, 3, 2)
-            bajt_17 = G0_G7
-            bajt_16 = Mid(Me.Rezerwacja_OD.Text, 3, 2)
-            bajt_15 = Mid(Me.Rezerwacja_OD.Text, 6, 2)
+            bajt_9 = Mid(Me.Rezerwacja_Kod_PIN.Text, 1, 2)
+            bajt_10 = Mid(Me.Rezerwacja_Kod_PIN.Text, 3, 2)
+            bajt_11 = G0_G7
+            bajt_12 = Mid(Me.Rezerwacja_OD.Text, 3, 2)
+            bajt_13 = Mid(Me.Rezerwacja_OD.Text, 6, 2)
             bajt_14 = Mid(Me.Rezerwacja_OD.Text, 9, 2)
-            bajt_13 = Me.txtDobaOD.Text
-            bajt_12 = "00"
-            bajt_11 = "00"
-            bajt_10 = "00"
-            bajt_9 = "00"
+            bajt_15 = Me.txtDobaOD.Text
+            bajt_16 = "00"
+            bajt_17 = "00"
+            bajt_18 = "00"
+            bajt_19 = "00"
 
             bajt_20 = "00"
             bajt_21 = "00"
@@ -122,7 +122,7 @@ a:
 
             ' The checksum is computed over all 25 bytes while bytes 24 and 25 are still "00",
             ' then written into them. The reply is checked the same way below.
-            LiczbaCCITTdoPoliczenia = bajt_8 & bajt_7 & bajt_6 & bajt_5 & bajt_4 & bajt_3 & bajt_2 & bajt_1 & bajt_19 & bajt_18 & bajt_17 & bajt_16 & bajt_15 & bajt_14 & bajt_13 & bajt_12 & bajt_11 & bajt_10 & bajt_9 & bajt_20 & bajt_21 & bajt_22 & bajt_23 & bajt_24 & bajt_25
+            LiczbaCCITTdoPoliczenia = bajt_1 & bajt_2 & bajt_3 & bajt_4 & bajt_5 & bajt_6 & bajt_7 & bajt_8 & bajt_9 & bajt_10 & bajt_11 & bajt_12 & bajt_13 & bajt_14 & bajt_15 & bajt_16 & bajt_17 & bajt_18 & bajt_19 & bajt_20 & bajt_21 & bajt_22 & bajt_23 & bajt_24 & bajt_25
 
             LICZENIE_CCITT_ZALVANIX()
 
@@ -131,10 +131,10 @@ a:
             Me.Refresh()
 
             Dim dane As String
-            dane = Chr(Hex_Dec(bajt_8)) & Chr(Hex_Dec(bajt_7)) & Chr(Hex_Dec(bajt_6)) & Chr(Hex_Dec(bajt_5)) & Chr(Hex_Dec(bajt_4)) _
-            & Chr(Hex_Dec(bajt_3)) & Chr(Hex_Dec(bajt_2)) & Chr(Hex_Dec(bajt_1)) & Chr(Hex_Dec(bajt_19)) & Chr(Hex_Dec(bajt_18)) _
-            & Chr(Hex_Dec(bajt_17)) & Chr(Hex_Dec(bajt_16)) & Chr(Hex_Dec(bajt_15)) & Chr(Hex_Dec(bajt_14)) & Chr(Hex_Dec(bajt_13)) _
-            & Chr(Hex_Dec(bajt_12)) & Chr(Hex_Dec(bajt_11)) & Chr(Hex_Dec(bajt_10)) & Chr(Hex_Dec(bajt_9)) _
+            dane = Chr(Hex_Dec(bajt_1)) & Chr(Hex_Dec(bajt_2)) & Chr(Hex_Dec(bajt_3)) & Chr(Hex_Dec(bajt_4)) & Chr(Hex_Dec(bajt_5)) _
+            & Chr(Hex_Dec(bajt_6)) & Chr(Hex_Dec(bajt_7)) & Chr(Hex_Dec(bajt_8)) & Chr(Hex_Dec(bajt_9)) & Chr(Hex_Dec(bajt_10)) _
+            & Chr(Hex_Dec(bajt_11)) & Chr(Hex_Dec(bajt_12)) & Chr(Hex_Dec(bajt_13)) & Chr(Hex_Dec(bajt_14)) & Chr(Hex_Dec(bajt_15)) _
+            & Chr(Hex_Dec(bajt_16)) & Chr(Hex_Dec(bajt_17)) & Chr(Hex_Dec(bajt_18)) & Chr(Hex_Dec(bajt_19)) _
             & Chr(Hex_Dec(bajt_20)) & Chr(Hex_Dec(bajt_21)) & Chr(Hex_Dec(bajt_22)) & Chr(Hex_Dec(bajt_23)) & Chr(Hex_Dec(bajt_24)) _
             & Chr(Hex_Dec(bajt_25))
 

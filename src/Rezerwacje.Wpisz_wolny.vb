@@ -31,23 +31,23 @@ restart:
         Dim myThread As System.Threading.Thread
         Dim ConfigRemoteEP As System.Net.IPEndPoint
         Dim Kartoteka As String = "EB" ' nagłówek
-        Dim Kartoteka1, Kartoteka2, Kartoteka3, Kartoteka4, Kartoteka5, Kartoteka6, Kartoteka7, Kartoteka8, Kartoteka9, Kartoteka10 As String
+        Dim Wolny_miesiac, Wolny_dzien, Wolny_suma, Kartoteka4, Kartoteka5, Kartoteka6, Kartoteka7, Kartoteka8, Kartoteka9, Kartoteka10 As String
         Dim CommandCode As String = "BB" ' kod rozkazu
         Dim CommandCode1, CommandCode2, CommandCode3, CommandCode4, CommandCode5, CommandCode6 As String
         Dim DataLength As String = "66"  'dł. ramki
-        Dim Data_Ilosc_poczatek As String = Dec_Hex(tempKtora.Text) 'adres pokoju dziesiętnie na szesnastkowy
-        Dim Data_Ilosc_koniec As String = tempGS.Text
-        Dim Data_Rok As String = "00" ' dane
-        Dim Data_Miesiac As String = "00" ' dane
-        Dim Data_Dzien As String = "55" ' dane
+        Dim Nr_pokoju As String = Dec_Hex(tempKtora.Text) 'adres pokoju dziesiętnie na szesnastkowy
+        Dim Nr_linii As String = tempGS.Text
+        Dim Rezerwa1 As String = "00" ' dane
+        Dim Rezerwa2 As String = "00" ' dane
+        Dim Znacznik_wolny As String = "55" ' dane
         ' Date fields are two-digit decimal pairs; adding 100 then taking characters 2–3 zero-pads
         ' them, e.g. month 3 gives 103, which gives "03".
-        Dim Data_Od_roku As String = Mid(Wysylamy_wolny.Year, 3, 2) ' dane
-        Kartoteka1 = Mid(Wysylamy_wolny.Month + 100, 2, 2) ' dane
-        Kartoteka2 = Mid(Wysylamy_wolny.Day + 100, 2, 2) ' dane
+        Dim Wolny_rok As String = Mid(Wysylamy_wolny.Year, 3, 2) ' dane
+        Wolny_miesiac = Mid(Wysylamy_wolny.Month + 100, 2, 2) ' dane
+        Wolny_dzien = Mid(Wysylamy_wolny.Day + 100, 2, 2) ' dane
         ' The check field is the decimal sum of the three pairs, e.g. 15 March 2024 gives 24 + 3 +
         ' 15 = 42, passed to Dec_Hex.
-        Kartoteka3 = Dec_Hex(CDec(Mid(Wysylamy_wolny.Year, 3, 2)) + CDec(Mid(Wysylamy_wolny.Month + 100, 2, 2)) + CDec(Mid(Wysylamy_wolny.Day + 100, 2, 2))) ' dane
+        Wolny_suma = Dec_Hex(CDec(Mid(Wysylamy_wolny.Year, 3, 2)) + CDec(Mid(Wysylamy_wolny.Month + 100, 2, 2)) + CDec(Mid(Wysylamy_wolny.Day + 100, 2, 2))) ' dane
         Kartoteka4 = "00" ' dane
         Kartoteka5 = "00" ' dane
         Kartoteka6 = "00" ' dane
@@ -63,10 +63,10 @@ restart:
         CommandCode6 = "00" ' sum ccitt
         ' The checksum is computed with both checksum fields still "00"; the results replace them
         ' only afterwards, so this order must stay.
-        LiczbaCCITTdoPoliczenia = Kartoteka + CommandCode + DataLength + Data_Ilosc_poczatek + Data_Ilosc_koniec + Data_Rok + Data_Miesiac + Data_Dzien + Data_Od_roku + Kartoteka1 + Kartoteka2 + Kartoteka3 + Kartoteka4 + Kartoteka5 + Kartoteka6 + Kartoteka7 + Kartoteka8 + Kartoteka9 + Kartoteka10 + CommandCode1 + CommandCode2 + CommandCode3 + CommandCode4 + CommandCode5 + CommandCode6
+        LiczbaCCITTdoPoliczenia = Kartoteka + CommandCode + DataLength + Nr_pokoju + Nr_linii + Rezerwa1 + Rezerwa2 + Znacznik_wolny + Wolny_rok + Wolny_miesiac + Wolny_dzien + Wolny_suma + Kartoteka4 + Kartoteka5 + Kartoteka6 + Kartoteka7 + Kartoteka8 + Kartoteka9 + Kartoteka10 + CommandCode1 + CommandCode2 + CommandCode3 + CommandCode4 + CommandCode5 + CommandCode6
         Call LICZENIE_CCITT_ZALVANIX() : CommandCode5 = Dec_Hex(CRC_H) : CommandCode6 = Dec_Hex(CRC_L)
         Refresh()
-        Dim CharToSend As String = Chr(Hex_Dec(Kartoteka)) + Chr(Hex_Dec(CommandCode)) + Chr(Hex_Dec(DataLength)) + Chr(Hex_Dec(Data_Ilosc_poczatek)) + Chr(Hex_Dec(Data_Ilosc_koniec)) + Chr(Hex_Dec(Data_Rok)) + Chr(Hex_Dec(Data_Miesiac)) + Chr(Hex_Dec(Data_Dzien)) + Chr(Hex_Dec(Data_Od_roku)) + Chr(Hex_Dec(Kartoteka1)) + Chr(Hex_Dec(Kartoteka2)) + Chr(Hex_Dec(Kartoteka3)) + Chr(Hex_Dec(Kartoteka4)) + Chr(Hex_Dec(Kartoteka5)) + Chr(Hex_Dec(Kartoteka6)) + Chr(Hex_Dec(Kartoteka7)) + Chr(Hex_Dec(Kartoteka8)) + Chr(Hex_Dec(Kartoteka9)) + Chr(Hex_Dec(Kartoteka10)) + Chr(Hex_Dec(CommandCode1)) + Chr(Hex_Dec(CommandCode2)) + Chr(Hex_Dec(CommandCode3)) + Chr(Hex_Dec(CommandCode4)) + Chr(Hex_Dec(CommandCode5)) + Chr(Hex_Dec(CommandCode6))
+        Dim CharToSend As String = Chr(Hex_Dec(Kartoteka)) + Chr(Hex_Dec(CommandCode)) + Chr(Hex_Dec(DataLength)) + Chr(Hex_Dec(Nr_pokoju)) + Chr(Hex_Dec(Nr_linii)) + Chr(Hex_Dec(Rezerwa1)) + Chr(Hex_Dec(Rezerwa2)) + Chr(Hex_Dec(Znacznik_wolny)) + Chr(Hex_Dec(Wolny_rok)) + Chr(Hex_Dec(Wolny_miesiac)) + Chr(Hex_Dec(Wolny_dzien)) + Chr(Hex_Dec(Wolny_suma)) + Chr(Hex_Dec(Kartoteka4)) + Chr(Hex_Dec(Kartoteka5)) + Chr(Hex_Dec(Kartoteka6)) + Chr(Hex_Dec(Kartoteka7)) + Chr(Hex_Dec(Kartoteka8)) + Chr(Hex_Dec(Kartoteka9)) + Chr(Hex_Dec(Kartoteka10)) + Chr(Hex_Dec(CommandCode1)) + Chr(Hex_Dec(CommandCode2)) + Chr(Hex_Dec(CommandCode3)) + Chr(Hex_Dec(CommandCode4)) + Chr(Hex_Dec(CommandCode5)) + Chr(Hex_Dec(CommandCode6))
         ' Cleared before the receiver starts and the frame goes out, so the wait loop only sees a
         ' reply that arrives for this attempt.
         Przyszlo_LAN = ""
