@@ -213,7 +213,7 @@ SPRAWDZENIE_CRC_temper:
         ' text.
         If Od24A & Od25A = Zmienne_publiczne.Dec_Hex(CRC_H) & Zmienne_publiczne.Dec_Hex(CRC_L) Then
             'OK, CRC PODANE PRZEZ STACJĘ JEST OK
-            GoTo RĘCZNY_ALARM_temp
+            GoTo WYNIK_temper
         Else
 
             If Liczba = 0 Then
@@ -233,7 +233,7 @@ SPRAWDZENIE_CRC_temper:
         End If
 
 
-RĘCZNY_ALARM_temp:
+WYNIK_temper:
 
         ' This point is reached only after a good CRC; when the retries run out, the error is
         ' shown above instead.

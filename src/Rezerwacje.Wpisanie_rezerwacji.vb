@@ -30,18 +30,18 @@ Partial Public Class Rezerwacje
         Dim strSQL As String
 
         Tabela_rezerwacje.RowsDefaultCellStyle.SelectionBackColor = Color.White
-        Dim data_pocz, data_ilosc0 As Date
+        Dim data_pocz, data_koniec As Date
         Dim data_pocz1, data_koniec0 As String
 
         data_pocz = Rezerwacje_data_tabeli_start.Value
         ' The end date is twenty days after the start date.
-        data_ilosc0 = data_pocz.AddDays(20).ToString
+        data_koniec = data_pocz.AddDays(20).ToString
 
         ' Adding 100 and taking two characters from position 2 zero-pads the month and day, e.g.
         ' March gives 103 and then "03", so the date reads 2024-03-05 and compares correctly as
         ' text.
         data_pocz1 = data_pocz.Year & "-" & Mid((data_pocz.Month + 100), 2, 2) & "-" & Mid((data_pocz.Day + 100), 2, 2)
-        data_koniec0 = data_ilosc0.Year & "-" & Mid((data_ilosc0.Month + 100), 2, 2) & "-" & Mid((data_ilosc0.Day + 100), 2, 2)
+        data_koniec0 = data_koniec.Year & "-" & Mid((data_koniec.Month + 100), 2, 2) & "-" & Mid((data_koniec.Day + 100), 2, 2)
         ' The start day is included and the end day left out, so exactly twenty days are loaded.
         strSQL = "SELECT * FROM rezerwacje  WHERE [Data] >= '" & data_pocz1 & "' AND [Data] < '" & data_koniec0 & "' ORDER BY Lp"
 

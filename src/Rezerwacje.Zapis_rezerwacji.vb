@@ -19,17 +19,17 @@ Partial Public Class Rezerwacje
             MsgBox("nie została podana ilość dni", MsgBoxStyle.Critical, "Zalvanix")
             Exit Sub
         End If
-        Dim Data1 As Date = Rezerwacja_OD.Text   'DO
+        Dim Data_do As Date = Rezerwacja_OD.Text   'DO
 
-        Dim Data_dalej As Date = Rezerwacja_OD.Text
+        Dim Data_od As Date = Rezerwacja_OD.Text
         If Err.Number <> 0 Then MsgBox("proszę wskazać pierwszy dzień rezerwacji", MsgBoxStyle.Critical, "Zalvanix") : Exit Sub
 
         ' The end date is start plus the day count, so 3 days from the 10th gives the 13th.
-        Data1 = Data_dalej.AddDays(Rezerwacja_ilosc_dni.Text)
+        Data_do = Data_od.AddDays(Rezerwacja_ilosc_dni.Text)
         If Err.Number <> 0 Then MsgBox("nie została podana ilość dni", MsgBoxStyle.Critical, "Zalvanix") : Exit Sub
         ' Adding 100 and keeping the last two digits zero-pads month and day, e.g. month 3 gives
         ' "103", then "03", so the text always has the yyyy-MM-dd form.
-        Rezerwacja_DO.Text = Data1.Year & "-" & Mid(CStr(Data1.Month + 100), 2, 2) & "-" & Mid(CStr(Data1.Day + 100), 2, 2)
+        Rezerwacja_DO.Text = Data_do.Year & "-" & Mid(CStr(Data_do.Month + 100), 2, 2) & "-" & Mid(CStr(Data_do.Day + 100), 2, 2)
         txtDobaOD.Text = Tabela_PIN.CurrentRow.Cells("Doba_OD").Value
         txtDobaDO.Text = Tabela_PIN.CurrentRow.Cells("Doba_DO").Value
 
@@ -348,12 +348,12 @@ Partial Public Class Rezerwacje
             Dane1.ActiveConnection = Polaczenie1
             Dane1.Open(SqlString1, Polaczenie1, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
 
-            Dim ilosc_dl_budynki = Dane1.RecordCount
+            Dim ilosc_sterownikow = Dane1.RecordCount
             Dim Powtorka As String = "NIE"
 
             ' The loop goes on only while each number matches exactly one gateway. A gap in the
             ' numbering or a duplicate ends the test at that point.
-            If ilosc_dl_budynki = 1 Then
+            If ilosc_sterownikow = 1 Then
                 AdresBR = Dane1.Fields("Adres").Value
                 PortBR = Dane1.Fields("Port").Value
             Else
