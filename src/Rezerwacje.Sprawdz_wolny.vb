@@ -37,9 +37,9 @@ Partial Public Class Rezerwacje
         ' come back to that port. Closing first releases the port held by a previous click.
         Client.Close() : Client = New UdpClient(CInt(tempPort.Text))
 
-        licznik = "4"
+        licznik = 4
         Tasma.Maximum = 4
-        Tasma.Value = "0"
+        Tasma.Value = 0
 
         Do
             ' The fields are reset on every attempt so that a reply parsed in an earlier pass is

@@ -28,9 +28,9 @@ Private Sub Klawisz_temperatura_Click(ByVal sender As System.Object, ByVal e As 
         Dim I_temper As String
         ' Liczba counts the retries left: 4 retries after the first try, so at most 5 requests are
         ' sent.
-        Liczba = "4"
+        Liczba = 4
         Tasma.Maximum = 4
-        Tasma.Value = "0"
+        Tasma.Value = 0
 ' Each retry starts here and clears every reply field, so bytes from an earlier try can never pass
 ' the CRC check or choose a message below.
 T1_temper:

@@ -8,7 +8,7 @@ Partial Public Class Rezerwacje
         txtTemperatura.Text = "" : Client.Close() : Client = New System.Net.Sockets.UdpClient(CInt(tempPort.Text))
         ' LICZNIK and Tasma.Maximum are both 4. The first send plus four retries gives five sends,
         ' and the bar reaches its maximum on the last one.
-        Dim LICZNIK As Integer = "4" : Tasma.Maximum = 4 : Tasma.Value = "0"
+        Dim LICZNIK As Integer = 4 : Tasma.Maximum = 4 : Tasma.Value = 0
 PONOW:
 
         ' Cleared on every attempt, so that if no reply arrives, fields left over from an earlier

@@ -35,7 +35,7 @@ Partial Public Class Rezerwacje
 
         data_pocz = Rezerwacje_data_tabeli_start.Value
         ' The end date is twenty days after the start date.
-        data_koniec = data_pocz.AddDays(20).ToString
+        data_koniec = data_pocz.AddDays(20)
 
         ' Adding 100 and taking two characters from position 2 zero-pads the month and day, e.g.
         ' March gives 103 and then "03", so the date reads 2024-03-05 and compares correctly as

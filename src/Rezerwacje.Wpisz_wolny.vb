@@ -17,9 +17,9 @@ Partial Public Class Rezerwacje
         ' The client is bound locally to the same port number it sends to, so the controller's
         ' reply must come back to that port.
         Client = New Net.Sockets.UdpClient(CInt(tempPort.Text))
-        Dim Proby As Integer = "4"
+        Dim Proby As Integer = 4
         Tasma.Maximum = 4
-        Tasma.Value = "0"
+        Tasma.Value = 0
 restart:
         ' Reply fields are cleared on every attempt so the previous attempt's reply cannot be
         ' checked again.

@@ -38,8 +38,8 @@ Partial Public Class Rezerwacje
         If Odp <> MsgBoxResult.Yes Then Exit Sub
 
         ' These registry settings keep the last start date and PIN after the form is closed.
-        SaveSetting(My.Application.Info.Title, "Properties", "ostatnia_data", CStr(Rezerwacja_OD.Text))
-        SaveSetting(My.Application.Info.Title, "Properties", "ostatni_PIN", CStr(Rezerwacja_Kod_PIN.Text))
+        SaveSetting(My.Application.Info.Title, "Properties", "ostatnia_data", Rezerwacja_OD.Text)
+        SaveSetting(My.Application.Info.Title, "Properties", "ostatni_PIN", Rezerwacja_Kod_PIN.Text)
 
         ' The guest row in goscie is written before any day is marked.
         Dim PolaczenieIN As ADODB.Connection = New ConnectionClass
@@ -128,7 +128,7 @@ Partial Public Class Rezerwacje
 
         ' The guest row is removed only when exactly one row matches. With zero or several matches
         ' goscie is left alone, but the days below are still cleared.
-        If DaneIN.RecordCount = "1" Then
+        If DaneIN.RecordCount = 1 Then
             DaneIN.Delete()
             DaneIN.Update()
         End If
@@ -250,7 +250,7 @@ Partial Public Class Rezerwacje
 
 
         Dim Bajt As String = "00"
-        Dim LiczbaD As Integer = "0"
+        Dim LiczbaD As Integer = 0
 
         If Mid(Bity, 8, 1) = "1" Then LiczbaD += 1
         If Mid(Bity, 7, 1) = "1" Then LiczbaD += 2
