@@ -25,8 +25,6 @@ Partial Public Class Rezerwacje
         ' the handler; execution continues with the next line.
         On Error Resume Next
 
-        On Error Resume Next
-
         If Len(texPort.Text) < 1 Then
 
             MsgBox("proszę wskazać pierwszy dzień rezerwacji", MsgBoxStyle.Critical, "Zalvanix")

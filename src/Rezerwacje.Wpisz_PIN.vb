@@ -244,8 +244,6 @@ a:
 
         Me.Refresh()
 
-        Me.Refresh()
-
     End Sub
 
 End Class

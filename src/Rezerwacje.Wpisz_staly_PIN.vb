@@ -157,7 +157,6 @@ AAA:
         ' bytes 12h and 34h. The digit checks above keep every pair at 99h or below.
         PIN1 = Mid(stalyPIN.Text, 1, 2)
         PIN2 = Mid(stalyPIN.Text, 3, 2)
-        GS = GS
 
         Dim L01, L02, L03, L04, L05, L06, L07, L08 As String
 

@@ -279,7 +279,6 @@ Partial Public Class Rezerwacje
         Dim stara_data As Date
 
         stara_data = CDate(Rezerwacja_OD.Text)
-        stara_data = CDate(Rezerwacja_OD.Text)
         nowa_data = stara_data.AddDays(Rezerwacja_ilosc_dni.Text)
 
         Rezerwacja_DO.Text = nowa_data.Year & "-" & Mid(100 + nowa_data.Month, 2, 2) & "-" & Mid(100 + nowa_data.Day, 2, 2)

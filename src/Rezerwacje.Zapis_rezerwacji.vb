@@ -167,7 +167,6 @@ Partial Public Class Rezerwacje
         txtDobaOD.Text = ""
         Rezerwacja_DO.Text = ""
         Rezerwacja_OD.Text = ""
-        Rezerwacja_OD.Text = ""
         Rezerwacja_ilosc_dni.Text = ""
         Rezerwacja_Kod_PIN.Text = ""
         R_nazwisko.Text = ""
