@@ -117,7 +117,7 @@ T1_temper:
         Z25 = "00"                 'puste
 
         ' The CRC is computed over all 25 bytes while bytes 24 and 25 are still "00", and the
-        ' result then replaces them. The reply check at 207 follows the same rule.
+        ' result then replaces them. The reply check below follows the same rule.
         LiczbaCCITTdoPoliczenia = Z1 & Z2 & Z3 & Z4 & Z5 & Z6 & Z7 & Z8 & Z9 & Z10 & Z11 & Z12 & Z13 & Z14 & Z15 & Z16 & Z17 & Z18 & Z19 & Z20 & Z21 & Z22 & Z23 & Z24 & Z25
 
         LICZENIE_CCITT_ZALVANIX()
@@ -127,7 +127,7 @@ T1_temper:
 
         Me.Refresh()
         ' Each hex pair becomes one character. Bytes above 7F go through the ANSI code page in Chr
-        ' and again in Encoding.Default at 146, so they only reach the wire unchanged when both
+        ' and again in Encoding.Default below, so they only reach the wire unchanged when both
         ' use the same code page.
         I_temper = Chr(Zmienne_publiczne.Hex_Dec(Z1)) & Chr(Zmienne_publiczne.Hex_Dec(Z2)) & Chr(Zmienne_publiczne.Hex_Dec(Z3)) & Chr(Zmienne_publiczne.Hex_Dec(Z4)) & Chr(Zmienne_publiczne.Hex_Dec(Z5)) & Chr(Zmienne_publiczne.Hex_Dec(Z6)) & Chr(Zmienne_publiczne.Hex_Dec(Z7)) & Chr(Zmienne_publiczne.Hex_Dec(Z8)) & Chr(Zmienne_publiczne.Hex_Dec(Z9)) & Chr(Zmienne_publiczne.Hex_Dec(Z10)) & Chr(Zmienne_publiczne.Hex_Dec(Z11)) & Chr(Zmienne_publiczne.Hex_Dec(Z12)) & Chr(Zmienne_publiczne.Hex_Dec(Z13)) & Chr(Zmienne_publiczne.Hex_Dec(Z14)) & Chr(Zmienne_publiczne.Hex_Dec(Z15)) & Chr(Zmienne_publiczne.Hex_Dec(Z16)) & Chr(Zmienne_publiczne.Hex_Dec(Z17)) & Chr(Zmienne_publiczne.Hex_Dec(Z18)) & Chr(Zmienne_publiczne.Hex_Dec(Z19)) & Chr(Zmienne_publiczne.Hex_Dec(Z20)) & Chr(Zmienne_publiczne.Hex_Dec(Z21)) & Chr(Zmienne_publiczne.Hex_Dec(Z22)) & Chr(Zmienne_publiczne.Hex_Dec(Z23)) & Chr(Zmienne_publiczne.Hex_Dec(Z24)) & Chr(Zmienne_publiczne.Hex_Dec(Z25))
         Przyszlo_LAN = ""
@@ -225,7 +225,7 @@ SPRAWDZENIE_CRC_temper:
                 ' The bar moves one step per retry. For example, Liczba 3 gives 1 and Liczba 0
                 ' gives 4.
                 Tasma.Value = Tasma.Maximum - Liczba
-                ' This is the kernel32 Sleep, taking milliseconds. It blocks the form for half a
+                ' This is the form's Sleep, taking milliseconds. It blocks the form for half a
                 ' second between tries.
                 Sleep(500)
                 GoTo T1_temper
