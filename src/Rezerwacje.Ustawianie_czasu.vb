@@ -40,92 +40,92 @@ POWTORZENIE:
         Dim tl1 As String
 
 
-        Dim Drukarka_inicjat As String = "EB"
-        Dim Drukarka_Adres As String = "BB"
-        Dim Drukarka_Tryb_RT As String = "51"
-        Dim Drukarka_Start_PL As String = "00"
+        Dim Zegar_inicjat As String = "EB"
+        Dim Zegar_Adres As String = "BB"
+        Dim Zegar_Tryb_RT As String = "51"
+        Dim Zegar_Start_PL As String = "00"
         ' Adding 100 and taking two digits zero-pads the field, so 7 seconds becomes "107" and
         ' then "07".
-        Dim Drukarka_Sekundy As String = Mid$(dataT.Second + 100, 2, 2)
-        Dim Drukarka_Minuty As String = Mid$(dataT.Minute + 100, 2, 2)
-        Dim Drukarka_Godziny As String = Mid$(dataT.Hour + 100, 2, 2)
+        Dim Zegar_Sekundy As String = Mid$(dataT.Second + 100, 2, 2)
+        Dim Zegar_Minuty As String = Mid$(dataT.Minute + 100, 2, 2)
+        Dim Zegar_Godziny As String = Mid$(dataT.Hour + 100, 2, 2)
         ' DayOfWeek counts Sunday as 0 through Saturday as 6, giving "00" to "06".
-        Dim Drukarka_Dzien_tyg As String = Mid$(dataT.DayOfWeek + 100, 2, 2)
-        Dim Drukarka_Dzien_month As String = Mid$(dataT.Day + 100, 2, 2)
-        Dim Drukarka_Miesiac As String = Mid$(dataT.Month + 100, 2, 2)
+        Dim Zegar_Dzien_tyg As String = Mid$(dataT.DayOfWeek + 100, 2, 2)
+        Dim Zegar_Dzien_miesiaca As String = Mid$(dataT.Day + 100, 2, 2)
+        Dim Zegar_Miesiac As String = Mid$(dataT.Month + 100, 2, 2)
         ' Only the last two digits of the year are kept, so 2024 becomes "24".
-        Dim Drukarka_Rok As String = Mid$(dataT.Year, 3, 2)
-        Dim Drukarka_CRC_MSB As String = "00"
-        Dim Drukarka_CRC_LSB As String = "00"
+        Dim Zegar_Rok As String = Mid$(dataT.Year, 3, 2)
+        Dim Zegar_Rezerwa1 As String = "00"
+        Dim Zegar_Rezerwa2 As String = "00"
         Dim Dodatkowy_bajt As String = "00"
         Dim Dodatkowy_bajt1 As String = "00"
         Dim Dodatkowy_bajt2 As String = "00"
         Dim Dodatkowy_bajt3 As String = "00"
         Dim Dodatkowy_bajt4 As String = "00"
         Dim Dodatkowy_bajt5 As String = "00"
-        Dim Drukarka_W_CRC_MSB As String = "00"
-        Dim Drukarka_W_CRC_LSB As String = "00"
-        Dim Drukarka_W_CRC_MSB1 As String = "00"
-        Dim Drukarka_W_CRC_LSB1 As String = "00"
-        Dim Drukarka_W_CRC_MSB2 As String = "00"
-        Dim Drukarka_W_CRC_LSB2 As String = "00"
+        Dim Zegar_Rezerwa3 As String = "00"
+        Dim Zegar_Rezerwa4 As String = "00"
+        Dim Zegar_Rezerwa5 As String = "00"
+        Dim Zegar_Rezerwa6 As String = "00"
+        Dim Zegar_CRC_MSB As String = "00"
+        Dim Zegar_CRC_LSB As String = "00"
 
-        LiczbaCCITTdoPoliczenia = Drukarka_inicjat & _
-                                  Drukarka_Adres & _
-                                  Drukarka_Tryb_RT & _
-                                  Drukarka_Start_PL & _
-                                  Drukarka_Sekundy & _
-                                  Drukarka_Minuty & _
-                                  Drukarka_Godziny & _
-                                  Drukarka_Dzien_tyg & _
-                                  Drukarka_Dzien_month & _
-                                  Drukarka_Miesiac & _
-                                  Drukarka_Rok & _
-                                  Drukarka_CRC_MSB & _
-                                  Drukarka_CRC_LSB & _
+        LiczbaCCITTdoPoliczenia = Zegar_inicjat & _
+                                  Zegar_Adres & _
+                                  Zegar_Tryb_RT & _
+                                  Zegar_Start_PL & _
+                                  Zegar_Sekundy & _
+                                  Zegar_Minuty & _
+                                  Zegar_Godziny & _
+                                  Zegar_Dzien_tyg & _
+                                  Zegar_Dzien_miesiaca & _
+                                  Zegar_Miesiac & _
+                                  Zegar_Rok & _
+                                  Zegar_Rezerwa1 & _
+                                  Zegar_Rezerwa2 & _
                                   Dodatkowy_bajt & _
                                   Dodatkowy_bajt1 & _
                                   Dodatkowy_bajt2 & _
                                   Dodatkowy_bajt3 & _
                                   Dodatkowy_bajt4 & _
                                   Dodatkowy_bajt5 & _
-                                  Drukarka_W_CRC_MSB & _
-                                  Drukarka_W_CRC_LSB & _
-                                  Drukarka_W_CRC_MSB1 & _
-                                  Drukarka_W_CRC_LSB1 & _
-                                  Drukarka_W_CRC_MSB2 & _
-                                  Drukarka_W_CRC_LSB2
+                                  Zegar_Rezerwa3 & _
+                                  Zegar_Rezerwa4 & _
+                                  Zegar_Rezerwa5 & _
+                                  Zegar_Rezerwa6 & _
+                                  Zegar_CRC_MSB & _
+                                  Zegar_CRC_LSB
         LICZENIE_CCITT_ZALVANIX()
         ' CRC_H and CRC_L must be read after LICZENIE_CCITT_ZALVANIX and before the frame is built,
         ' so they land in the last two bytes.
-        Drukarka_W_CRC_MSB2 = Dec_Hex(CRC_H)
-        Drukarka_W_CRC_LSB2 = Dec_Hex(CRC_L)
+        Zegar_CRC_MSB = Dec_Hex(CRC_H)
+        Zegar_CRC_LSB = Dec_Hex(CRC_L)
         Me.Refresh()
-        tl1 = Chr(Hex_Dec(Drukarka_inicjat)) & _
-              Chr(Hex_Dec(Drukarka_Adres)) & _
-              Chr(Hex_Dec(Drukarka_Tryb_RT)) & _
-              Chr(Hex_Dec(Drukarka_Start_PL)) & _
-              Chr(Hex_Dec(Drukarka_Sekundy)) & _
-              Chr(Hex_Dec(Drukarka_Minuty)) & _
-              Chr(Hex_Dec(Drukarka_Godziny)) & _
-              Chr(Hex_Dec(Drukarka_Dzien_tyg)) & _
-              Chr(Hex_Dec(Drukarka_Dzien_month)) & _
-              Chr(Hex_Dec(Drukarka_Miesiac)) & _
-              Chr(Hex_Dec(Drukarka_Rok)) & _
-              Chr(Hex_Dec(Drukarka_CRC_MSB)) & _
-              Chr(Hex_Dec(Drukarka_CRC_LSB)) & _
+        tl1 = Chr(Hex_Dec(Zegar_inicjat)) & _
+              Chr(Hex_Dec(Zegar_Adres)) & _
+              Chr(Hex_Dec(Zegar_Tryb_RT)) & _
+              Chr(Hex_Dec(Zegar_Start_PL)) & _
+              Chr(Hex_Dec(Zegar_Sekundy)) & _
+              Chr(Hex_Dec(Zegar_Minuty)) & _
+              Chr(Hex_Dec(Zegar_Godziny)) & _
+              Chr(Hex_Dec(Zegar_Dzien_tyg)) & _
+              Chr(Hex_Dec(Zegar_Dzien_miesiaca)) & _
+              Chr(Hex_Dec(Zegar_Miesiac)) & _
+              Chr(Hex_Dec(Zegar_Rok)) & _
+              Chr(Hex_Dec(Zegar_Rezerwa1)) & _
+              Chr(Hex_Dec(Zegar_Rezerwa2)) & _
               Chr(Hex_Dec(Dodatkowy_bajt)) & _
               Chr(Hex_Dec(Dodatkowy_bajt1)) & _
               Chr(Hex_Dec(Dodatkowy_bajt2)) & _
               Chr(Hex_Dec(Dodatkowy_bajt3)) & _
               Chr(Hex_Dec(Dodatkowy_bajt4)) & _
               Chr(Hex_Dec(Dodatkowy_bajt5)) & _
-              Chr(Hex_Dec(Drukarka_W_CRC_MSB)) & _
-              Chr(Hex_Dec(Drukarka_W_CRC_LSB)) & _
-              Chr(Hex_Dec(Drukarka_W_CRC_MSB1)) & _
-              Chr(Hex_Dec(Drukarka_W_CRC_LSB1)) & _
-              Chr(Hex_Dec(Drukarka_W_CRC_MSB2)) & _
-              Chr(Hex_Dec(Drukarka_W_CRC_LSB2))
+              Chr(Hex_Dec(Zegar_Rezerwa3)) & _
+              Chr(Hex_Dec(Zegar_Rezerwa4)) & _
+              Chr(Hex_Dec(Zegar_Rezerwa5)) & _
+              Chr(Hex_Dec(Zegar_Rezerwa6)) & _
+              Chr(Hex_Dec(Zegar_CRC_MSB)) & _
+              Chr(Hex_Dec(Zegar_CRC_LSB))
         ' Przyszlo_LAN is not written in this method, so it is cleared before sending to keep an
         ' earlier reply from being checked.
         Przyszlo_LAN = ""
