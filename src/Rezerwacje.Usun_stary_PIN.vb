@@ -11,11 +11,6 @@ Imports System.Text
 Partial Public Class Rezerwacje
     Inherits System.Windows.Forms.Form
 
-#Region "Deklaracja zmiennych"
-
-
-#End Region
-
     ''' <summary>
     ''' Sends one 25-byte command frame over UDP, then polls up to about three seconds for a 25-byte
     ''' reply that starts with EB.
