@@ -112,7 +112,7 @@ Partial Public Class Rezerwacje
 
 ' Each attempt starts here. The reply fields are cleared so that a reply from an earlier attempt
 ' cannot satisfy the checks below.
-AAA:
+POWTORZENIE:
         Od1A = ""
         Od2A = ""
         Od3A = ""
@@ -316,7 +316,7 @@ dalej_:
             If licznik_ = 0 Then GoTo NIE_bylo_ODP_
             licznik_ = licznik_ - 1
             Sleep(500)
-            GoTo AAA
+            GoTo POWTORZENIE
 NIE_bylo_ODP_:
         End If
 
