@@ -19,17 +19,17 @@ Partial Public Class Rezerwacje
             MsgBox("nie została podana ilość dni", MsgBoxStyle.Critical, "Zalvanix")
             Exit Sub
         End If
-        Dim Data1 As Date = Rezerwacja_OD.Text   'DO
+        Dim Data_do As Date = Rezerwacja_OD.Text   'DO
 
-        Dim Data_dalej As Date = Rezerwacja_OD.Text
+        Dim Data_od As Date = Rezerwacja_OD.Text
         If Err.Number <> 0 Then MsgBox("proszę wskazać pierwszy dzień rezerwacji", MsgBoxStyle.Critical, "Zalvanix") : Exit Sub
 
         ' The end date is start plus the day count, so 3 days from the 10th gives the 13th.
-        Data1 = Data_dalej.AddDays(Rezerwacja_ilosc_dni.Text)
+        Data_do = Data_od.AddDays(Rezerwacja_ilosc_dni.Text)
         If Err.Number <> 0 Then MsgBox("nie została podana ilość dni", MsgBoxStyle.Critical, "Zalvanix") : Exit Sub
         ' Adding 100 and keeping the last two digits zero-pads month and day, e.g. month 3 gives
         ' "103", then "03", so the text always has the yyyy-MM-dd form.
-        Rezerwacja_DO.Text = Data1.Year & "-" & Mid(CStr(Data1.Month + 100), 2, 2) & "-" & Mid(CStr(Data1.Day + 100), 2, 2)
+        Rezerwacja_DO.Text = Data_do.Year & "-" & Mid(CStr(Data_do.Month + 100), 2, 2) & "-" & Mid(CStr(Data_do.Day + 100), 2, 2)
         txtDobaOD.Text = Tabela_PIN.CurrentRow.Cells("Doba_OD").Value
         txtDobaDO.Text = Tabela_PIN.CurrentRow.Cells("Doba_DO").Value
 
@@ -38,8 +38,8 @@ Partial Public Class Rezerwacje
         If Odp <> MsgBoxResult.Yes Then Exit Sub
 
         ' These registry settings keep the last start date and PIN after the form is closed.
-        SaveSetting(My.Application.Info.Title, "Properties", "ostatnia_data", CStr(Rezerwacja_OD.Text))
-        SaveSetting(My.Application.Info.Title, "Properties", "ostatni_PIN", CStr(Rezerwacja_Kod_PIN.Text))
+        SaveSetting(My.Application.Info.Title, "Properties", "ostatnia_data", Rezerwacja_OD.Text)
+        SaveSetting(My.Application.Info.Title, "Properties", "ostatni_PIN", Rezerwacja_Kod_PIN.Text)
 
         ' The guest row in goscie is written before any day is marked.
         Dim PolaczenieIN As ADODB.Connection = New ConnectionClass
@@ -128,7 +128,7 @@ Partial Public Class Rezerwacje
 
         ' The guest row is removed only when exactly one row matches. With zero or several matches
         ' goscie is left alone, but the days below are still cleared.
-        If DaneIN.RecordCount = "1" Then
+        If DaneIN.RecordCount = 1 Then
             DaneIN.Delete()
             DaneIN.Update()
         End If
@@ -166,7 +166,6 @@ Partial Public Class Rezerwacje
         txtDobaDO.Text = ""
         txtDobaOD.Text = ""
         Rezerwacja_DO.Text = ""
-        Rezerwacja_OD.Text = ""
         Rezerwacja_OD.Text = ""
         Rezerwacja_ilosc_dni.Text = ""
         Rezerwacja_Kod_PIN.Text = ""
@@ -250,7 +249,7 @@ Partial Public Class Rezerwacje
 
 
         Dim Bajt As String = "00"
-        Dim LiczbaD As Integer = "0"
+        Dim LiczbaD As Integer = 0
 
         If Mid(Bity, 8, 1) = "1" Then LiczbaD += 1
         If Mid(Bity, 7, 1) = "1" Then LiczbaD += 2
@@ -348,12 +347,12 @@ Partial Public Class Rezerwacje
             Dane1.ActiveConnection = Polaczenie1
             Dane1.Open(SqlString1, Polaczenie1, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
 
-            Dim ilosc_dl_budynki = Dane1.RecordCount
+            Dim ilosc_sterownikow = Dane1.RecordCount
             Dim Powtorka As String = "NIE"
 
             ' The loop goes on only while each number matches exactly one gateway. A gap in the
             ' numbering or a duplicate ends the test at that point.
-            If ilosc_dl_budynki = 1 Then
+            If ilosc_sterownikow = 1 Then
                 AdresBR = Dane1.Fields("Adres").Value
                 PortBR = Dane1.Fields("Port").Value
             Else

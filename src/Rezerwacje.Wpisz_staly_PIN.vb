@@ -112,7 +112,7 @@ Partial Public Class Rezerwacje
 
 ' Each attempt starts here. The reply fields are cleared so that a reply from an earlier attempt
 ' cannot satisfy the checks below.
-AAA:
+POWTORZENIE:
         Od1A = ""
         Od2A = ""
         Od3A = ""
@@ -157,7 +157,6 @@ AAA:
         ' bytes 12h and 34h. The digit checks above keep every pair at 99h or below.
         PIN1 = Mid(stalyPIN.Text, 1, 2)
         PIN2 = Mid(stalyPIN.Text, 3, 2)
-        GS = GS
 
         Dim L01, L02, L03, L04, L05, L06, L07, L08 As String
 
@@ -317,7 +316,7 @@ dalej_:
             If licznik_ = 0 Then GoTo NIE_bylo_ODP_
             licznik_ = licznik_ - 1
             Sleep(500)
-            GoTo AAA
+            GoTo POWTORZENIE
 NIE_bylo_ODP_:
         End If
 
