@@ -485,7 +485,7 @@ bbb:
 
     End Sub
 
-    Private Sub Klawisz_Recepcja_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Klawisz_Rezerwacje.Click
+    Private Sub Klawisz_Rezerwacje_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Klawisz_Rezerwacje.Click
         On Error Resume Next
         Rezerwacje.ShowDialog()
     End Sub

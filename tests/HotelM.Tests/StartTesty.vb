@@ -40,7 +40,7 @@ Public Class StartTesty
     Public Sub S3_MenuOtwieraFormularze()
         NowyKatalog()
         Dim okno As Hotel_M.Start = PierwszeUruchomienie()
-        For Each klawisz As String In {"Klawisz_Recepcja_Click", "Klawisz_karty_breloki_Click", "Klawisz_Zdarzenia_Click", "Klawisz_Konfiguracja_Click"}
+        For Each klawisz As String In {"Klawisz_Rezerwacje_Click", "Klawisz_karty_breloki_Click", "Klawisz_Zdarzenia_Click", "Klawisz_Konfiguracja_Click"}
             Wywolaj(okno, klawisz, Nothing, EventArgs.Empty)
         Next
         Assert.Equal({"Rezerwacje", "Karty", "Zdarzenia", "Konfiguracja"}, Otwarte.Distinct())
