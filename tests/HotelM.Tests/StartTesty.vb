@@ -3,7 +3,7 @@ Imports Xunit
 
 Public Class StartTesty
     <Fact>
-    Public Sub S1_BezPlikuLicencjiProgramOdmawia()
+    Public Sub BezPlikuLicencjiProgramOdmawia()
         NowyKatalog()
         Hotel_M.Zmienne_publiczne.FolderPlikow = "C:\Zalvanix"
         Dim okno As New Hotel_M.Start()
@@ -13,7 +13,7 @@ Public Class StartTesty
     End Sub
 
     <Fact>
-    Public Sub S2_PierwszeUruchomienieTworzyTabeleIKalendarz()
+    Public Sub PierwszeUruchomienieTworzyTabeleIKalendarz()
         NowyKatalog()
         PierwszeUruchomienie()
         Dim baza As New ADODB.Connection
@@ -37,7 +37,7 @@ Public Class StartTesty
     End Sub
 
     <Fact>
-    Public Sub S3_MenuOtwieraFormularze()
+    Public Sub MenuOtwieraFormularze()
         NowyKatalog()
         Dim okno As Hotel_M.Start = PierwszeUruchomienie()
         For Each klawisz As String In {"Klawisz_Rezerwacje_Click", "Klawisz_karty_breloki_Click", "Klawisz_Zdarzenia_Click", "Klawisz_Konfiguracja_Click"}
