@@ -213,7 +213,7 @@ Public Class Start
         SQL_Command = "SELECT * FROM hotelgate"
         Dim dr0 As New ADODB.Recordset
         dr0.ActiveConnection = polaczenie
-        dr0.Open(SQL_Command, polaczenie, 3, 3)
+        dr0.Open(SQL_Command, polaczenie, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
         State = dr0.State
         dr0.Close()
         If State = 0 Then
@@ -261,7 +261,7 @@ Public Class Start
         SQL_Command = "SELECT * FROM hotel"
         Dim dr1 As New ADODB.Recordset
         dr1.ActiveConnection = polaczenie
-        dr1.Open(SQL_Command, polaczenie, 3, 3)
+        dr1.Open(SQL_Command, polaczenie, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
 
         State = dr1.State
         dr1.Close()
@@ -301,7 +301,7 @@ Public Class Start
         SQL_Command = "SELECT * FROM hotelraport"
         Dim dr2 As New ADODB.Recordset
         dr2.ActiveConnection = polaczenie
-        dr2.Open(SQL_Command, polaczenie, 3, 3)
+        dr2.Open(SQL_Command, polaczenie, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
         If dr2.State = 1 Then
             rs1 = dr2.Fields.Count
 
@@ -328,7 +328,7 @@ Public Class Start
         SQL_Command = "SELECT * FROM rezerwacje"
         Dim dr3 As New ADODB.Recordset
         dr3.ActiveConnection = polaczenie
-        dr3.Open(SQL_Command, polaczenie, 3, 3)
+        dr3.Open(SQL_Command, polaczenie, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
         State = dr3.State
         dr3.Close()
         If State = 0 Then
@@ -345,7 +345,7 @@ Public Class Start
         SQL_Command = "SELECT * FROM goscie"
         Dim dr4 As New ADODB.Recordset
         dr4.ActiveConnection = polaczenie
-        dr4.Open(SQL_Command, polaczenie, 3, 3)
+        dr4.Open(SQL_Command, polaczenie, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
         State = dr4.State
         dr4.Close()
         If State = 0 Then
@@ -376,7 +376,7 @@ Public Class Start
         SQL_Command = "SELECT * FROM pokoje"
         Dim dr6 As New ADODB.Recordset
         dr6.ActiveConnection = polaczenie
-        dr6.Open(SQL_Command, polaczenie, 3, 3)
+        dr6.Open(SQL_Command, polaczenie, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
         State = dr6.State
         dr6.Close()
         If State = 0 Then
@@ -400,7 +400,7 @@ Public Class Start
         SQL_Command = "SELECT * FROM piny"
         Dim dr7 As New ADODB.Recordset
         dr7.ActiveConnection = polaczenie
-        dr7.Open(SQL_Command, polaczenie, 3, 3)
+        dr7.Open(SQL_Command, polaczenie, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
         State = dr7.State
         dr7.Close()
         If State = 0 Then
@@ -430,7 +430,7 @@ Public Class Start
         Dim dr8 As New ADODB.Recordset
         Dim Data1 As Date
         dr8.ActiveConnection = polaczenie
-        dr8.Open(SQL_Command, polaczenie, 3, 3)
+        dr8.Open(SQL_Command, polaczenie, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
         If dr8.State = 1 Then
             If dr8.RecordCount = 0 Then
                 Data1 = DataDzisiejsza.Year & "-01-01"
@@ -454,7 +454,7 @@ Public Class Start
         Dim dr9 As New ADODB.Recordset
         Dim Data2 As Date
         dr9.ActiveConnection = polaczenie
-        dr9.Open(SQL_Command, polaczenie, 3, 3)
+        dr9.Open(SQL_Command, polaczenie, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
         If dr9.State = 1 Then
             If dr9.RecordCount = 0 Then
                 Data2 = (DataDzisiejsza.Year + 1) & "-01-01"
