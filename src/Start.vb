@@ -26,9 +26,9 @@ Public Class Start
     Dim JakaCzynnosc As String = ""
     Dim NumerPokoju As String = ""
     Dim WaznaDoDnia As String = ""
-    Dim Autonumer As Integer = "99999"
+    Dim Autonumer As Integer = 99999
     Dim KartaX As String = ""
-    Dim Ktora As Integer = "999"
+    Dim Ktora As Integer = 999
     Dim KtoryGS As String = ""
     Dim AdresBR As String = ""
     Dim PortBR As String = ""
@@ -182,7 +182,7 @@ Public Class Start
         StatusPin = "0"
 
         Me.Refresh()
-        Autonumer = "99999"
+        Autonumer = 99999
         State = 0
         polaczenie = New ADODB.Connection
         polaczenie = New ADODB.Connection
