@@ -185,7 +185,6 @@ Public Class Start
         Autonumer = 99999
         State = 0
         polaczenie = New ADODB.Connection
-        polaczenie = New ADODB.Connection
         polaczenie.Open(string_bazy)
         State = polaczenie.State
         polaczenie.Close()
