@@ -120,7 +120,7 @@ Public Class Start
         Dim dr As ADODB.Recordset
         Dim State, rs0, rs2, rs3, rs4, rs6, rs7, rs8, rs9 As Integer
         Dim rs1 As String
-        Dim sxx As String
+        Dim SQL_Tabela As String
         Dim DataDzisiejsza As Date
         Dim Rek As String = ""
         Dim Potwierdzenie As Integer = 0
@@ -220,7 +220,7 @@ Public Class Start
                 MsgBox("Brak tabeli hotelgate - nie można jej utworzyć ponieważ brakuje pliku tworzenie_baz.txt", MsgBoxStyle.Critical, "Zalvanix")
                 GoTo aaa
             End If
-            sxx = "CREATE TABLE hotelgate (" _
+            SQL_Tabela = "CREATE TABLE hotelgate (" _
             & "Lp int IDENTITY," _
             & "Num NVarChar(3) NULL," _
             & "Nazwa NVarChar(20) NULL," _
@@ -255,7 +255,7 @@ Public Class Start
             & "Ln7_rodzaj NVarChar(10) NULL," _
             & "Doba_OD NVarChar(5) NULL," _
             & "Doba_DO NVarChar(5) NULL)"
-            polaczenie.Execute(sxx)
+            polaczenie.Execute(SQL_Tabela)
         End If
         SQL_Command = "SELECT * FROM hotel"
         Dim dr1 As New ADODB.Recordset
@@ -269,7 +269,7 @@ Public Class Start
                 MsgBox("Brak tabeli hotel - nie można jej utworzyć ponieważ brakuje pliku tworzenie_baz.txt", MsgBoxStyle.Critical, "Zalvanix")
                 GoTo aaa
             End If
-            sxx = "CREATE TABLE hotel (" _
+            SQL_Tabela = "CREATE TABLE hotel (" _
             & "Lp int IDENTITY," _
             & "Nazwisko NVarChar(50) NULL," _
             & "NumKarty NVarChar(14) NULL," _
@@ -294,7 +294,7 @@ Public Class Start
             & "L13 NVarChar(8) NULL," _
             & "L14 NVarChar(8) NULL," _
             & "L15 NVarChar(8) NULL)"
-            polaczenie.Execute(sxx)
+            polaczenie.Execute(SQL_Tabela)
         End If
         rs1 = ""
         SQL_Command = "SELECT * FROM hotelraport"
@@ -312,7 +312,7 @@ Public Class Start
                 MsgBox("Brak tabeli hotelraport - nie można jej utworzyć ponieważ brakuje pliku tworzenie_baz.txt", MsgBoxStyle.Critical, "Zalvanix")
                 GoTo aaa
             End If
-            sxx = "CREATE TABLE hotelraport (" _
+            SQL_Tabela = "CREATE TABLE hotelraport (" _
             & "Lp int IDENTITY," _
             & "NrKarty NVarChar(14) NULL," _
             & "Data NVarChar(8) NULL," _
@@ -322,7 +322,7 @@ Public Class Start
             & "Zdarz NVarChar(2) NULL," _
             & "Typ NVarChar(2) NULL," _
             & "Uwagi NVarChar(5) NULL)"
-            polaczenie.Execute(sxx)
+            polaczenie.Execute(SQL_Tabela)
         End If
         SQL_Command = "SELECT * FROM rezerwacje"
         Dim dr3 As New ADODB.Recordset
@@ -335,11 +335,11 @@ Public Class Start
                 MsgBox("Brak tabeli rezerwacje - nie można jej utworzyć ponieważ brakuje pliku tworzenie_baz.txt", MsgBoxStyle.Critical, "Zalvanix")
                 GoTo aaa
             End If
-            sxx = "CREATE TABLE rezerwacje (" _
+            SQL_Tabela = "CREATE TABLE rezerwacje (" _
             & "Lp int IDENTITY," _
             & "Data NVarChar(20) NULL," _
             & "Dz_tyg NVarChar(2) NULL)"
-            polaczenie.Execute(sxx)
+            polaczenie.Execute(SQL_Tabela)
         End If
         SQL_Command = "SELECT * FROM goscie"
         Dim dr4 As New ADODB.Recordset
@@ -352,7 +352,7 @@ Public Class Start
                 MsgBox("Brak tabeli goscie - nie można jej utworzyć ponieważ brakuje pliku tworzenie_baz.txt", MsgBoxStyle.Critical, "Zalvanix")
                 GoTo aaa
             End If
-            sxx = "CREATE TABLE goscie (" _
+            SQL_Tabela = "CREATE TABLE goscie (" _
             & "Lp int IDENTITY," _
             & "Data NVarChar(10) NULL," _
             & "Dni NVarChar(3) NULL," _
@@ -367,10 +367,10 @@ Public Class Start
             & "Nip NVarChar(15) NULL," _
             & "Telefon NVarChar(20) NULL," _
             & "Mail NVarChar(40) NULL)"
-            polaczenie.Execute(sxx)
+            polaczenie.Execute(SQL_Tabela)
         Else
-            sxx = "ALTER TABLE goscie ADD Mail NVarChar(40) NULL"
-            polaczenie.Execute(sxx)
+            SQL_Tabela = "ALTER TABLE goscie ADD Mail NVarChar(40) NULL"
+            polaczenie.Execute(SQL_Tabela)
         End If
         SQL_Command = "SELECT * FROM pokoje"
         Dim dr6 As New ADODB.Recordset
@@ -383,7 +383,7 @@ Public Class Start
                 MsgBox("Brak tabeli pokoje - nie można jej utworzyć ponieważ brakuje pliku tworzenie_baz.txt", MsgBoxStyle.Critical, "Zalvanix")
                 GoTo aaa
             End If
-            sxx = "CREATE TABLE pokoje (" _
+            SQL_Tabela = "CREATE TABLE pokoje (" _
             & "Lp int IDENTITY," _
             & "Numer NVarChar(5) NULL," _
             & "Osob NVarChar(5) NULL," _
@@ -393,7 +393,7 @@ Public Class Start
             & "IP NVarChar(20) NULL," _
             & "GS NVarChar(2) NULL," _
             & "Temp NVarChar(2) NULL)"
-            polaczenie.Execute(sxx)
+            polaczenie.Execute(SQL_Tabela)
         End If
 
         SQL_Command = "SELECT * FROM piny"
@@ -407,7 +407,7 @@ Public Class Start
                 MsgBox("Brak tabeli piny - nie można jej utworzyć ponieważ brakuje pliku tworzenie_baz.txt", MsgBoxStyle.Critical, "Zalvanix")
                 GoTo aaa
             End If
-            sxx = "CREATE TABLE piny (" _
+            SQL_Tabela = "CREATE TABLE piny (" _
             & "Lp int IDENTITY," _
             & "Data NVarChar(10) NULL," _
             & "Skr_numer NVarChar(2) NULL," _
@@ -415,7 +415,7 @@ Public Class Start
             & "Dep_linia NVarChar(2) NULL," _
             & "Dep_AdresBR NVarChar(15) NULL," _
             & "Dep_PortBR NVarChar(6) NULL)"
-            polaczenie.Execute(sxx)
+            polaczenie.Execute(SQL_Tabela)
         End If
 
         If My.Computer.FileSystem.FileExists(FolderPlikow & "\Hotel_M" & "\tworzenie_baz.txt") = True Then
