@@ -218,7 +218,7 @@ Public Class Start
         If State = 0 Then
             If My.Computer.FileSystem.FileExists(FolderPlikow & "\Hotel_M" & "\tworzenie_baz.txt") = False Then
                 MsgBox("Brak tabeli hotelgate - nie można jej utworzyć ponieważ brakuje pliku tworzenie_baz.txt", MsgBoxStyle.Critical, "Zalvanix")
-                GoTo aaa
+                GoTo Brak_tabeli
             End If
             SQL_Tabela = "CREATE TABLE hotelgate (" _
             & "Lp int IDENTITY," _
@@ -267,7 +267,7 @@ Public Class Start
         If State = 0 Then
             If My.Computer.FileSystem.FileExists(FolderPlikow & "\Hotel_M" & "\tworzenie_baz.txt") = False Then
                 MsgBox("Brak tabeli hotel - nie można jej utworzyć ponieważ brakuje pliku tworzenie_baz.txt", MsgBoxStyle.Critical, "Zalvanix")
-                GoTo aaa
+                GoTo Brak_tabeli
             End If
             SQL_Tabela = "CREATE TABLE hotel (" _
             & "Lp int IDENTITY," _
@@ -310,7 +310,7 @@ Public Class Start
         If State = 0 Then
             If My.Computer.FileSystem.FileExists(FolderPlikow & "\Hotel_M" & "\tworzenie_baz.txt") = False Then
                 MsgBox("Brak tabeli hotelraport - nie można jej utworzyć ponieważ brakuje pliku tworzenie_baz.txt", MsgBoxStyle.Critical, "Zalvanix")
-                GoTo aaa
+                GoTo Brak_tabeli
             End If
             SQL_Tabela = "CREATE TABLE hotelraport (" _
             & "Lp int IDENTITY," _
@@ -333,7 +333,7 @@ Public Class Start
         If State = 0 Then
             If My.Computer.FileSystem.FileExists(FolderPlikow & "\Hotel_M" & "\tworzenie_baz.txt") = False Then
                 MsgBox("Brak tabeli rezerwacje - nie można jej utworzyć ponieważ brakuje pliku tworzenie_baz.txt", MsgBoxStyle.Critical, "Zalvanix")
-                GoTo aaa
+                GoTo Brak_tabeli
             End If
             SQL_Tabela = "CREATE TABLE rezerwacje (" _
             & "Lp int IDENTITY," _
@@ -350,7 +350,7 @@ Public Class Start
         If State = 0 Then
             If My.Computer.FileSystem.FileExists(FolderPlikow & "\Hotel_M" & "\tworzenie_baz.txt") = False Then
                 MsgBox("Brak tabeli goscie - nie można jej utworzyć ponieważ brakuje pliku tworzenie_baz.txt", MsgBoxStyle.Critical, "Zalvanix")
-                GoTo aaa
+                GoTo Brak_tabeli
             End If
             SQL_Tabela = "CREATE TABLE goscie (" _
             & "Lp int IDENTITY," _
@@ -381,7 +381,7 @@ Public Class Start
         If State = 0 Then
             If My.Computer.FileSystem.FileExists(FolderPlikow & "\Hotel_M" & "\tworzenie_baz.txt") = False Then
                 MsgBox("Brak tabeli pokoje - nie można jej utworzyć ponieważ brakuje pliku tworzenie_baz.txt", MsgBoxStyle.Critical, "Zalvanix")
-                GoTo aaa
+                GoTo Brak_tabeli
             End If
             SQL_Tabela = "CREATE TABLE pokoje (" _
             & "Lp int IDENTITY," _
@@ -405,7 +405,7 @@ Public Class Start
         If State = 0 Then
             If My.Computer.FileSystem.FileExists(FolderPlikow & "\Hotel_M" & "\tworzenie_baz.txt") = False Then
                 MsgBox("Brak tabeli piny - nie można jej utworzyć ponieważ brakuje pliku tworzenie_baz.txt", MsgBoxStyle.Critical, "Zalvanix")
-                GoTo aaa
+                GoTo Brak_tabeli
             End If
             SQL_Tabela = "CREATE TABLE piny (" _
             & "Lp int IDENTITY," _
@@ -472,14 +472,14 @@ Public Class Start
             End If
         End If
         dr9.Close()
-        GoTo bbb
+        GoTo Zamkniecie_polaczenia
 
-aaa:
+Brak_tabeli:
         polaczenie.Close()
         polaczenie = Nothing
         End
 
-bbb:
+Zamkniecie_polaczenia:
         polaczenie.Close()
 
     End Sub
