@@ -140,7 +140,7 @@ Public Class Start
             End
         End If
         If My.Computer.FileSystem.DirectoryExists(FolderPlikow) = False Then
-            My.Computer.FileSystem.CreateDirectory("C:\Zalvanix")
+            My.Computer.FileSystem.CreateDirectory(FolderPlikow)
         End If
         If My.Computer.FileSystem.DirectoryExists(FolderPlikow & "\Hotel_M") = False Then
             If Mid(FolderPlikow, 1, 3) = "C:\" Then
