@@ -26,9 +26,9 @@ Public Class Start
     Dim JakaCzynnosc As String = ""
     Dim NumerPokoju As String = ""
     Dim WaznaDoDnia As String = ""
-    Dim Autonumer As Integer = "99999"
+    Dim Autonumer As Integer = 99999
     Dim KartaX As String = ""
-    Dim Ktora As Integer = "999"
+    Dim Ktora As Integer = 999
     Dim KtoryGS As String = ""
     Dim AdresBR As String = ""
     Dim PortBR As String = ""
@@ -120,7 +120,7 @@ Public Class Start
         Dim dr As ADODB.Recordset
         Dim State, rs0, rs2, rs3, rs4, rs6, rs7, rs8, rs9 As Integer
         Dim rs1 As String
-        Dim sxx As String
+        Dim SQL_Tabela As String
         Dim DataDzisiejsza As Date
         Dim Rek As String = ""
         Dim Potwierdzenie As Integer = 0
@@ -140,7 +140,7 @@ Public Class Start
             End
         End If
         If My.Computer.FileSystem.DirectoryExists(FolderPlikow) = False Then
-            My.Computer.FileSystem.CreateDirectory("C:\Zalvanix")
+            My.Computer.FileSystem.CreateDirectory(FolderPlikow)
         End If
         If My.Computer.FileSystem.DirectoryExists(FolderPlikow & "\Hotel_M") = False Then
             If Mid(FolderPlikow, 1, 3) = "C:\" Then
@@ -182,9 +182,8 @@ Public Class Start
         StatusPin = "0"
 
         Me.Refresh()
-        Autonumer = "99999"
+        Autonumer = 99999
         State = 0
-        polaczenie = New ADODB.Connection
         polaczenie = New ADODB.Connection
         polaczenie.Open(string_bazy)
         State = polaczenie.State
@@ -213,15 +212,15 @@ Public Class Start
         SQL_Command = "SELECT * FROM hotelgate"
         Dim dr0 As New ADODB.Recordset
         dr0.ActiveConnection = polaczenie
-        dr0.Open(SQL_Command, polaczenie, 3, 3)
+        dr0.Open(SQL_Command, polaczenie, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
         State = dr0.State
         dr0.Close()
         If State = 0 Then
             If My.Computer.FileSystem.FileExists(FolderPlikow & "\Hotel_M" & "\tworzenie_baz.txt") = False Then
                 MsgBox("Brak tabeli hotelgate - nie można jej utworzyć ponieważ brakuje pliku tworzenie_baz.txt", MsgBoxStyle.Critical, "Zalvanix")
-                GoTo aaa
+                GoTo Brak_tabeli
             End If
-            sxx = "CREATE TABLE hotelgate (" _
+            SQL_Tabela = "CREATE TABLE hotelgate (" _
             & "Lp int IDENTITY," _
             & "Num NVarChar(3) NULL," _
             & "Nazwa NVarChar(20) NULL," _
@@ -256,21 +255,21 @@ Public Class Start
             & "Ln7_rodzaj NVarChar(10) NULL," _
             & "Doba_OD NVarChar(5) NULL," _
             & "Doba_DO NVarChar(5) NULL)"
-            polaczenie.Execute(sxx)
+            polaczenie.Execute(SQL_Tabela)
         End If
         SQL_Command = "SELECT * FROM hotel"
         Dim dr1 As New ADODB.Recordset
         dr1.ActiveConnection = polaczenie
-        dr1.Open(SQL_Command, polaczenie, 3, 3)
+        dr1.Open(SQL_Command, polaczenie, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
 
         State = dr1.State
         dr1.Close()
         If State = 0 Then
             If My.Computer.FileSystem.FileExists(FolderPlikow & "\Hotel_M" & "\tworzenie_baz.txt") = False Then
                 MsgBox("Brak tabeli hotel - nie można jej utworzyć ponieważ brakuje pliku tworzenie_baz.txt", MsgBoxStyle.Critical, "Zalvanix")
-                GoTo aaa
+                GoTo Brak_tabeli
             End If
-            sxx = "CREATE TABLE hotel (" _
+            SQL_Tabela = "CREATE TABLE hotel (" _
             & "Lp int IDENTITY," _
             & "Nazwisko NVarChar(50) NULL," _
             & "NumKarty NVarChar(14) NULL," _
@@ -295,13 +294,13 @@ Public Class Start
             & "L13 NVarChar(8) NULL," _
             & "L14 NVarChar(8) NULL," _
             & "L15 NVarChar(8) NULL)"
-            polaczenie.Execute(sxx)
+            polaczenie.Execute(SQL_Tabela)
         End If
         rs1 = ""
         SQL_Command = "SELECT * FROM hotelraport"
         Dim dr2 As New ADODB.Recordset
         dr2.ActiveConnection = polaczenie
-        dr2.Open(SQL_Command, polaczenie, 3, 3)
+        dr2.Open(SQL_Command, polaczenie, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
         If dr2.State = 1 Then
             rs1 = dr2.Fields.Count
 
@@ -311,9 +310,9 @@ Public Class Start
         If State = 0 Then
             If My.Computer.FileSystem.FileExists(FolderPlikow & "\Hotel_M" & "\tworzenie_baz.txt") = False Then
                 MsgBox("Brak tabeli hotelraport - nie można jej utworzyć ponieważ brakuje pliku tworzenie_baz.txt", MsgBoxStyle.Critical, "Zalvanix")
-                GoTo aaa
+                GoTo Brak_tabeli
             End If
-            sxx = "CREATE TABLE hotelraport (" _
+            SQL_Tabela = "CREATE TABLE hotelraport (" _
             & "Lp int IDENTITY," _
             & "NrKarty NVarChar(14) NULL," _
             & "Data NVarChar(8) NULL," _
@@ -323,37 +322,37 @@ Public Class Start
             & "Zdarz NVarChar(2) NULL," _
             & "Typ NVarChar(2) NULL," _
             & "Uwagi NVarChar(5) NULL)"
-            polaczenie.Execute(sxx)
+            polaczenie.Execute(SQL_Tabela)
         End If
         SQL_Command = "SELECT * FROM rezerwacje"
         Dim dr3 As New ADODB.Recordset
         dr3.ActiveConnection = polaczenie
-        dr3.Open(SQL_Command, polaczenie, 3, 3)
+        dr3.Open(SQL_Command, polaczenie, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
         State = dr3.State
         dr3.Close()
         If State = 0 Then
             If My.Computer.FileSystem.FileExists(FolderPlikow & "\Hotel_M" & "\tworzenie_baz.txt") = False Then
                 MsgBox("Brak tabeli rezerwacje - nie można jej utworzyć ponieważ brakuje pliku tworzenie_baz.txt", MsgBoxStyle.Critical, "Zalvanix")
-                GoTo aaa
+                GoTo Brak_tabeli
             End If
-            sxx = "CREATE TABLE rezerwacje (" _
+            SQL_Tabela = "CREATE TABLE rezerwacje (" _
             & "Lp int IDENTITY," _
             & "Data NVarChar(20) NULL," _
             & "Dz_tyg NVarChar(2) NULL)"
-            polaczenie.Execute(sxx)
+            polaczenie.Execute(SQL_Tabela)
         End If
         SQL_Command = "SELECT * FROM goscie"
         Dim dr4 As New ADODB.Recordset
         dr4.ActiveConnection = polaczenie
-        dr4.Open(SQL_Command, polaczenie, 3, 3)
+        dr4.Open(SQL_Command, polaczenie, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
         State = dr4.State
         dr4.Close()
         If State = 0 Then
             If My.Computer.FileSystem.FileExists(FolderPlikow & "\Hotel_M" & "\tworzenie_baz.txt") = False Then
                 MsgBox("Brak tabeli goscie - nie można jej utworzyć ponieważ brakuje pliku tworzenie_baz.txt", MsgBoxStyle.Critical, "Zalvanix")
-                GoTo aaa
+                GoTo Brak_tabeli
             End If
-            sxx = "CREATE TABLE goscie (" _
+            SQL_Tabela = "CREATE TABLE goscie (" _
             & "Lp int IDENTITY," _
             & "Data NVarChar(10) NULL," _
             & "Dni NVarChar(3) NULL," _
@@ -368,23 +367,23 @@ Public Class Start
             & "Nip NVarChar(15) NULL," _
             & "Telefon NVarChar(20) NULL," _
             & "Mail NVarChar(40) NULL)"
-            polaczenie.Execute(sxx)
+            polaczenie.Execute(SQL_Tabela)
         Else
-            sxx = "ALTER TABLE goscie ADD Mail NVarChar(40) NULL"
-            polaczenie.Execute(sxx)
+            SQL_Tabela = "ALTER TABLE goscie ADD Mail NVarChar(40) NULL"
+            polaczenie.Execute(SQL_Tabela)
         End If
         SQL_Command = "SELECT * FROM pokoje"
         Dim dr6 As New ADODB.Recordset
         dr6.ActiveConnection = polaczenie
-        dr6.Open(SQL_Command, polaczenie, 3, 3)
+        dr6.Open(SQL_Command, polaczenie, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
         State = dr6.State
         dr6.Close()
         If State = 0 Then
             If My.Computer.FileSystem.FileExists(FolderPlikow & "\Hotel_M" & "\tworzenie_baz.txt") = False Then
                 MsgBox("Brak tabeli pokoje - nie można jej utworzyć ponieważ brakuje pliku tworzenie_baz.txt", MsgBoxStyle.Critical, "Zalvanix")
-                GoTo aaa
+                GoTo Brak_tabeli
             End If
-            sxx = "CREATE TABLE pokoje (" _
+            SQL_Tabela = "CREATE TABLE pokoje (" _
             & "Lp int IDENTITY," _
             & "Numer NVarChar(5) NULL," _
             & "Osob NVarChar(5) NULL," _
@@ -394,21 +393,21 @@ Public Class Start
             & "IP NVarChar(20) NULL," _
             & "GS NVarChar(2) NULL," _
             & "Temp NVarChar(2) NULL)"
-            polaczenie.Execute(sxx)
+            polaczenie.Execute(SQL_Tabela)
         End If
 
         SQL_Command = "SELECT * FROM piny"
         Dim dr7 As New ADODB.Recordset
         dr7.ActiveConnection = polaczenie
-        dr7.Open(SQL_Command, polaczenie, 3, 3)
+        dr7.Open(SQL_Command, polaczenie, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
         State = dr7.State
         dr7.Close()
         If State = 0 Then
             If My.Computer.FileSystem.FileExists(FolderPlikow & "\Hotel_M" & "\tworzenie_baz.txt") = False Then
                 MsgBox("Brak tabeli piny - nie można jej utworzyć ponieważ brakuje pliku tworzenie_baz.txt", MsgBoxStyle.Critical, "Zalvanix")
-                GoTo aaa
+                GoTo Brak_tabeli
             End If
-            sxx = "CREATE TABLE piny (" _
+            SQL_Tabela = "CREATE TABLE piny (" _
             & "Lp int IDENTITY," _
             & "Data NVarChar(10) NULL," _
             & "Skr_numer NVarChar(2) NULL," _
@@ -416,7 +415,7 @@ Public Class Start
             & "Dep_linia NVarChar(2) NULL," _
             & "Dep_AdresBR NVarChar(15) NULL," _
             & "Dep_PortBR NVarChar(6) NULL)"
-            polaczenie.Execute(sxx)
+            polaczenie.Execute(SQL_Tabela)
         End If
 
         If My.Computer.FileSystem.FileExists(FolderPlikow & "\Hotel_M" & "\tworzenie_baz.txt") = True Then
@@ -430,7 +429,7 @@ Public Class Start
         Dim dr8 As New ADODB.Recordset
         Dim Data1 As Date
         dr8.ActiveConnection = polaczenie
-        dr8.Open(SQL_Command, polaczenie, 3, 3)
+        dr8.Open(SQL_Command, polaczenie, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
         If dr8.State = 1 Then
             If dr8.RecordCount = 0 Then
                 Data1 = DataDzisiejsza.Year & "-01-01"
@@ -454,7 +453,7 @@ Public Class Start
         Dim dr9 As New ADODB.Recordset
         Dim Data2 As Date
         dr9.ActiveConnection = polaczenie
-        dr9.Open(SQL_Command, polaczenie, 3, 3)
+        dr9.Open(SQL_Command, polaczenie, ADODB.CursorTypeEnum.adOpenStatic, ADODB.LockTypeEnum.adLockOptimistic)
         If dr9.State = 1 Then
             If dr9.RecordCount = 0 Then
                 Data2 = (DataDzisiejsza.Year + 1) & "-01-01"
@@ -473,19 +472,19 @@ Public Class Start
             End If
         End If
         dr9.Close()
-        GoTo bbb
+        GoTo Zamkniecie_polaczenia
 
-aaa:
+Brak_tabeli:
         polaczenie.Close()
         polaczenie = Nothing
         End
 
-bbb:
+Zamkniecie_polaczenia:
         polaczenie.Close()
 
     End Sub
 
-    Private Sub Klawisz_Recepcja_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Klawisz_Rezerwacje.Click
+    Private Sub Klawisz_Rezerwacje_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Klawisz_Rezerwacje.Click
         On Error Resume Next
         Rezerwacje.ShowDialog()
     End Sub
